@@ -342,7 +342,7 @@ nextitem:
         CmdWizardClick(New Object, New System.EventArgs)
     End Sub
 
-    Sub FileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File.Click
+    Sub FileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.Click
 
     End Sub
 

@@ -200,7 +200,7 @@ Partial Public Class MainForm
         Me.optVideo = New System.Windows.Forms.RadioButton()
         Me.cmdWizard = New System.Windows.Forms.Button()
         Me.filemenu = New System.Windows.Forms.MenuStrip()
-        Me.File = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.useWizardGUIToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.toolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
         Me.exitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -2388,7 +2388,7 @@ Partial Public Class MainForm
         '
         'filemenu
         '
-        Me.filemenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.File, Me.Tools, Me.HelpToolStripMenuItem})
+        Me.filemenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.Tools, Me.HelpToolStripMenuItem})
         Me.filemenu.Location = New System.Drawing.Point(0, 0)
         Me.filemenu.Name = "filemenu"
         Me.filemenu.Size = New System.Drawing.Size(586, 24)
@@ -2398,11 +2398,11 @@ Partial Public Class MainForm
         '
         'File
         '
-        Me.File.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.useWizardGUIToolStripMenuItem, Me.toolStripMenuItem1, Me.exitToolStripMenuItem})
-        Me.File.Name = "File"
-        Me.File.Size = New System.Drawing.Size(37, 20)
-        Me.File.Tag = "a"
-        Me.File.Text = "&File"
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.useWizardGUIToolStripMenuItem, Me.toolStripMenuItem1, Me.exitToolStripMenuItem})
+        Me.FileToolStripMenuItem.Name = "File"
+        Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
+        Me.FileToolStripMenuItem.Tag = "a"
+        Me.FileToolStripMenuItem.Text = "&File"
         '
         'useWizardGUIToolStripMenuItem
         '

@@ -17,7 +17,7 @@ Partial Public Class MainForm
 
     Private WithEvents filemenu As MenuStrip
 
-    Private WithEvents File As ToolStripMenuItem
+    Private WithEvents FileToolStripMenuItem As ToolStripMenuItem
 
     Private WithEvents cmdWizard As Button
 

@@ -3,7 +3,7 @@ Imports System.IO
 ''' Application-wide state. The first access to any member runs every initializer below, which also
 ''' builds the wizard form and the taskbar object.
 ''' </summary>
-Module Module1
+Public Module Module1
     Public interlaced As Boolean
     Public profile As Boolean
     Public intProfile As Integer

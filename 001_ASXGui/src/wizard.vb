@@ -67,6 +67,7 @@ Partial Public Class Wizard
     Dim strmaxqd, striandp, strpandb, strchromaqp, strBFrames, strAdaptive, strPyramid, strRDO, strWeighted, strbidirectional, strbmode, strbias, strPartitions As String
     Dim strpnsr, strssim, strThreads, strtrellis, strrefframes, strMixed, strCABAC, strdct, strpskip, strpsyrd, strpsytrellis, straqmode, straqstrength, strinter, strintra, strfullrange, strlookahead, strMBTree, strPsycho As String
     Dim strPreset, strTuning, strSlices, strMaxSlices, strMaxSlicesMbs, strweightp, straud, strnalhrd As String
+    Dim strpass1cli, strpass2cli As String
     ''' <summary>
     ''' Singles start at 0.
     ''' </summary>
