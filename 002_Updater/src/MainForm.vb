@@ -57,7 +57,8 @@ Public Partial Class MainForm
                 End If
             Loop Until bytesRead = 0 Or intCancel = 1
             
-            If intCancel = 1 Then Exit Sub
+            ' Cancel's Me.Close ran inside DoEvents, which under Mono drops the message that ends the program: end it here.
+            If intCancel = 1 Then End
             pProgress.Value = pProgress.Maximum
             objStream.Close()
             outStream.Close()
