@@ -140,6 +140,8 @@ Module Cmd
                 Try
                     source.CopyTo(destination)
                 Catch ex As IOException
+                    ' The reader has gone (killed): closing the source lets the writer end too.
+                    source.Close()
                 End Try
                 Try
                     destination.Close()
