@@ -67,7 +67,7 @@ Partial Public Class Edit
         editVid.Video = editVid.Video & ".m2ts"
         editVid.Jobname = editVid.Jobname & ".m2ts"
         'update video info structures
-        VideoInfo()
+        MainForm.VideoInfo()
         Read_Videoinfo()
     End Sub
     Sub tsMuxer_Data(ByVal sendingProcess As Object, ByVal outLine As DataReceivedEventArgs)
@@ -408,6 +408,290 @@ Partial Public Class Edit
 
     Private Sub codec1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles codec1.Paint
 
+    End Sub
+
+    Sub CmdVideoOpenClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdVideoOpen.Click
+        If intdragdrop = 0 Then
+            If openVideo.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Else
+            openVideo.FileName = txtVideo.Text
+        End If
+        intdragdrop = 0
+        ' A new source gets a new key, so its info and preview files are made afresh.
+        editVid.Video = openVideo.FileName
+        editVid.key = ""
+        editVid.autocropped = False
+        editVid.screenshot = ""
+        editVid.Jobname = MainForm.Filename_Nodir()
+        Me.Text = editVid.Jobname
+        txtVideo.Text = editVid.Video
+        editVid.videoinfo = MainForm.VideoInfo()
+        Read_Videoinfo()
+        tmrScreen.Enabled = True
+    End Sub
+
+    Sub TxtVideoDragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtVideo.DragDrop, Me.DragDrop
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            intdragdrop = 1
+            enterdrop = True
+            For Each f As String In CType(e.Data.GetData(DataFormats.FileDrop), String())
+                txtVideo.Text = f
+            Next
+            enterdrop = False
+            CmdVideoOpenClick(New Object, New System.EventArgs)
+        End If
+    End Sub
+
+    Sub CmdOutputClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOutput.Click
+        ' Blu-ray output is a folder, the other formats a file.
+        If optBluray.Checked Then
+            folders.SelectedPath = txtOutFile.Text
+            If folders.ShowDialog() = Windows.Forms.DialogResult.OK Then txtOutFile.Text = folders.SelectedPath
+            Exit Sub
+        End If
+        saveVideo.FileName = txtOutFile.Text
+        If optMP4.Checked = True Then
+            saveVideo.Filter = "MP4 Files|*.mp4|All Files|*.*"
+        Else
+            saveVideo.Filter = "MKV Files|*.mkv|All Files|*.*"
+        End If
+        saveVideo.ShowDialog()
+        txtOutFile.Text = saveVideo.FileName
+    End Sub
+
+    ''' <summary>
+    ''' MainForm's OptMKVCheckedChanged and OptMP4CheckedChanged on Edit's controls: the output gets
+    ''' the container's extension and the remux option shows only for a remuxable source.
+    ''' </summary>
+    Sub OptMKVCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles optMKV.CheckedChanged, optMP4.CheckedChanged
+        lblAACMode.Visible = (optMP4.Checked Or (optMKV.Checked And editVid.AAC))
+        cboAACMode.Visible = (optMP4.Checked Or (optMKV.Checked And editVid.AAC))
+        If Not sender.Checked Then Exit Sub
+        Dim ext As String = IIf(optMKV.Checked, ".mkv", ".mp4")
+        chkRecompress.Visible = optMKV.Checked
+        chkiPod.Visible = optMP4.Checked
+        optAAC.Visible = optMKV.Checked
+        optAC3.Visible = optMKV.Checked
+        Dim pos As Integer
+        Dim found As Boolean = False
+        pos = Len(editVid.outfile)
+        While pos > 1 And found = False
+            pos -= 1
+            If (Mid(editVid.outfile, pos, 1) = ".") Then found = True
+        End While
+        If found = True Then editVid.outfile = Mid(editVid.outfile, 1, pos - 1)
+        If System.IO.File.Exists(editVid.outfile & ext) = False Then
+            editVid.outfile = editVid.outfile & ext
+        Else
+            editVid.outfile = editVid.outfile & " (2)" & ext
+        End If
+        txtOutFile.Text = editVid.outfile
+        Dim allowremux As Boolean = False
+        Dim allowmp4 As Boolean = False
+        Dim vfstring As String = lblVFormat.Text
+        If Len(vfstring) > 9 Then
+            If Mid(vfstring, 1, 3) = "AVI" Or Mid(vfstring, 1, 3) = "AVC" Or Mid(vfstring, 1, 3) = "OGG" Or Mid(vfstring, 1, 4) = "H264" Or Mid(vfstring, 1, 6) = "MPEG-4" Or Mid(vfstring, 1, 7) = "MPEG-PS" Or Mid(vfstring, 1, 9) = "Quicktime" Then allowremux = True
+            If ((optMP4.Checked = True) And (Mid(vfstring, 1, 7) = "MPEG-TS" Or Mid(vfstring, 1, 4) = "H263" Or Mid(vfstring, 1, 5) = "H263+")) Then allowremux = True
+            If (optMKV.Checked = True) And Mid(vfstring, 1, 8) = "Matroska" Then allowremux = True
+            If Mid(vfstring, Len(vfstring) - 2, 3) = "AVC" Or Mid(vfstring, Len(vfstring) - 3, 4) = "H263" Or Mid(vfstring, Len(vfstring) - 3, 4) = "H264" Or Mid(vfstring, Len(vfstring) - 4, 5) = "H263+" Or Mid(vfstring, Len(vfstring) - 8, 9) = "DVD-Video" Then allowmp4 = True
+            If (Len(vfstring) > 10) Then
+                If Mid(vfstring, 1, 10) = "MPEG Video" Then allowremux = True
+                If Mid(vfstring, Len(vfstring) - 9, 10) = "MPEG Video" Then allowmp4 = True
+            End If
+            If (Len(vfstring) > 13) Then
+                If Mid(vfstring, 1, 13) = "MPEG-4 Visual" Then allowremux = True
+                If Mid(vfstring, Len(vfstring) - 12, 13) = "MPEG-4 Visual" Then allowmp4 = True
+            End If
+            chkRemuxVideo.Visible = allowremux And allowmp4
+        End If
+    End Sub
+
+    Sub OptCustomBitrateCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optCustomBitrate.CheckedChanged, optAutoBitrate.CheckedChanged
+        lblBitrate.Visible = optCustomBitrate.Checked
+        txtBitrate.Visible = optCustomBitrate.Checked
+        chkFileSize.Enabled = optAutoBitrate.Checked
+        txtFileSize.Enabled = optAutoBitrate.Checked
+        cboFileSize.Enabled = optAutoBitrate.Checked
+    End Sub
+
+    Sub OptCustomSizeCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optCustomSize.CheckedChanged, optAutoSize.CheckedChanged
+        lblX.Visible = optCustomSize.Checked
+        txtSizeX.Visible = optCustomSize.Checked
+        txtSizeY.Visible = optCustomSize.Checked
+        ChkNoResizeCheckedChanged(sender, e)
+    End Sub
+
+    Sub ChkNoResizeCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNoResize.CheckedChanged
+        optAutoSize.Enabled = chkNoResize.Checked = False
+        optCustomSize.Enabled = chkNoResize.Checked = False
+        txtSizeX.Enabled = chkNoResize.Checked = False
+        txtSizeY.Enabled = chkNoResize.Checked = False
+        lblX.Enabled = chkNoResize.Checked = False
+        chkMaxSize.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        chkUpscale.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        chkBlackBars.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        chkOAspect.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        cboOAspect.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        txtMaxX.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        txtMaxY.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+        lblMaxX.Enabled = chkNoResize.Checked = False And optCustomSize.Checked = False
+    End Sub
+
+    Sub ChkFileSizeCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkFileSize.CheckedChanged
+        txtFileSize.Visible = chkFileSize.Checked
+        cboFileSize.Visible = chkFileSize.Checked
+    End Sub
+
+    Sub ChkCropCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkCrop.CheckedChanged
+        lblCropL.Visible = chkCrop.Checked
+        lblCropR.Visible = chkCrop.Checked
+        lblCropT.Visible = chkCrop.Checked
+        lblCropB.Visible = chkCrop.Checked
+        txtCropL.Visible = chkCrop.Checked
+        txtCropR.Visible = chkCrop.Checked
+        txtCropT.Visible = chkCrop.Checked
+        txtCropB.Visible = chkCrop.Checked
+    End Sub
+
+    ' A remux that is both offered and ticked leaves nothing to set for the picture or the codec.
+    Sub ChkRemuxVideoCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRemuxVideo.CheckedChanged, chkRemuxVideo.VisibleChanged
+        video1.Enabled = Not (chkRemuxVideo.Checked And chkRemuxVideo.Visible)
+        video2.Enabled = Not (chkRemuxVideo.Checked And chkRemuxVideo.Visible)
+        codec1.Enabled = Not (chkRemuxVideo.Checked And chkRemuxVideo.Visible)
+        panel9.Enabled = Not (chkRemuxVideo.Checked And chkRemuxVideo.Visible)
+    End Sub
+
+    Sub LblAdvancedLinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblAdvanced.LinkClicked
+        Dim options As New x264
+        Me.Enabled = False
+        options.Show()
+        While (options.Visible)
+            Application.DoEvents()
+        End While
+        Me.Enabled = True
+        Me.Focus()
+    End Sub
+
+    Sub CboAspectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboAspect.Click
+        aspectclick = True
+    End Sub
+
+    Sub CboOAspectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboOAspect.Click
+        oaspectclick = True
+    End Sub
+
+    Sub ChkAspectCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAspect.CheckedChanged
+        If chkBlackBars.Checked And chkAspect.Checked Then chkAspect.Text = "Input Aspect:"
+        If chkBlackBars.Checked And Not chkAspect.Checked Then chkAspect.Text = "Override Input Aspect"
+        If Not chkBlackBars.Checked And chkAspect.Checked Then chkAspect.Text = "Aspect Ratio:"
+        If Not chkBlackBars.Checked And Not chkAspect.Checked Then chkAspect.Text = "Override Aspect Ratio"
+        cboAspect.Visible = chkAspect.Checked
+    End Sub
+
+    ''' <summary>
+    ''' MainForm's chkMaxSize and chkBlackBars handlers (their bodies match but for the first four
+    ''' lines): the output aspect controls show only while black bars are shown and ticked.
+    ''' </summary>
+    Sub ChkMaxSizeCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMaxSize.CheckedChanged, chkBlackBars.CheckedChanged
+        lblMaxX.Visible = chkMaxSize.Checked
+        txtMaxX.Visible = chkMaxSize.Checked
+        txtMaxY.Visible = chkMaxSize.Checked
+        chkUpscale.Visible = chkMaxSize.Checked
+        chkBlackBars.Visible = chkMaxSize.Checked
+        chkOAspect.Visible = (chkBlackBars.Visible = True And chkBlackBars.Checked = True)
+        cboOAspect.Visible = (chkOAspect.Visible = True And chkOAspect.Checked = True)
+        If chkBlackBars.Visible Then
+            ChkAspectCheckedChanged(sender, e)
+        ElseIf chkAspect.Checked Then
+            chkAspect.Text = "Aspect Ratio:"
+        Else
+            chkAspect.Text = "Override Aspect Ratio"
+        End If
+        ChkOAspectCheckedChanged(sender, e)
+    End Sub
+
+    Sub ChkOAspectCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkOAspect.CheckedChanged
+        cboOAspect.Visible = chkOAspect.Visible And chkOAspect.Checked
+        If chkOAspect.Visible And chkOAspect.Checked Then
+            chkOAspect.Text = "Ouput Aspect:"
+        Else
+            chkOAspect.Text = "Override Output Aspect"
+        End If
+    End Sub
+
+    Private Sub chkUpscale_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUpscale.CheckedChanged
+    End Sub
+
+    Sub ChkMaxBitrateCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMaxBitrate.CheckedChanged
+        If chkMaxBitrate.Checked Then
+            chkMaxBitrate.Text = "Max Bitrate:"
+        Else
+            chkMaxBitrate.Text = "Maximum Bitrate"
+        End If
+        txtMaxBitrate.Visible = chkMaxBitrate.Checked
+    End Sub
+
+    Sub Chk1PassCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk1Pass.CheckedChanged, chkCQ.CheckedChanged
+        chkCQ.Visible = chk1Pass.Checked
+        numCQ.Visible = chk1Pass.Checked And chkCQ.Checked
+        optAutoBitrate.Enabled = Not (chkCQ.Checked)
+        optCustomBitrate.Enabled = Not (chkCQ.Checked)
+        txtBitrate.Enabled = Not (chkCQ.Checked)
+        chkFileSize.Enabled = Not (chkCQ.Checked) And Not (optCustomBitrate.Checked)
+        txtFileSize.Enabled = Not (chkCQ.Checked) And Not (optCustomBitrate.Checked)
+        cboFileSize.Enabled = Not (chkCQ.Checked) And Not (optCustomBitrate.Checked)
+        chkMaxBitrate.Enabled = Not (chkCQ.Checked)
+        txtMaxBitrate.Enabled = Not (chkCQ.Checked)
+        lblBitrate.Enabled = Not (chkCQ.Checked)
+    End Sub
+
+    Sub ChkDeinterlaceCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDeinterlace.CheckedChanged, chkFPS2x.CheckedChanged
+        chkFPS2x.Visible = chkDeinterlace.Checked
+        cboFieldOrder.Visible = chkDeinterlace.Checked And chkFPS2x.Checked
+    End Sub
+
+    Sub ChkFPSCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFPS.CheckedChanged
+        cboFPS.Visible = chkFPS.Checked
+    End Sub
+
+    Sub ChkProfileCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkProfile.CheckedChanged
+        cboProfile.Visible = chkProfile.Checked
+        lblProfile.Visible = chkProfile.Checked
+        cboLevel.Visible = chkProfile.Checked
+    End Sub
+
+    Sub ChkSubtitlesCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSubtitles.CheckedChanged
+        txtSubtitles.Enabled = chkSubtitles.Checked
+        cmdSubtitles.Enabled = chkSubtitles.Checked
+    End Sub
+
+    Sub CmdSubtitlesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSubtitles.Click
+        If editVid.MKV = True Then
+            openSubs.Filter = "MKV Supported Subtitles|*.srt; *.ssa; *.ass; *.usf; *.xml; *.idx|MP4 Supported Subtitles|*.idx; *.srt; *.sub; *.xml; *.ttxt|All Files|*.*"
+        Else
+            openSubs.Filter = "MP4 Supported Subtitles|*.idx; *.srt; *.sub; *.xml; *.ttxt|MKV Supported Subtitles|*.srt; *.ssa; *.ass; *.usf; *.xml; *.idx|All Files|*.*"
+        End If
+        openSubs.FileName = txtSubtitles.Text
+        openSubs.ShowDialog()
+        txtSubtitles.Text = openSubs.FileName
+    End Sub
+
+    ' The preview switches between the source frame and the encoded frame at the same position.
+    Sub OptInputCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optInput.CheckedChanged, optOutput.CheckedChanged
+        If loaded And sender.Checked Then imgScreen_Click(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the thread started by tmrScreen and imgScreen: renders the frame at screenval and
+    ''' stores the picture's path in editVid.screenshot. The path is set even when rendering fails,
+    ''' because the UI thread waits until it is no longer empty.
+    ''' </summary>
+    Sub refresh_screenshot()
+        Try
+            editVid.screenshot = Screenshot(screenval)
+        Catch
+            editVid.screenshot = tempDir & "\" & editVid.key & "_000000.jpg"
+        End Try
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices, System.IO, System.Environment
 Partial Public Class Edit
     Inherits System.Windows.Forms.Form
 
-    Private edittracklist As New List(Of track)
+    Friend edittracklist As New List(Of track)
     ''' <summary>
     ''' Read once when the form is created, before InitializeComponent; later changes to
     ''' editVid.OAspect are not picked up.

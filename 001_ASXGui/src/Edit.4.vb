@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class Edit
     Inherits System.Windows.Forms.Form
 
-    Sub CmdSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Sub CmdSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Dim a As Integer
         Dim y As Integer
         Dim t As Integer
@@ -230,6 +230,79 @@ Partial Public Class Edit
             ' than in file order.
             cboSettings.Sorted = True
         End If
+    End Sub
+
+    ' MainForm's CmdDelClick on Edit's profile box.
+    Sub CmdDelClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDel.Click
+        Dim i, count As Integer
+        Dim inputstream As IO.StreamReader
+        Dim outputstream As IO.StreamWriter
+        Dim rtn As MsgBoxResult, t, s As String
+        Dim z As Integer
+
+        rtn = MsgBox("Are you sure you want to delete the current profile?", MsgBoxStyle.YesNo)
+
+        If rtn = MsgBoxResult.No Then
+            Exit Sub
+        End If
+
+        t = ""
+        z = 0
+        s = ""
+
+        If (IO.File.Exists(appdir & "\Profiles.ini")) Then
+            IO.File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
+        End If
+        outputstream = IO.File.CreateText(appdir & "\Profiles.ini")
+        For i = profilelist.Count - 1 To 0 Step -1
+            If profilelist(i) = cboSettings.Text Then
+                profilelist.RemoveAt(i)
+            End If
+        Next
+        If (IO.File.Exists(appdir & "\Profiles.tmp")) Then
+            inputstream = IO.File.OpenText(appdir & "\Profiles.tmp")
+            Do While inputstream.Peek() > -1
+                Application.DoEvents()
+                s = inputstream.ReadLine()
+                If Len(s) >= 8 And Mid(s, 1, 8) = "Profile=" Then
+                    t = Mid(s, 9, Len(s) - 8)
+                    If t = cboSettings.Text Then
+                        z = 1
+                    End If
+                End If
+                If z = 0 Then
+                    outputstream.WriteLine(s)
+                End If
+
+                If Len(s) >= 3 And Mid(s, 1, 3) = "END" Then
+                    z = 0
+                End If
+            Loop
+            inputstream.Close()
+            IO.File.Delete(appdir & "\Profiles.tmp")
+        End If
+        outputstream.Close()
+
+        cboSettings.Items.Clear()
+        If (Not IO.File.Exists(appdir & "\Profiles.ini")) Then
+            Exit Sub
+        End If
+        inputstream = IO.File.OpenText(appdir & "\Profiles.ini")
+        z = 0
+        count = 0
+        Do While inputstream.Peek() > -1
+            Application.DoEvents()
+            s = inputstream.ReadLine()
+            If Len(s) >= 8 And Mid(s, 1, 8) = "Profile=" Then
+                t = Mid(s, 9, Len(s) - 8)
+                cboSettings.Items.Add(t)
+            End If
+        Loop
+        inputstream.Close()
+
+        cboSettings.Sorted = True
+        cboSettings.Text = ""
+
     End Sub
 
 End Class

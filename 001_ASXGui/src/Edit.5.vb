@@ -449,4 +449,214 @@ Partial Public Class Edit
         End If
 
     End Sub
+
+    ' MainForm's MPEGInfo and AVCInfo, working on Edit's own controls and track list.
+    Function MPEGInfo() As String
+        Dim writer As StreamWriter
+        Dim mpegform As New MPEG
+        Me.Enabled = False
+        mpegform.Show()
+        Application.DoEvents()
+
+        Dim avsreader As StreamReader
+        Dim trackline As String
+        Dim trackreader As StreamReader
+        Dim lengthreader As StreamReader
+        Dim lengthline As String
+        Dim startpos As Integer
+        Dim i As Integer
+        Dim hours, minutes, seconds As Single
+        Dim duration As String
+        Dim d2vreader As StreamReader
+        Dim d2vline As String
+
+        If Not IO.File.Exists(editVid.mpeginfo) Then
+            Directory.SetCurrentDirectory(toolDir)
+            Shell("DGIndex -HIDE -EXIT -AT=[" & toolDir & "\template.avs] -AIF=[" & editVid.Video & "] -OF=[" & tempDir & "\" & editVid.key & "]", vbHide, True)
+        End If
+
+        Directory.SetCurrentDirectory(tempDir)
+        Shell("cmd /c dir /b " & editVid.key & "*.ac3 " & editVid.key & "*.wav " & editVid.key & "*.dts " & editVid.key & "*.pcm " & editVid.key & "*.mp* " & editVid.key & "*.aac > " & editVid.key & ".trackinfo", vbHide, True)
+        editVid.trackinfo = tempDir & "\" & editVid.key & ".trackinfo"
+        trackreader = IO.File.OpenText(editVid.trackinfo)
+        cboATrack.Items.Clear()
+        cboATrack.Items.Add("Default")
+        cboATrack.SelectedIndex = 0
+        While trackreader.Peek() > -1
+            trackline = trackreader.ReadLine
+            cboATrack.Items.Add(Mid(trackline, 9, Len(trackline) - 8))
+        End While
+        trackreader.Close()
+
+        If cboATrack.Items.Count > 2 Then
+            lblATrack.Visible = True
+            cboATrack.Visible = True
+        End If
+
+        mpegform.Close()
+
+        avsreader = IO.File.OpenText(tempDir & "\" & editVid.key & ".avs")
+        If avsreader.Peek() > -1 Then
+            editVid.mpgaudio = avsreader.ReadLine
+        Else
+            editVid.mpgaudio = ""
+        End If
+        editVid.defaultmpgaudio = editVid.mpgaudio
+        If avsreader.Peek() > -1 Then
+            editVid.delay = CSng(Val(avsreader.ReadLine))
+        Else
+            editVid.delay = 0
+        End If
+        txtDelay.Text = CStr(editVid.delay * 1000)
+        avsreader.Close()
+
+        editVid.audioinfo = Audioinfo(-1)
+        Read_AudioInfo()
+
+        IO.File.Delete(tempDir & "\" & editVid.key & ".avs")
+        Directory.SetCurrentDirectory(tempDir)
+        writer = New StreamWriter(New FileStream(editVid.key & ".avs", FileMode.Create), System.Text.Encoding.Default)
+        writer.WriteLine("LoadPlugin(""" & toolDir & "\DGDecode.dll"")")
+        writer.WriteLine("mpeg2source(""" & tempDir & "\" & editVid.key & ".d2v"")")
+        writer.Close()
+
+        Directory.SetCurrentDirectory(toolDir)
+        Shell("cmd /c ECHO y | avs2avi """ & tempDir & "\" & editVid.key & ".avs"" """ & tempDir & "\" & editVid.key & ".avi"" && mediainfo """ & tempDir & "\" & editVid.key & ".avi"" > """ & tempDir & "\" & editVid.key & ".mpeglength""", vbHide, True)
+
+        If IO.File.Exists(tempDir & "\" & editVid.key & ".mpeglength") Then
+            lengthreader = IO.File.OpenText(tempDir & "\" & editVid.key & ".mpeglength")
+            lengthline = ""
+            While lengthreader.Peek() > -1 And Not lengthline = "Duration            "
+                Application.DoEvents()
+                lengthline = lengthreader.ReadLine
+                Select Case Mid(lengthline, 1, 20)
+                    Case "Duration            "
+                        duration = Mid(lengthline, 36, lengthline.Length - 35)
+                        i = 0
+                        startpos = 1
+                        lblLength.Text = Mid(lengthline, 36, lengthline.Length - 35)
+                        For i = 2 To Len(duration)
+                            If Mid(duration, i, 1) = "h" Then
+                                startpos = i + 1
+                                hours = CSng(Val(Mid(duration, 1, i - 1)))
+                            End If
+                        Next
+                        For i = startpos + 1 To Len(duration)
+                            If Mid(duration, i - 1, 2) = "mn" Then
+                                minutes = CSng(Val(Mid(duration, startpos, i - 2)))
+                                startpos = i + 1
+                            End If
+                        Next
+                        For i = startpos + 1 To Len(duration)
+                            If Mid(duration, i, 1) = "s" And Not Mid(duration, i - 1, 2) = "ms" Then
+                                seconds = CSng(Val(Mid(duration, startpos, i - 1)))
+                                startpos = i + 1
+                            End If
+                        Next
+                        editVid.mpeglength = hours * 3600 + minutes * 60 + seconds
+                        editVid.length = editVid.mpeglength
+                End Select
+            End While
+            lengthreader.Close()
+        Else
+            MsgBox("Error reading script. Make sure Avisynth is installed properly.", MsgBoxStyle.OkOnly)
+        End If
+
+        IO.File.Delete(tempDir & "\" & editVid.key & ".mpeglength")
+        IO.File.Delete(tempDir & "\" & editVid.key & ".avs")
+        IO.File.Delete(tempDir & "\" & editVid.key & ".avi")
+
+        If Not editVid.film Then
+            d2vreader = IO.File.OpenText(tempDir & "\" & editVid.key & ".d2v")
+            While d2vreader.Peek() > -1
+                Application.DoEvents()
+                d2vline = d2vreader.ReadLine
+                If Len(d2vline) > 8 And Mid(d2vline, 1, 8) = "FINISHED" AndAlso Mid(d2vline, Len(d2vline) - 3, 4) = "FILM" Then
+                    editVid.interlaced = True
+                    editVid.film = True
+                    editVid.percentfilm = Mid(d2vline, 9, Len(d2vline) - 8)
+                End If
+            End While
+            d2vreader.Close()
+        End If
+
+        Me.Enabled = True
+        Me.Select()
+        MPEGInfo = tempDir & "\" & editVid.key & ".d2v"
+    End Function
+
+    Function AVCInfo() As String
+        Dim strtrackfile As String
+        Dim frmAVC As AVC
+        Dim objTrackInfo As StreamReader
+        Dim trackstrAudio As String
+        Dim intIndex As Integer
+        Dim objreadstatus As StreamReader
+        Dim strbuffer As String
+        frmAVC = New AVC
+        Me.Enabled = False
+        frmAVC.Show()
+        Application.DoEvents()
+        If Not File.Exists(editVid.avcinfo) Then
+            Directory.SetCurrentDirectory(toolDir)
+            Shell("cmd /c DGAVCIndex -h -e" & " -i " & Chr(34) & editVid.Video & Chr(34) & _
+            " -o " & Chr(34) & tempDir & "\" & editVid.key & ".dga" & Chr(34) & " -a", AppWinStyle.Hide, True)
+        End If
+        Directory.SetCurrentDirectory(tempDir)
+        Shell("cmd /c dir /b " & editVid.key & "*.ac3 " & editVid.key & "*.wav " & editVid.key & "*.dts " & editVid.key & "*.pcm " & editVid.key _
+        & "*.mp* " & editVid.key & "*.aac" & " > " & editVid.key & ".trackinfo", AppWinStyle.Hide, True)
+        editVid.trackinfo = tempDir & "\" & editVid.key & ".trackinfo"
+        objTrackInfo = File.OpenText(editVid.trackinfo)
+        cboATrack.Items.Clear()
+        cboATrack.Items.Add("Default")
+        cboATrack.SelectedIndex = 0
+        Do While objTrackInfo.Peek > -1
+            strtrackfile = objTrackInfo.ReadLine
+            If Len(strtrackfile) > 12 Then cboATrack.Items.Add(Mid(strtrackfile, 13, Len(strtrackfile) - 12))
+        Loop
+        objTrackInfo.Close()
+        If cboATrack.Items.Count > 2 Then
+            lblATrack.Visible = True
+            cboATrack.Visible = True
+        End If
+
+        frmAVC.Close()
+        If cboATrack.Items.Count > 1 Then
+            editVid.mpgaudio = tempDir & "\" & editVid.key & ".dga" & cboATrack.Items(1)
+            editVid.defaultmpgaudio = editVid.mpgaudio
+            editVid.delay = 0
+            trackstrAudio = editVid.mpgaudio
+            If Len(trackstrAudio) > 6 Then
+                For intIndex = 1 To Len(trackstrAudio) - 6
+                    If Mid(trackstrAudio, intIndex, 6) = "DELAY " Then editVid.delay = Val(Mid(trackstrAudio, intIndex + 6, Len(trackstrAudio) - intIndex + 5)) / 1000
+                Next
+            End If
+            editVid.audioinfo = Audioinfo(-1)
+            Read_AudioInfo()
+        Else
+            editVid.mpgaudio = ""
+            editVid.defaultmpgaudio = ""
+            editVid.delay = 0
+        End If
+        txtDelay.Text = editVid.delay * 1000
+        If editVid.film = False Then
+            objreadstatus = File.OpenText(tempDir & "\" & editVid.key & ".dga")
+            While objreadstatus.Peek > -1
+                Application.DoEvents()
+                strbuffer = objreadstatus.ReadLine
+                If Len(strbuffer) > 8 And Mid(strbuffer, 1, 8) = "FINISHED" Then
+                    If Mid(strbuffer, Len(strbuffer) - 3, 4) = "FILM" Then
+                        editVid.interlaced = True
+                        editVid.film = True
+                        editVid.percentfilm = Mid(strbuffer, 9, Len(strbuffer) - 8)
+                    End If
+                End If
+            End While
+            objreadstatus.Close()
+        End If
+        Me.Enabled = True
+        Me.Select()
+        Return tempDir & "\" & editVid.key & ".dga"
+    End Function
+
 End Class

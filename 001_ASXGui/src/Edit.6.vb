@@ -104,6 +104,153 @@ Partial Public Class Edit
 
     End Sub
 
+    Sub EditLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Each edit starts without an answer, so EditClose asks again unless OK or Cancel gives one.
+        intCancel = 0
+        tmrLoad.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Fills the form once it is shown: the job's tracks (a copy, so Cancel leaves the queued job's
+    ''' list alone), its input info, the profile list and its settings, then starts the output
+    ''' prediction.
+    ''' </summary>
+    Sub TmrLoadTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrLoad.Tick
+        tmrLoad.Enabled = False
+        edittracklist.AddRange(editVid.tracks)
+        If editVid.videoinfo = "" Or Not File.Exists(editVid.videoinfo) Then editVid.videoinfo = MainForm.VideoInfo()
+        Read_Videoinfo()
+        LoadProfiles()
+        Load_Settings()
+        If editVid.separatefile Then
+            editVid.audioinfo = Audioinfo(0)
+            Read_AudioInfo()
+        End If
+        tmrOutput.Enabled = True
+    End Sub
+
+    ' OK keeps the changes (the Yes answer of EditClose), Cancel drops them (No).
+    Sub CmdOKClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        intCancel = vbCancel
+        Close()
+    End Sub
+
+    Sub CmdCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        intCancel = 1
+        Close()
+    End Sub
+
+    Sub OptVideoCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles optVideo.CheckedChanged
+        txtAudio.Enabled = False
+        enterdrop = True
+        txtAudio.Text = ""
+        enterdrop = False
+        lblTrack.Text = "1 / 1"
+        If optVideo.Checked = True Then
+            Read_Videoinfo()
+            chkDownmix.Checked = editVid.Downmix
+            chkABitrate.Checked = editVid.CustomABitrate
+            chkRecompress.Checked = editVid.remuxaudio
+            cboABitrate.Text = editVid.ABitrate
+            txtDelay.Text = editVid.delay * 1000
+            chkADirectshow.Checked = editVid.ADirectshow
+            If editVid.AAC = True Then optAAC.Checked = True Else optAC3.Checked = True
+        End If
+    End Sub
+
+    Sub OptSeparateCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles optSeparate.CheckedChanged
+        txtAudio.Enabled = True
+        enterdrop = True
+        ' Load_Settings leaves the list empty for a job whose audio came from the video.
+        If txtAudio.Items.Count = 0 Then txtAudio.Items.Add(edittracklist(currenttrack).path)
+        txtAudio.Text = txtAudio.Items.Item(currenttrack)
+        enterdrop = False
+        lblTrack.Text = (currenttrack + 1) & " / " & edittracklist.Count
+        txtAudio.SelectedIndex = currenttrack
+    End Sub
+
+    Sub CmdOpenAudioClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOpenAudio.Click
+        If intdragdrop = 0 Then
+            If openAudio.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Else
+            openAudio.FileName = txtAudio.Text
+        End If
+        intdragdrop = 0
+        txtAudio.Text = openAudio.FileName
+        strfilename = txtAudio.Text
+        If strfilename = "" Then Exit Sub
+        editVid.audioinfo = Audioinfo(currenttrack)
+        Read_AudioInfo()
+    End Sub
+
+    Sub TxtAudioDragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtAudio.DragEnter, txtVideo.DragEnter, Me.DragEnter
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.All
+    End Sub
+
+    Sub TxtAudioDragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtAudio.DragDrop
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            intdragdrop = 1
+            For Each f As String In CType(e.Data.GetData(DataFormats.FileDrop), String())
+                txtAudio.Text = f
+            Next
+            CmdOpenAudioClick(New Object, New System.EventArgs)
+        End If
+    End Sub
+
+    Sub CboATrackSelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboATrack.SelectedIndexChanged
+        If cboATrack.Visible = False Then Exit Sub
+        Dim strATrack As String
+        If cboATrack.Text <> "Default" Then strATrack = tempDir & "\" & editVid.key & cboATrack.Text Else strATrack = editVid.defaultmpgaudio
+        Dim i As Integer
+        If editVid.separatefile = False Then
+            If Len(strATrack) > 6 Then
+                For i = 1 To Len(strATrack) - 6
+                    If Mid(strATrack, i, 6) = "DELAY " Then editVid.delay = Val(Mid(strATrack, i + 6, Len(strATrack) - i + 5)) / 1000
+                Next
+            End If
+        Else
+            txtAudio.Text = strATrack
+            Dim curtrack As track = edittracklist(currenttrack)
+            If editVid.mpgaudio.Length > 6 Then
+                For i = 1 To Len(editVid.mpgaudio) - 6
+                    If Mid(editVid.mpgaudio, i, 6) = "DELAY " Then curtrack.delay = Val(Mid(strATrack, i + 6, Len(strATrack) - i + 5)) / 1000
+                Next
+            End If
+            edittracklist(currenttrack) = curtrack
+        End If
+        IO.Directory.SetCurrentDirectory(toolDir)
+        Shell("cmd /c mediainfo """ & strATrack & """ > """ & tempDir & "\" & editVid.key & ".audioinfo""", AppWinStyle.Hide, True)
+        editVid.audioinfo = tempDir & "\" & editVid.key & ".audioinfo"
+        Read_AudioInfo()
+    End Sub
+
+    Sub ChkNoAudioCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNoAudio.CheckedChanged
+        lblATrack.Enabled = chkNoAudio.Checked = False
+        cboATrack.Enabled = chkNoAudio.Checked = False And optSeparate.Checked
+        txtAudio.Enabled = chkNoAudio.Checked = False And optSeparate.Checked
+        optVideo.Enabled = chkNoAudio.Checked = False
+        optSeparate.Enabled = chkNoAudio.Checked = False
+        cmdOpenAudio.Enabled = chkNoAudio.Checked = False
+        cmdUp.Enabled = chkNoAudio.Checked = False
+        cmdDown.Enabled = chkNoAudio.Checked = False
+        cmdAudioAdd.Enabled = chkNoAudio.Checked = False
+        cmdAudioDel.Enabled = chkNoAudio.Checked = False
+        label17.Enabled = chkNoAudio.Checked = False
+        lblTrack.Enabled = chkNoAudio.Checked = False
+        chkDownmix.Enabled = chkNoAudio.Checked = False And editVid.inputChannels > 2
+        chkABitrate.Enabled = chkNoAudio.Checked = False
+        cboABitrate.Enabled = chkNoAudio.Checked = False
+        optAC3.Enabled = chkNoAudio.Checked = False
+        optAAC.Enabled = chkNoAudio.Checked = False
+        lblDelay.Enabled = chkNoAudio.Checked = False
+        txtDelay.Enabled = chkNoAudio.Checked = False
+        chkADirectshow.Enabled = chkNoAudio.Checked = False
+    End Sub
+
+    Sub ChkABitrateCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkABitrate.CheckedChanged
+        cboABitrate.Visible = chkABitrate.Checked
+    End Sub
+
     ''' <summary>
     ''' Loads the chosen track's options into the controls. Any failure, such as SelectedIndex being
     ''' -1 after free typing, jumps to repair and leaves the controls partly updated.
@@ -446,4 +593,200 @@ repair:
         editVid.pskip = pskip
 
     End Sub
+
+    ' MainForm's Read_AudioInfo and Audioinfo, working on Edit's own controls and track list.
+    Sub Read_AudioInfo()
+        Dim currenttrack2 As track
+        currenttrack2 = edittracklist(currenttrack)
+
+        Dim reader As StreamReader
+
+        Dim text As String
+        Dim mediainfoaudio As Integer
+        editVid.trackcount = 0
+
+        If IO.File.Exists(editVid.audioinfo) Then
+            Directory.SetCurrentDirectory(toolDir)
+            reader = IO.File.OpenText(editVid.audioinfo)
+
+            mediainfoaudio = -1
+
+            While reader.Peek() > -1
+
+                text = reader.ReadLine
+
+                If Mid(text, 1, 5) = "Video" And mediainfoaudio = -1 Then
+                    mediainfoaudio = 0
+                End If
+
+                If Mid(text, 1, 5) = "Audio" And (mediainfoaudio = 0 Or mediainfoaudio = -1) Then
+                    mediainfoaudio = 1
+                End If
+
+                Select Case Mid(text, 1, 20)
+                    Case "Format              "
+                        Select Case mediainfoaudio
+                            Case 1
+                                lblAFormat.Text = Mid(text, 36, text.Length - 35)
+                                currenttrack2.format = Mid(text, 36, text.Length - 35)
+                                edittracklist(currenttrack) = currenttrack2
+                        End Select
+                    Case "Bit rate            "
+                        Select Case mediainfoaudio
+                            Case 1
+                                If editVid.trackcount = 0 Then
+                                    lblABitrate.Text = Mid(text, 36, text.Length - 35)
+                                End If
+                        End Select
+                    Case "Channel(s)          "
+                        If editVid.trackcount = 0 Then
+                            lblChannels.Text = Mid(text, 36, text.Length - 35)
+                            If Not editVid.separatefile Then
+                                editVid.outputChannels = CInt(Val(Mid(text, 36, text.Length - 35)))
+                                editVid.inputChannels = editVid.outputChannels
+                                If editVid.inputChannels > 2 Then
+                                    chkDownmix.Enabled = True
+                                Else
+                                    chkDownmix.Enabled = False
+                                End If
+                            Else
+                                currenttrack2.outputchannels = CInt(Val(Mid(text, 36, text.Length - 35)))
+                                currenttrack2.inputchannels = currenttrack2.outputchannels
+                                If currenttrack2.inputchannels > 2 Then
+                                    chkDownmix.Enabled = True
+                                Else
+                                    chkDownmix.Enabled = False
+                                End If
+                            End If
+                        End If
+
+                    Case "Sampling rate       "
+                        If editVid.trackcount = 0 Then
+                            currenttrack2.inputsample = CInt(Val(Mid(text, 36, text.Length - 35)) * 1000)
+                            editVid.trackcount += 1
+                        End If
+
+                End Select
+
+            End While
+            reader.Close()
+        End If
+
+        If currenttrack2.forcesample Then
+            GoTo cont
+        End If
+
+        Select Case currenttrack2.inputsample
+            Case 0
+            Case 8000
+            Case 11025
+            Case 16000
+            Case 22050
+            Case 24000
+            Case 32000
+            Case 44100
+            Case 48000
+            Case 88200
+            Case 96000
+            Case Else
+                Dim sampleweasel As Single
+                Dim closestsample As Integer
+                Dim samplediff As Single
+                Dim closest As MsgBoxResult
+                sampleweasel = currenttrack2.inputsample
+                closestsample = 8000
+                samplediff = Math.Abs(sampleweasel - CSng(8000))
+                If Math.Abs(sampleweasel - CSng(11025)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(11025))
+                    closestsample = 11025
+                End If
+                If Math.Abs(sampleweasel - CSng(16000)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(16000))
+                    closestsample = 16000
+                End If
+                If Math.Abs(sampleweasel - CSng(22050)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(22050))
+                    closestsample = 22050
+                End If
+                If Math.Abs(sampleweasel - CSng(24000)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(24000))
+                    closestsample = 24000
+                End If
+                If Math.Abs(sampleweasel - CSng(32000)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(32000))
+                    closestsample = 32000
+                End If
+                If Math.Abs(sampleweasel - CSng(44100)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(44100))
+                    closestsample = 44100
+                End If
+                If Math.Abs(sampleweasel - CSng(48000)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(48000))
+                    closestsample = 48000
+                End If
+                If Math.Abs(sampleweasel - CSng(88200)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(88200))
+                    closestsample = 88200
+                End If
+                If Math.Abs(sampleweasel - CSng(96000)) < samplediff Then
+                    samplediff = Math.Abs(sampleweasel - CSng(96000))
+                    closestsample = 96000
+                End If
+                Select Case strSample
+                    Case "Always Ask"
+                        closest = MsgBox("The audio sample rate is not a common value (" & sampleweasel & " Hz), would you like to force it to the nearest compatible sample rate? (" & closestsample & " Hz)", MsgBoxStyle.YesNo, "Chance Sample Rate?")
+                    Case Else
+                        closest = IIf(strSample = "Always Convert", MsgBoxResult.Yes, MsgBoxResult.No)
+                End Select
+                If closest = MsgBoxResult.Yes Then
+                    currenttrack2.forcesample = True
+                    currenttrack2.samplerate = closestsample
+                End If
+
+        End Select
+
+cont:
+
+        edittracklist(currenttrack) = currenttrack2
+
+    End Sub
+
+    Function Audioinfo(ByVal track As Integer) As String
+        Dim media As String
+
+        If track > -1 Then
+            media = edittracklist(track).path
+        Else
+            media = editVid.mpgaudio
+        End If
+
+        Directory.SetCurrentDirectory(toolDir)
+
+        Dim filetype As Integer
+        If Len(media) >= 3 Then
+            filetype = Nothing
+            If Mid(media, Len(media) - 2, 3).ToLower = "avs" Then
+                filetype = 1
+            Else
+                filetype = 0
+            End If
+            If filetype = 1 Then
+                MainForm.AVSAudio()
+                Dim currenttrack2 As track = edittracklist(track)
+                currenttrack2.avsaudio = (editVid.avsaudio = 1)
+                edittracklist(track) = currenttrack2
+            Else
+
+                Shell("cmd /c mediainfo """ & media & """ ""--Language=file://" & toolDir & "\ASXGui.csv"" > """ & tempDir & "\" & editVid.key & ".audioinfo""", vbHide, True)     'Get media info for audio
+                If track > -1 Then
+                    Dim currenttrack2 As track = edittracklist(track)
+                    currenttrack2.avsaudio = False
+                    edittracklist(track) = currenttrack2
+                End If
+            End If
+        End If
+
+        Audioinfo = tempDir & "\" & editVid.key & ".audioinfo"
+    End Function
+
 End Class

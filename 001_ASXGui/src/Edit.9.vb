@@ -875,4 +875,87 @@ Partial Public Class Edit
 skip:
     End Sub
 
+    ' MainForm's autocrop, working on Edit's own controls.
+    Sub Autocrop()
+        Dim Mpeginput As Boolean
+        Dim cropform As New Crop()
+        cropform.Show()
+        Enabled = False
+        cropform.Refresh()
+        tmrOutput.Enabled = False
+        Dim sr As StreamReader
+        Dim corner As Integer
+        Dim wr As New StreamWriter(New FileStream(tempDir & "\crop.avs", FileMode.Create), System.Text.Encoding.Default)
+        Dim VFormat, ext As String
+        Dim outputAspect As Single
+        Dim temp As String
+        VFormat = lblVFormat.Text
+        ext = Mid(editVid.Video, Len(editVid.Video) - 2, 3).ToLower
+        If Mid(VFormat, 1, 4) = "MPEG" And Not Mid(VFormat, 1, 6) = "MPEG-4" Then corner = 1
+        If (ext = "mov" Or ext = "mp4" Or ext = "mkv" Or ext = "avi") And chkDirectshow.Checked = False Then Mpeginput = True Else Mpeginput = False
+        If Mpeginput = True Then wr.WriteLine("Loadplugin(""" & toolDir & "\ffms2.dll"")")
+        If corner = 0 Then
+            If Mpeginput = False Then
+                wr.WriteLine("Directshowsource(""" & editVid.Video & """, fps=" & editVid.inputfps & ")")
+            Else
+                wr.WriteLine("ffvideosource(""" & editVid.Video & """)")
+            End If
+        Else
+            wr.WriteLine("LoadPlugin(""" & appdir & "\tools\DGDecode.dll"")")
+            wr.WriteLine("mpeg2source(""" & editVid.mpeginfo & """)")
+        End If
+        wr.WriteLine("LoadPlugin(""" & appdir & "\tools\autocrop.dll"")")
+        wr.WriteLine("ConverttoYV12()")
+        wr.WriteLine("Autocrop(0)")
+        wr.Close()
+
+        Directory.SetCurrentDirectory(toolDir)
+        Shell("cmd /c ECHO y | avs2avi """ & tempDir & "\crop.avs"" """ & tempDir & "\crop.avi"" && mediainfo """ & tempDir & "\crop.avi"" ""--Language=file://" & toolDir & "\ASXGui.csv"" > """ & tempDir & "\" & editVid.key & ".cropinfo""", AppWinStyle.Hide, True)
+        File.Delete(tempDir & "\crop.avs")
+        File.Delete(tempDir & "\crop.avi")
+
+        sr = File.OpenText(tempDir & "\" & editVid.key & ".cropinfo")
+        While (sr.Peek() > -1)
+            Application.DoEvents()
+            temp = sr.ReadLine()
+            Select Case Mid(temp, 1, 20) 'read in mediainfo
+                Case "Width               " 'width
+                    editVid.autocroppedwidth = Val(Mid(temp, 36, temp.Length - 41))
+                Case "Height              " 'height
+                    editVid.autocroppedheight = Val(Mid(temp, 36, temp.Length - 41))
+                Case "Display aspect ratio" 'display aspect
+                    Dim input As String
+                    Dim j As Integer
+                    Dim tempaspect As Single
+                    input = Mid(temp, 36, (temp.Length - 35))
+                    tempaspect = 0
+                    For j = 1 To Len(input)
+                        If Mid(input, j, 1) = "/" Or Mid(input, j, 1) = ":" Then tempaspect = Val(Mid(input, 1, j - 1)) / Val(Mid(input, j + 1, Len(input) - 1))
+                    Next
+                    If tempaspect = 0 Then tempaspect = Val(input)
+                    outputAspect = editVid.outputAspect / editVid.inputAspect * tempaspect
+
+                    editVid.autocropAspect = tempaspect
+
+                    If editVid.UseAspect = True Then cboAspect.Text = Math.Round(outputAspect, 2)
+
+                    If Math.Round(editVid.inputAspect, 2) <> Math.Round(editVid.inputWidth / editVid.inputHeight, 2) Then
+                        editVid.autocropAspect = editVid.autocropAspect * editVid.inputAspect / (editVid.inputWidth / editVid.inputHeight)
+                    End If
+
+                    If Math.Abs(editVid.autocropAspect - 1.33) < 0.02 Then editVid.autocropAspect = 4 / 3
+                    If Math.Abs(editVid.autocropAspect - 1.78) < 0.02 Then editVid.autocropAspect = 16 / 9
+                    If Math.Abs(editVid.autocropAspect - 1.85) < 0.02 Then editVid.autocropAspect = 1.85
+                    If Math.Abs(editVid.autocropAspect - 2.35) < 0.02 Then editVid.autocropAspect = 2.35
+                    If Math.Abs(editVid.autocropAspect - 2.4) < 0.02 Then editVid.autocropAspect = 2.4
+            End Select
+        End While
+        sr.Close()
+        File.Delete(tempDir & "\" & editVid.key & ".cropinfo")
+        editVid.autocropped = True
+        tmrOutput.Enabled = True
+        Enabled = True
+        cropform.Close()
+    End Sub
+
 End Class
