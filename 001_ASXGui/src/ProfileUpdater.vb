@@ -44,6 +44,15 @@ Public Class ProfileUpdater
             strUpdateProfile = "Custom"
         End If
 
+        Write_Options()
+        Update_Choice()
+    End Sub
+
+    ''' <summary>
+    ''' Creates the three folders and rewrites Options.ini from the current globals. The Options
+    ''' form calls it as well.
+    ''' </summary>
+    Shared Sub Write_Options()
         ' CreateDirectory also creates any missing parent folders. An invalid path throws here,
         ' before Options.ini is rewritten.
         If Not System.IO.Directory.Exists(tempDir) Then
@@ -59,7 +68,6 @@ Public Class ProfileUpdater
         End If
 
         ' Rewrites Options.ini in full from the current globals, with keys padded to 15 columns.
-        ' Within this handler only ProfileUpdate has changed.
         Dim sw As IO.StreamWriter = IO.File.CreateText(appdir & "\Options.ini")
 
         sw.WriteLine("TempDir=       " & tempDir)
@@ -81,6 +89,12 @@ Public Class ProfileUpdater
         sw.WriteLine("ProfileUpdate= " & strUpdateProfile)
 
         sw.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The rest of OK: remembers the checked names, then updates the queued profiles.
+    ''' </summary>
+    Private Sub Update_Choice()
 
         Dim sw2 As IO.StreamWriter
         ' In Custom mode the checked names are appended, so AlwaysUpdate.ini grows on every run
