@@ -10,7 +10,7 @@ Imports ASXGui
 Public Module AppFolder
     Public ReadOnly Program As String = Application.StartupPath
     Public ReadOnly Tools As String = Path.GetFullPath(Path.Combine(Program, "..", "tools"))
-    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "ASXGui.Tests")
+    Public ReadOnly Work As String = Path.Combine(Program, "work")
 
     ''' <summary>Removes what an earlier start left in the program folder and points the folders at fresh places.</summary>
     Public Sub Reset()
@@ -47,6 +47,24 @@ Public Module AppFolder
             Thread.Sleep(20)
         End While
         Return True
+    End Function
+
+    ''' <summary>Answers the next message boxes (up to count, within two minutes) with the given result; the list collects their texts.</summary>
+    Public Function AnswerBoxes(ByVal result As DialogResult, Optional ByVal count As Integer = 1) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim deadline As Date = Now.AddMinutes(2)
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                           seen.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                           f.DialogResult = result
+                                           Exit For
+                                       End If
+                                   Next
+                                   timer.Enabled = seen.Count < count And Now < deadline
+                               End Sub
+        Return seen
     End Function
 
     ''' <summary>Makes a test clip with ffmpeg's testsrc and a sine tone in Work.</summary>
