@@ -73,6 +73,7 @@ Public Class ExportProfile
                     txtText.Text = txtText.Text + vbNewLine
                 End If
             Loop
+            fs.Close()
         End If
     End Sub
 

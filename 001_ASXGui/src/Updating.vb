@@ -325,6 +325,7 @@ Public Class Updating
                         editVid.ssim = match
                         ssim = match
                     Case "Interlaced=    "
+                        editVid.interlaced = match
                         interlaced = match
                     Case "Keyframe=      "
                         editVid.keyframe = match

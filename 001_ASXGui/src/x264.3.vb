@@ -1,7 +1,7 @@
 Partial Public Class x264
     Inherits System.Windows.Forms.Form
 
-    Private Sub cboPartitions_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPartitions.TextChanged
+    Private Sub cboPartitions_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPartitions.TextChanged, cboPartitions.SelectedIndexChanged
         Dim CustomPartitions As Boolean = cboPartitions.Text = "Custom"
         Dim AllPartitions As Boolean = cboPartitions.Text = "All"
         Dim DefaultPartitions As Boolean = cboPartitions.Text = "Default"
