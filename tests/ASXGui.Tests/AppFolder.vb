@@ -11,6 +11,8 @@ Public Module AppFolder
     Public ReadOnly Program As String = Application.StartupPath
     Public ReadOnly Tools As String = Path.GetFullPath(Path.Combine(Program, "..", "tools"))
     Public ReadOnly Work As String = Path.Combine(Program, "work")
+    ''' <summary>Counts the resets, so that a test's box answerer stops when the next test begins.</summary>
+    Private Resets As Integer
 
     ''' <summary>Removes what an earlier start left in the program folder and points the folders at fresh places.</summary>
     Public Sub Reset()
@@ -26,6 +28,9 @@ Public Module AppFolder
         outputdir = Path.Combine(Work, "out")
         Directory.CreateDirectory(tempDir)
         videoList.Clear()
+        editVid = New video
+        profilelist.Clear()
+        Resets += 1
         Environment.SetEnvironmentVariable("PATH", Tools & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
@@ -53,16 +58,17 @@ Public Module AppFolder
     Public Function AnswerBoxes(ByVal result As DialogResult, Optional ByVal count As Integer = 1) As List(Of String)
         Dim seen As New List(Of String)
         Dim deadline As Date = Now.AddMinutes(2)
+        Dim test As Integer = Resets
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                       If test = Resets AndAlso f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                                            seen.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                                            f.DialogResult = result
                                            Exit For
                                        End If
                                    Next
-                                   timer.Enabled = seen.Count < count And Now < deadline
+                                   timer.Enabled = seen.Count < count And Now < deadline And test = Resets
                                End Sub
         Return seen
     End Function
