@@ -10,7 +10,7 @@ Partial Public Class MainForm
     ''' "END". The block goes into Profiles.ini and replaces any block with the same name. The combo
     ''' list is then reloaded from the file.
     ''' </summary>
-    Sub CmdSaveClick(ByVal sender As Object, ByVal e As EventArgs)
+    Sub CmdSaveClick(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSave.Click
 
         Dim intFound As Boolean
         Dim int1 As Integer
@@ -47,13 +47,13 @@ Partial Public Class MainForm
         ' the block always ends with "END".
         txtOutput.Text = "Profile=" & cboSettings.Text & vbCrLf &
         "Version=       " & version & vbCrLf & _
-        IIf(editVid.MKV = True, "MP4=           " & Not editVid.MKV & vbCrLf, "") & _
+        IIf(editVid.MKV = True, "MP4=           " & (Not editVid.MKV) & vbCrLf, "") & _
         IIf(editVid.iPod = True And editVid.MKV = False, "iPod=          " & editVid.iPod & vbCrLf, "") & _
         IIf(editVid.remuxaudio = True, "Recompressed=  " & editVid.remuxaudio & vbCrLf, "") & _
         IIf(editVid.onepass = True, "1Pass=         " & editVid.onepass & vbCrLf, "") & _
         IIf(editVid.CQ = True And editVid.onepass = True, "CQ=            " & editVid.CQ & vbCrLf, "") & _
         IIf(editVid.Quality > 0 And editVid.CQ = True And editVid.onepass = True, "Quality=         " & editVid.Quality & vbCrLf, "") & _
-        IIf(editVid.CustomSize = True, "AutoSize=      " & Not editVid.CustomSize & vbCrLf, "") & _
+        IIf(editVid.CustomSize = True, "AutoSize=      " & (Not editVid.CustomSize) & vbCrLf, "") & _
         IIf(editVid.UseAspect = True, "Aspect=        " & editVid.UseAspect & vbCrLf, "") & _
         IIf(editVid.AspectRatio <> 16 / 9 And editVid.UseAspect = True, "Ratio=         " & editVid.AspectRatio & vbCrLf, "") & _
         IIf(editVid.CustomX > 0 And editVid.CustomSize = True, "CustomX=       " & editVid.CustomX & vbCrLf, "") & _
@@ -70,7 +70,7 @@ Partial Public Class MainForm
         IIf(editVid.Deinterlace = True, "Deinterlace=   " & editVid.Deinterlace & vbCrLf, "") & _
         IIf(editVid.DoubleFPS = True And editVid.Deinterlace = True, "Double=        " & editVid.DoubleFPS & vbCrLf, "") & _
         IIf(editVid.fieldorder <> "TFF" And editVid.DoubleFPS = True And editVid.Deinterlace = True, "FieldOrder=    " & editVid.fieldorder & vbCrLf, "") & _
-        IIf(editVid.CustomBitrate = True, "AutoBitrate=   " & Not editVid.CustomBitrate & vbCrLf, "") & _
+        IIf(editVid.CustomBitrate = True, "AutoBitrate=   " & (Not editVid.CustomBitrate) & vbCrLf, "") & _
         IIf(editVid.CustomABitrate = True, "CustomABitrate=" & editVid.CustomABitrate & vbCrLf, "") & _
         IIf(editVid.ABitrate <> 192 And editVid.CustomABitrate = True, "ABitrate=      " & editVid.ABitrate & vbCrLf, "") & _
         IIf(editVid.VBitrate > 0 And editVid.CustomBitrate = True, "VBitrate=      " & editVid.VBitrate & vbCrLf, "") & _

@@ -248,7 +248,7 @@ Partial Public Class MainForm
         Dim strATrack As String
         If cboATrack.Visible = True Then
             If cboATrack.Text <> "Default" Then
-                strATrack = tempDir & "\" & editVid.key & cboATrack.Text
+                strATrack = tempDir & "\" & editVid.key & IIf(editVid.avcinfo <> "", ".dga", "") & cboATrack.Text
             Else
                 strATrack = editVid.defaultmpgaudio
             End If
@@ -394,6 +394,154 @@ Partial Public Class MainForm
         tmrLiveOutput.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' Copies the fields written by the encode thread and the output handlers onto this window's
+    ''' bars, labels, title and queue rows. Once encoding stops, it runs the stop and cleanup path once.
+    ''' </summary>
+    Private Sub tmrLiveOutput_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrLiveOutput.Tick
+        Dim item As New ListViewItem
+        Dim data(1) As String
+        If strcmdGo = "Stop Encoding" Then
+            Application.DoEvents()
+            If currentjob < videoList.Count Then
+                lblOutFile.Text = videoList.Item(currentjob).outfile
+            End If
+            If setstatus = True And currentjob < videoList.Count Then
+                data(0) = JobQueue.Items(currentjob).SubItems(0).Text
+                data(1) = "Processing..."
+                item = New ListViewItem(data)
+                JobQueue.Items(currentjob) = item
+                setstatus = False
+            End If
+            lblPass1Frame.Text = strpass1frame
+            lblPass1Time.Text = strpass1time
+            barPass1.Value = sngPass1bar
+            lblPass2Frame.Text = strpass2frame
+            lblPass2Time.Text = strpass2time
+            barPass2.Value = sngpass2bar
+            If sngpass2bar < 1000 Then
+                If win7 = True Then taskbar.SetProgressValue(Me.Handle.ToInt32, IIf(editVid.onepass = True, Int(sngPass1bar / 10), Int(sngPass1bar / 20 + sngpass2bar / 20)), 100)
+                If win7 = True Then taskbar.SetProgressState(Me.Handle.ToInt32, TaskbarLib.TBPFLAG.TBPF_NORMAL)
+            Else
+                If win7 = True Then taskbar.SetProgressState(Me.Handle.ToInt32, TaskbarLib.TBPFLAG.TBPF_INDETERMINATE)
+            End If
+            lblAudioFrame.Text = straudioframe
+            lblAudioTime.Text = straudiotime
+            barAudio.Value = sngaudiobar
+            lblFinalTime.Text = strmuxtime
+            barFinal.Maximum = muxmax
+            If sngmuxbar < muxmax Then
+                barFinal.Value = sngmuxbar
+            Else
+                barFinal.Value = muxmax
+            End If
+            Me.Text = strMetext
+            If int1Pass > 0 Then
+                barPass2.Enabled = (int1Pass <> 1)
+                lblPass2.Enabled = (int1Pass <> 1)
+                lblPass2Frame.Enabled = (int1Pass <> 1)
+                lblPass2Time.Enabled = (int1Pass <> 1)
+                lblP2F.Enabled = (int1Pass <> 1)
+                lblP2T.Enabled = (int1Pass <> 1)
+                int1Pass = 0
+            End If
+            If intnoaudio > 0 Then
+                barAudio.Enabled = (intnoaudio = 1)
+                lblAudioFrame.Enabled = (intnoaudio = 1)
+                label24.Enabled = (intnoaudio = 1)
+                lblAudioTime.Enabled = (intnoaudio = 1)
+                label35.Enabled = (intnoaudio = 1)
+                barFinal.Enabled = (intnoaudio = 1)
+                label38.Enabled = (intnoaudio = 1)
+                lblFinalTime.Enabled = (intnoaudio = 1)
+                intnoaudio = 0
+            End If
+            ' Marking the row Done and clearing setencode lets the encode thread go on to the next job.
+            If setencode = True Then
+                data(0) = JobQueue.Items(currentjob).SubItems(0).Text
+                data(1) = "Done"
+                item = New ListViewItem(data)
+                JobQueue.Items(currentjob) = item
+                setencode = False
+            End If
+        Else
+            Dim abort As Boolean
+            tmrLiveOutput.Enabled = False
+            Me.Text = tmpMeText
+            lblPass1Frame.Text = strpass1frame
+            lblPass1Time.Text = strpass1time
+            barPass1.Value = sngPass1bar
+            lblPass2Frame.Text = strpass2frame
+            lblPass2Time.Text = strpass2time
+            barPass2.Value = sngpass2bar
+            lblAudioFrame.Text = straudioframe
+            lblAudioTime.Text = straudiotime
+            barAudio.Value = sngaudiobar
+            lblFinalTime.Text = strmuxtime
+            barFinal.Value = sngmuxbar
+            lblOutFile.Text = editVid.outfile
+            Dim procAbort As New Process
+            For Each procAbort In Process.GetProcessesByName("x264")
+                procAbort.Kill()
+            Next procAbort
+            For Each procAbort In Process.GetProcessesByName("avs2wav")
+                procAbort.Kill()
+            Next procAbort
+            For Each procAbort In Process.GetProcessesByName("MP4Box")
+                procAbort.Kill()
+            Next procAbort
+            For Each procAbort In Process.GetProcessesByName("neroAacEnc")
+                procAbort.Kill()
+            Next procAbort
+            For Each procAbort In Process.GetProcessesByName("mkvmerge")
+                procAbort.Kill()
+            Next procAbort
+            ' CmdStartClick changed these three when the run started.
+            cmdAddtoOne.Text = "Start Encoding"
+            cmdStart.Enabled = True
+            useWizardGUIToolStripMenuItem.Enabled = True
+            If boolError = True And currentjob < videoList.Count Then
+                data(0) = JobQueue.Items(currentjob).SubItems(0).Text
+                data(1) = "Error!"
+                item = New ListViewItem(data)
+                JobQueue.Items(currentjob) = item
+                boolError = False
+            End If
+            If editVid.encoded = False Then
+                data(0) = JobQueue.Items(currentjob).SubItems(0).Text
+                data(1) = "Aborted"
+                item = New ListViewItem(data)
+                JobQueue.Items(currentjob) = item
+                boolError = False
+                abort = True
+            End If
+            For currentjob = 0 To videoList.Count - 1
+                If videoList(currentjob).encoded = True Then
+                    data(0) = JobQueue.Items(currentjob).SubItems(0).Text
+                    data(1) = "Done"
+                    item = New ListViewItem(data)
+                    JobQueue.Items(currentjob) = item
+                End If
+            Next currentjob
+            If restartencode = True Then CmdStartClick(New Object, New EventArgs)
+            IO.Directory.SetCurrentDirectory(tempDir)
+            Shell("cmd /c del audio*.avs avisynth.avs audio*.mp4 audio*.ac3 audio.bat bluray.meta video.264", vbHide, True)
+            If abort = False Then
+                If win7 = True Then taskbar.SetProgressState(Me.Handle.ToInt32, TaskbarLib.TBPFLAG.TBPF_NOPROGRESS)
+                Select Case strShutdown
+                    Case "Shutdown"
+                        Shell("cmd /c shutdown /s", vbHide)
+                        Application.Exit()
+                    Case "Hibernate"
+                        Shell("cmd /c shutdown /h", vbHide)
+                        Application.Exit()
+                    Case "Exit ASXGui"
+                        Application.Exit()
+                End Select
+            End If
+        End If
+    End Sub
+
     Public Sub TmrUpdateTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrUpdate.Tick
         If boolUpdate = False Then
             tmrUpdate.Enabled = False
@@ -460,7 +608,7 @@ L0:
                 tmrOutput.Enabled = True
                 LoadProfiles()
             End If
-            If tmpVersion < version And IO.File.Exists(appdir & "\profiles.ini") Then
+            If tmpVersion < version And IO.File.Exists(appdir & "\Profiles.ini") Then
                 Dim update As New Updating
                 update.Show()
                 While update.Visible = True

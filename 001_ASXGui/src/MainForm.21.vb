@@ -231,6 +231,42 @@ Partial Public Class MainForm
         cboABitrate.Visible = chkABitrate.Checked
     End Sub
 
+    ''' <summary>
+    ''' Constant quality is offered with one pass only, and turns off every bitrate control.
+    ''' </summary>
+    Private Sub chk1Pass_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk1Pass.CheckedChanged, chkCQ.CheckedChanged
+        chkCQ.Visible = chk1Pass.Checked
+        numCQ.Visible = chk1Pass.Checked And chkCQ.Checked
+        optAutoBitrate.Enabled = Not (chkCQ.Checked)
+        optCustomBitrate.Enabled = Not (chkCQ.Checked)
+        txtBitrate.Enabled = Not (chkCQ.Checked)
+        chkFileSize.Enabled = Not (chkCQ.Checked) And Not (optCustomBitrate.Checked)
+        txtFileSize.Enabled = Not (chkCQ.Checked) And Not (optCustomBitrate.Checked)
+        cboFileSize.Enabled = Not (chkCQ.Checked) And Not (optCustomBitrate.Checked)
+        chkMaxBitrate.Enabled = Not (chkCQ.Checked)
+        txtMaxBitrate.Enabled = Not (chkCQ.Checked)
+        lblBitrate.Enabled = Not (chkCQ.Checked)
+    End Sub
+
+    ''' <summary>
+    ''' Doubling the frame rate is offered only while deinterlacing, and the field order only while
+    ''' both are ticked.
+    ''' </summary>
+    Private Sub chkDeinterlace_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDeinterlace.CheckedChanged, chkFPS2x.CheckedChanged
+        chkFPS2x.Visible = chkDeinterlace.Checked
+        cboFieldOrder.Visible = chkDeinterlace.Checked And chkFPS2x.Checked
+    End Sub
+
+    Private Sub chkFPS_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFPS.CheckedChanged
+        cboFPS.Visible = chkFPS.Checked
+    End Sub
+
+    Private Sub chkProfile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkProfile.CheckedChanged
+        cboProfile.Visible = chkProfile.Checked
+        lblProfile.Visible = chkProfile.Checked
+        cboLevel.Visible = chkProfile.Checked
+    End Sub
+
     Function AVCInfo() As String
         Dim strtrackfile As String
         Dim frmAVC As AVC

@@ -14,6 +14,8 @@ Partial Public Class MainForm
 		Dim overhead As Long
 		Dim overheadmultiplier As Double
 		Dim shift As Long = 1
+		' The encode thread works on editVid, so the controls are not read into it while encoding.
+		If strcmdGo = "Stop Encoding" Then Exit Sub
 		
 		If editVid.MKV Then
 			overheadmultiplier = 1

@@ -679,6 +679,25 @@ Partial Public Class MainForm
         If visibility = False Then
             frmWizard.Show()
         End If
+        ' Load pumps events, so tmrVisibility may have ticked and stopped before the profile versions were read.
+        tmrVisibility.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Stores what the start reads back: the waiting jobs (jobs.bin) and GUI.ini's four panel
+    ''' states ("Open" for an open panel) and the warning flag.
+    ''' </summary>
+    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' The queue list is rebuilt first, as the Wizard fills videoList alone.
+        UpdateJobs()
+        JobWrite()
+        Dim writer As StreamWriter = File.CreateText(Application.StartupPath & "\" & "GUI.ini")
+        writer.WriteLine(IIf(VideoFrame.Height > 14, "Open", "Closed"))
+        writer.WriteLine(IIf(codecFrame.Height > 14, "Open", "Closed"))
+        writer.WriteLine(IIf(audioFrame.Height > 14, "Open", "Closed"))
+        writer.WriteLine(IIf(otherFrame.Height > 14, "Open", "Closed"))
+        writer.WriteLine(strWarn)
+        writer.Close()
     End Sub
 
 End Class

@@ -10,6 +10,16 @@ Partial Public Class MainForm
     ''' something assigns it, so code that disposes it must check for Nothing first.
     ''' </summary>
     Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' Disposes the timers with the form, so none of them ticks on a disposed window.
+    ''' </summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
     Friend WithEvents ImportProfileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExportProfileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator

@@ -74,7 +74,7 @@ Partial Public Class Wizard
         ' The profile update runs only when the stored version is older than the running one and a
         ' profiles.ini already exists in appdir. Setting tmpVersion afterwards stops it from
         ' running again on a later load.
-        If tmpVersion < version And File.Exists(appdir & "\profiles.ini") Then
+        If tmpVersion < version And File.Exists(appdir & "\Profiles.ini") Then
             Dim updatingForm As New Updating
             updatingForm.Show()
             ' Application.DoEvents keeps the message loop running so the update window can work.
@@ -91,8 +91,9 @@ Partial Public Class Wizard
 
     Sub WizardFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' When visibility is False, closing this window ends the whole application. Otherwise only
-        ' this form closes.
-        If visibility = False Then
+        ' this form closes. Application.Exit raises this event again (Mono has no guard), so that
+        ' call does not exit once more.
+        If visibility = False And e.CloseReason <> CloseReason.ApplicationExitCall Then
             Application.Exit()
         End If
     End Sub

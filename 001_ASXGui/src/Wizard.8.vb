@@ -371,6 +371,10 @@ Partial Public Class Wizard
         Close()
     End Sub
 
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Close()
+    End Sub
+
     Private Sub AboutASXGuiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutASXGuiToolStripMenuItem.Click
         Dim frmAbout As New About
         frmAbout.Show()
