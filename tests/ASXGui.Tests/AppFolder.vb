@@ -14,8 +14,16 @@ Public Module AppFolder
     ''' <summary>Counts the resets, so that a test's box answerer stops when the next test begins.</summary>
     Private Resets As Integer
 
-    ''' <summary>Removes what an earlier start left in the program folder and points the folders at fresh places.</summary>
+    ''' <summary>
+    ''' Starts afresh, as a new process would: no windows, no open log, a new Wizard; removes what an
+    ''' earlier start left in the program folder and points the folders at fresh places.
+    ''' </summary>
     Public Sub Reset()
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+            f.Dispose()
+        Next
+        If lWrite IsNot Nothing Then lWrite.Close()
+        frmWizard = New Wizard()
         For Each name As String In New String() {"Options.ini", "Append.ini", "GUI.ini", "Profiles.ini", "Profiles.bak", "jobs.bin", "append.bin"}
             File.Delete(Path.Combine(Program, name))
         Next
