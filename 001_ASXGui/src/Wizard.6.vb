@@ -531,6 +531,8 @@ Partial Public Class Wizard
         sngaudiobar = 0
         strmuxtime = ""
         sngmuxbar = 0
+        muxbase = 0
+        tmpPercent = 0
         intPass = 0
 
         'Start logging current job

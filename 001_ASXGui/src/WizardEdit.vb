@@ -1508,7 +1508,7 @@ skipChangeFPSVideo:
 
         ' The meta file drives tsMuxeR. Its first line holds the mux options, followed by one line
         ' per stream.
-        If editVid.bluray = True Then
+        If appendadvanced.bluray = True Then
             Dim strMuxerLine As String = ""
             lWrite.WriteLine("***Bluray.meta***")
             Dim sWrite8 As System.IO.StreamWriter = IO.File.CreateText(tempDir & "\Bluray.meta")
