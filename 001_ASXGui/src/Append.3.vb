@@ -277,6 +277,11 @@ Partial Public Class Append
         sw.WriteLine("BitrateMode=   " & appendsettings.bitratemode)
         sw.WriteLine("Apply=         " & appendsettings.apply)
         sw.Close()
+        ' append.bin keeps the chosen output job for the next start, which reads it back.
+        Dim appendWrite As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        Dim outAppend As New MemoryStream()
+        appendWrite.Serialize(outAppend, appendadvanced)
+        File.WriteAllBytes(appdir & "\append.bin", outAppend.ToArray())
 
         Me.Close()
     End Sub

@@ -524,6 +524,8 @@ Partial Public Class MainForm
         sngaudiobar = 0
         strmuxtime = ""
         sngmuxbar = 0
+        muxbase = 0
+        tmpPercent = 0
         intpass = 0
 
 #End Region

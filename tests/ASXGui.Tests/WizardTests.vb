@@ -283,5 +283,9 @@ Public Class WizardTests
         Dim streams As String() = Probe(m2ts)
         Assert.Equal(New String() {"h264,720,576", "ac3"}, streams.Take(2).ToArray())
         Assert.InRange(Val(streams.Last()), 3.9, 4.3)
+        ' A new start takes the append job back from append.bin.
+        appendadvanced = New video
+        Start()
+        Assert.True(appendadvanced.bluray)
     End Sub
 End Class
