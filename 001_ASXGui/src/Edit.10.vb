@@ -65,6 +65,7 @@ Partial Public Class Edit
         ' Both names must change before VideoInfo and Read_Videoinfo so the refreshed info
         ' describes the remuxed file, not the source.
         editVid.Video = editVid.Video & ".m2ts"
+        txtVideo.Text = editVid.Video
         editVid.Jobname = editVid.Jobname & ".m2ts"
         'update video info structures
         MainForm.VideoInfo()

@@ -173,4 +173,21 @@ Public Class EditTests
         Assert.Contains("Profile=Default", File.ReadAllLines(ini))
         Finish(edit, "cmdCancel")
     End Sub
+
+    ''' <summary>
+    ''' EVO remux, as Read_Videoinfo calls it for VC-1 in an .evo (ffmpeg can't make VC-1, so an MPEG-PS with AVC
+    ''' stands in): the muxer's progress reaches the program, and the job takes the .m2ts.
+    ''' </summary>
+    <Fact>
+    Public Sub EvoRemuxSwitchesTheJobToM2ts()
+        AppFolder.Reset()
+        Start(MakeClip("film.evo", extra:="-c:v libx264 -c:a ac3 -f vob"))
+        Dim edit As Edit = OpenEdit(0)
+        edit.Remux_Evo("AVC", "AC-3", editVid.VideoID, editVid.AudioID)
+        Finish(edit, "cmdOK")
+        Assert.Equal(100.0, tspercent)
+        Assert.Equal(Path.Combine(Work, "film.evo.m2ts"), videoList(0).Video)
+        Assert.Equal("film.evo.m2ts", videoList(0).Jobname)
+        Assert.Equal("BDAV / AVC", videoList(0).inputformat)
+    End Sub
 End Class
