@@ -40,6 +40,7 @@ Partial Public Class MainForm
         Else
             openVideo.FileName = txtVideo.Text
         End If
+        tmrOutput.Enabled = False
 
         'generate a random 8-character key, exp. "aldbh56d", for this particular video file
         If editVid.Video <> openVideo.FileName Then
@@ -57,6 +58,7 @@ Partial Public Class MainForm
         editVid.autocropped = False
         editVid.key = ""
         editVid.screenshot = ""
+        editVid.mpeginfo = "" : editVid.avcinfo = ""
 
         dotext = ""
         addi = False

@@ -538,6 +538,8 @@ Namespace AviSynth
                 Case "ffaudiosource", "nicac3source", "nicdtssource", "nicmpg123source", "nicmpasource", "niclpcmsource", "bassaudiosource", "wavsource"
                     Return Clip.Open(name, Resolve(args(0)), False, True)
                 Case "directshowsource"
+                    ' DirectShow opens a script through AviSynth's own file handler.
+                    If Resolve(args(0)).ToLower().EndsWith(".avs") Then Return Script.Load(Resolve(args(0)))
                     Return Clip.Open("DirectShowSource", Resolve(args(0)), CBool(Arg(args, names, 99, "video", True)), CBool(Arg(args, names, 99, "audio", True)), CDbl(Arg(args, names, 1, "fps", 0)))
                 Case "avisource", "opendmlsource", "avifilesource"
                     Return Clip.Open(name, Resolve(args(0)), True, True)

@@ -201,7 +201,7 @@ Module Cmd
     Function Matches(ByVal pattern As String, ByVal filesOnly As Boolean) As List(Of String)
         Dim folder As String = Path.GetDirectoryName(pattern)
         If folder = "" Then folder = "."
-        Dim mask As String = Path.GetFileName(pattern).ToLower
+        Dim mask As String = Path.GetFileName(pattern).ToLower.Replace("[", "[[]")
         Dim found As New List(Of String)
         If Not Directory.Exists(folder) Then Return found
         For Each f As String In If(filesOnly, Directory.GetFiles(folder), Directory.GetFileSystemEntries(folder))
