@@ -200,7 +200,7 @@ Partial Public Class Edit
     Sub CboATrackSelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboATrack.SelectedIndexChanged
         If cboATrack.Visible = False Then Exit Sub
         Dim strATrack As String
-        If cboATrack.Text <> "Default" Then strATrack = tempDir & "\" & editVid.key & cboATrack.Text Else strATrack = editVid.defaultmpgaudio
+        If cboATrack.Text <> "Default" Then strATrack = tempDir & "\" & editVid.key & IIf(editVid.avcinfo <> "", ".dga", "") & cboATrack.Text Else strATrack = editVid.defaultmpgaudio
         Dim i As Integer
         If editVid.separatefile = False Then
             If Len(strATrack) > 6 Then
