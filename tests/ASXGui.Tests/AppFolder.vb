@@ -19,11 +19,7 @@ Public Module AppFolder
     ''' earlier start left in the program folder and points the folders at fresh places.
     ''' </summary>
     Public Sub Reset()
-        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-            f.Dispose()
-        Next
-        If lWrite IsNot Nothing Then lWrite.Close()
-        frmWizard = New Wizard()
+        NewProcess()
         For Each name As String In New String() {"Options.ini", "Append.ini", "GUI.ini", "Profiles.ini", "Profiles.bak", "jobs.bin", "append.bin"}
             File.Delete(Path.Combine(Program, name))
         Next
@@ -41,6 +37,23 @@ Public Module AppFolder
         Resets += 1
         Environment.SetEnvironmentVariable("PATH", Tools & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
+
+    ''' <summary>What a new process starts with: no windows, no open log, a new Wizard.</summary>
+    Public Sub NewProcess()
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+            f.Dispose()
+        Next
+        If lWrite IsNot Nothing Then lWrite.Close()
+        frmWizard = New Wizard()
+    End Sub
+
+    ''' <summary>Starts the program as a new process does: its start window, the default MainForm instance, is shown.</summary>
+    Public Function StartProgram() As MainForm
+        NewProcess()
+        Dim form As MainForm = Global.ASXGui.My.MyProject.Forms.MainForm
+        form.Show()
+        Return form
+    End Function
 
     ''' <summary>Writes Options.ini in the format the start reads: key padded to 15 characters, then the value.</summary>
     Public Sub WriteOptions(ByVal ParamArray keyValues As String())

@@ -11,13 +11,9 @@ Public Class ClassicTests
         WriteOptions("Wizard", wizard.ToString(), "AutoUpdate", "False", "Shutdown", "Do Nothing", "Deinterlace", "Never Deinterlace", "Film", "Never Convert FPS", "SampleRate", "Never Convert")
         If gui IsNot Nothing Then File.WriteAllLines(Path.Combine(Program, "GUI.ini"), gui)
         If Not File.Exists(Path.Combine(Program, "Profiles.ini")) Then File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), New String() {"Profile=Default", "END"})
-        ' A new process has no queue and no open log yet.
-        frmWizard = New Wizard()
+        ' A new process has no queue yet.
         videoList.Clear()
-        If lWrite IsNot Nothing Then lWrite.Close()
-        Dim form As New MainForm
-        form.Show()
-        Return form
+        Return StartProgram()
     End Function
 
     Private Function Find(ByVal form As Form, ByVal name As String) As Object

@@ -6,16 +6,9 @@ Public Class EditTests
 
     ''' <summary>Starts the program in the Wizard as a new process would and drops the clips on it.</summary>
     Private Sub Start(ByVal ParamArray clips As String())
-        ' An Edit left open by a failed test would go on writing the shared job.
-        For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
-            Application.OpenForms(i).Dispose()
-        Next
         WriteOptions("Wizard", "True", "AutoUpdate", "False", "Deinterlace", "Never Deinterlace", "Film", "Never Convert FPS", "SampleRate", "Never Convert")
         File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), New String() {"Profile=Default", "END"})
-        frmWizard = New Wizard()
-        If lWrite IsNot Nothing Then lWrite.Close()
-        Dim main As New MainForm
-        main.Show()
+        StartProgram()
         Drop(frmWizard, clips)
     End Sub
 

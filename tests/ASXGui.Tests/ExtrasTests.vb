@@ -13,11 +13,7 @@ Public Class ExtrasTests
         WriteOptions(options)
         File.WriteAllLines(Path.Combine(Program, "GUI.ini"), New String() {"Open", "Open", "Open", "Open", "True"})
         If Not File.Exists(Path.Combine(Program, "Profiles.ini")) Then File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), New String() {"Profile=Default", "END"})
-        frmWizard = New Wizard()
-        If lWrite IsNot Nothing Then lWrite.Close()
-        Dim form As MainForm = Global.ASXGui.My.MyProject.Forms.MainForm
-        form.Show()
-        Return form
+        Return StartProgram()
     End Function
 
     Private Sub Click(ByVal target As Control)

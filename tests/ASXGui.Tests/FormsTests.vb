@@ -5,11 +5,7 @@ Public Class FormsTests
 
     ''' <summary>Starts the program as a new process would: the last run's log closed, a fresh Wizard.</summary>
     Private Function Start() As MainForm
-        If lWrite IsNot Nothing Then lWrite.Close()
-        frmWizard = New Wizard()
-        Dim main As MainForm = ASXGui.My.MyProject.Forms.MainForm
-        main.Show()
-        Return main
+        Return StartProgram()
     End Function
 
     <Fact>

@@ -9,9 +9,7 @@ Public Class OpenVideoTests
         WriteOptions("Wizard", "False", "AutoUpdate", "False", "AVSAudio", "Always Read Audio", "Deinterlace", "Never Deinterlace", "Film", "Never Convert FPS", "SampleRate", "Never Convert", "Shutdown", "Do Nothing", "CustomOutput", "False")
         File.WriteAllLines(Path.Combine(Program, "GUI.ini"), New String() {"Open", "Open", "Open", "Open", "True"})
         File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), New String() {"Profile=Default", "END"})
-        ASXGui.My.MyProject.Forms.MainForm = Nothing
-        Dim form As MainForm = ASXGui.My.MyProject.Forms.MainForm
-        form.Show()
+        Dim form As MainForm = StartProgram()
         Pump(Function() False, 1)
         Return form
     End Function

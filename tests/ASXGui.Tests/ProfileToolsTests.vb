@@ -14,11 +14,7 @@ Public Class ProfileToolsTests
         WriteOptions("Wizard", wizard.ToString(), "AutoUpdate", "False", "ProfileUpdate", update)
         File.WriteAllLines(Path.Combine(Program, "GUI.ini"), New String() {"Open", "Open", "Open", "Open", "True"})
         File.WriteAllText(Ini, profiles)
-        frmWizard = New Wizard()
-        If lWrite IsNot Nothing Then lWrite.Close()
-        Dim form As New MainForm
-        form.Show()
-        Return form
+        Return StartProgram()
     End Function
 
     Private Function Block(ByVal name As String, ByVal ParamArray lines As String()) As String

@@ -8,19 +8,16 @@ Public Class StartTests
         WriteOptions("AutoUpdate", "False", "Wizard", "False", "Profile", "Small", "Shutdown", "Hibernate")
         File.WriteAllLines(Path.Combine(Program, "GUI.ini"), New String() {"Open", "Open", "Open", "Open", "True"})
         File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), New String() {"Profile=Default", "END", "Profile=Small", "MP4=           False", "END"})
-        Dim form As MainForm = Global.ASXGui.My.MyProject.Forms.MainForm
-        form.Show()
+        Dim form As MainForm = StartProgram()
         Assert.StartsWith("ASXGui 1.0", form.Text)
         Assert.Equal("Hibernate", strShutdown)
         Assert.Equal(New String() {"Default", "Small"}, profilelist.ToArray())
         Assert.False(frmWizard.Visible)
         Assert.Equal(1.0, form.Opacity)
         form.Close()
-        lWrite.Close()
 
         WriteOptions("AutoUpdate", "False", "Wizard", "True")
-        form = Global.ASXGui.My.MyProject.Forms.MainForm
-        form.Show()
+        form = StartProgram()
         Assert.True(frmWizard.Visible)
         Assert.Equal(0.0, form.Opacity)
         frmWizard.Hide()

@@ -53,10 +53,7 @@ Public Class UpdateTests
         File.WriteAllLines(Path.Combine(Program, "GUI.ini"), New String() {"Open", "Open", "Open", "Open", "True"})
         File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), New String() {"Profile=Default", "END"})
         File.Delete(Path.Combine(Program, "update.txt"))
-        If lWrite IsNot Nothing Then lWrite.Close()
-        Dim form As MainForm = Global.ASXGui.My.MyProject.Forms.MainForm
-        form.Show()
-        Return form
+        Return StartProgram()
     End Function
 
     <Fact>

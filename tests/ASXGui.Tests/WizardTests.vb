@@ -9,15 +9,9 @@ Public Class WizardTests
 
     ''' <summary>Starts the program in the Wizard as a new process would, with the profiles above.</summary>
     Private Sub Start(Optional ByVal shutdown As String = "Do Nothing")
-        For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
-            Application.OpenForms(i).Dispose()
-        Next
         WriteOptions("Wizard", "True", "AutoUpdate", "False", "CustomOutput", "False", "Shutdown", shutdown, "Deinterlace", "Never Deinterlace", "Film", "Never Convert FPS", "SampleRate", "Never Convert")
         File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), Profiles)
-        frmWizard = New Wizard()
-        If lWrite IsNot Nothing Then lWrite.Close()
-        Dim main As New MainForm
-        main.Show()
+        StartProgram()
     End Sub
 
     Private Function Find(ByVal name As String) As Object
