@@ -79,6 +79,7 @@ Partial Public Class MainForm
     Private Sub ExportProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportProfileToolStripMenuItem.Click
         Dim frmNew As ExportProfile
         frmNew = New ExportProfile
+        profilecount = profilelist.Count
         frmNew.Show()
         boolEdit = True
         Me.Enabled = False

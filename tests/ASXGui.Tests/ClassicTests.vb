@@ -72,6 +72,19 @@ Public Class ClassicTests
     End Sub
 
     <Fact>
+    Public Sub ProfileSelectAppliesOnlyItsBlock()
+        AppFolder.Reset()
+        File.WriteAllLines(Path.Combine(Program, "Profiles.ini"), {"Profile=Default", "END", "Profile=Film", "MP4=           False", "CropL=         8", "END", "Profile=Web", "CropT=         4", "END"})
+        Dim form As MainForm = Start(AllOpen)
+        CType(Find(form, "cboSettings"), ComboBox).SelectedItem = "Film"
+        Assert.Equal("Film", editVid.Profile)
+        Assert.True(CType(Find(form, "optMKV"), RadioButton).Checked)
+        Assert.Equal("8", CType(Find(form, "txtCropL"), TextBox).Text)
+        Assert.Equal("0", CType(Find(form, "txtCropT"), TextBox).Text)
+        form.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ProfileSaveReplacesByNameAndDeleteRemovesIt()
         AppFolder.Reset()
         Dim form As MainForm = Start(AllOpen)

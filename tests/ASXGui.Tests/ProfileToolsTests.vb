@@ -102,6 +102,7 @@ Public Class ProfileToolsTests
     Public Sub ExportWritesTheTickedBlocksToFileAndText()
         AppFolder.Reset()
         Dim form As MainForm = Start(Block("Default", Current) & Block("Film", Current, "BFrames=       5") & Block("Web", Current, "RefFrames=     2"))
+        Dim before As String = File.ReadAllText(Ini)
         form.ExportProfileToolStripMenuItem.PerformClick()
         Dim export As ExportProfile = Opened(Of ExportProfile)()
         Assert.Equal(New String() {"Default", "Film", "Web"}, export.cboSettings.Items.Cast(Of String).ToArray())
@@ -120,6 +121,8 @@ Public Class ProfileToolsTests
         Assert.Equal(written, export.txtText.Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         export.cmdCancel.PerformClick()
         Assert.True(Pump(Function() form.Enabled))
+        ' An export adds no profile, so nothing is re-saved.
+        Assert.Equal(before, File.ReadAllText(Ini))
         form.Dispose()
     End Sub
 
