@@ -30,6 +30,7 @@ Public Module AppFolder
         tempDir = Path.Combine(Work, "temp")
         logdir = Path.Combine(Work, "Logs")
         outputdir = Path.Combine(Work, "out")
+        customoutput = False
         Directory.CreateDirectory(tempDir)
         videoList.Clear()
         editVid = New video
