@@ -423,6 +423,7 @@ Partial Public Class Edit
         editVid.key = ""
         editVid.autocropped = False
         editVid.screenshot = ""
+        editVid.mpeginfo = "" : editVid.avcinfo = ""
         editVid.Jobname = MainForm.Filename_Nodir()
         Me.Text = editVid.Jobname
         txtVideo.Text = editVid.Video

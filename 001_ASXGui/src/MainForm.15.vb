@@ -191,6 +191,7 @@ Partial Public Class MainForm
             currentitem = lvi.Index
         Next
         If currentitem >= 0 Then
+            tmrOutput.Enabled = False
             editVid = videoList.Item(currentitem)
 
             arr(0) = JobQueue.Items(currentitem).SubItems(0).Text

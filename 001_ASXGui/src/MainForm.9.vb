@@ -685,7 +685,7 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Stores what the start reads back: the waiting jobs (jobs.bin) and GUI.ini's four panel
-    ''' states ("Open" for an open panel) and the warning flag.
+    ''' states ("Open" for an open panel) and the warning flag, and closes encode.log.
     ''' </summary>
     Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The queue list is rebuilt first, as the Wizard fills videoList alone.
@@ -698,6 +698,7 @@ Partial Public Class MainForm
         writer.WriteLine(IIf(otherFrame.Height > 14, "Open", "Closed"))
         writer.WriteLine(strWarn)
         writer.Close()
+        lWrite.Close()
     End Sub
 
 End Class

@@ -1119,7 +1119,7 @@ skipChangeFPSVideo:
             Dim strVideoinput As String = editVid.inputformat
             If Len(strVideoinput) > 10 Then
                 'handle MPEG input formats
-                If Mid(strVideoinput, Len(strVideoinput) - 9, 10) = "MPEG Video" Then
+                If (Mid(strVideoinput, Len(strVideoinput) - 9, 10) = "MPEG Video" Or Mid(strVideoinput, Len(strVideoinput) - 8, 9) = "DVD-Video") And (Mid(strVideoinput, 1, 7) = "MPEG-TS" Or Mid(strVideoinput, 1, 4) = "BDAV" Or Mid(strVideoinput, 1, 7) = "MPEG-PS" Or Mid(strVideoinput, 1, 10) = "MPEG Video") Then
                     boolmpeg2 = True
                 Else
                     boolmpeg2 = False

@@ -108,9 +108,9 @@ Namespace AviSynth
                     Dim parts() As String = rate.Split("/"c)
                     c.FpsNum = CLng(Val(parts(0))) : c.FpsDen = If(parts.Length > 1, CLng(Val(parts(1))), 1)
                     If c.FpsNum <= 0 Or c.FpsDen <= 0 Then c.FpsNum = 25 : c.FpsDen = 1
-                    ' The frame count: the header's, else the demuxer's packet count (no decoding).
+                    ' The frame count: the header's, else the demuxer's packet count (no decoding; a .ts prints it twice).
                     Dim count As Long = CLng(Val(Gv(s, "nb_frames", "0")))
-                    If count = 0 Then count = CLng(Val(RunTool("/usr/bin/ffprobe", "-v error -count_packets -select_streams " & c.VIdx & " -show_entries stream=nb_read_packets -of default=nw=1:nk=1 " & Q(path), r)))
+                    If count = 0 Then count = CLng(Val(RunTool("/usr/bin/ffprobe", "-v error -count_packets -select_streams " & c.VIdx & " -show_entries stream=nb_read_packets -of default=nw=1:nk=1 " & Q(path), r).Split(CChar(vbLf))(0)))
                     If count = 0 Then count = CLng(Math.Round(dur * c.FpsNum / c.FpsDen))
                     If fps > 0 Then
                         Dim fn, fd As Long

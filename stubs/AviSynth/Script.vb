@@ -169,7 +169,7 @@ Namespace AviSynth
                     i = en + quote.Length
                 Else
                     Dim two As String = If(i + 1 < text.Length, text.Substring(i, 2), "")
-                    If {"==", "!=", "<>", "<=", ">=", "&&", "||", "++"}.Contains(two) Then
+                    If {"==", "!=", "<>", "<=", ">=", "&&", "||"}.Contains(two) Then
                         add("o"c, two, Nothing) : i += 2
                     ElseIf "(),=.?:+-*/%!<>{}".Contains(ch) Then
                         add("o"c, ch, Nothing) : i += 1
@@ -291,7 +291,7 @@ Namespace AviSynth
                 Return c
             End Function
 
-            Shared Levels()() As String = {New String() {"||"}, New String() {"&&"}, New String() {"==", "!=", "<>", "<", ">", "<=", ">="}, New String() {"+", "-", "++"}, New String() {"*", "/", "%"}}
+            Shared Levels()() As String = {New String() {"||"}, New String() {"&&"}, New String() {"==", "!=", "<>", "<", ">", "<=", ">="}, New String() {"+", "-"}, New String() {"*", "/", "%"}}
 
             Function Binary(ByVal level As Integer) As Node
                 If level = Levels.Length Then Return Unary()
@@ -427,7 +427,7 @@ Namespace AviSynth
         End Function
 
         Function Operate(ByVal op As String, ByVal a As Object, ByVal b As Object) As Object
-            If TypeOf a Is Clip And TypeOf b Is Clip And (op = "+" Or op = "++") Then Return Splice(New List(Of Object) From {a, b}, op = "++")
+            If TypeOf a Is Clip And TypeOf b Is Clip And op = "+" Then Return Splice(New List(Of Object) From {a, b})
             If TypeOf a Is String And TypeOf b Is String Then
                 Dim c As Integer = String.Compare(CStr(a), CStr(b), StringComparison.OrdinalIgnoreCase)
                 Select Case op
@@ -525,7 +525,7 @@ Namespace AviSynth
             Dim n As String = name.ToLower()
             Dim c As Clip
             Select Case n
-                Case "loadplugin", "load_stdcall_plugin", "loadcplugin", "loadvirtualdubplugin", "setmemorymax"
+                Case "loadplugin", "load_stdcall_plugin"
                     Return Nothing
                 Case "import"
                     Dim r As Object = Nothing
@@ -535,16 +535,12 @@ Namespace AviSynth
                     Return r
                 Case "ffvideosource"
                     Return Clip.Open("FFVideoSource", Resolve(args(0)), True, False)
-                Case "ffaudiosource", "nicac3source", "nicdtssource", "nicmpg123source", "nicmpasource", "niclpcmsource", "bassaudiosource", "wavsource"
+                Case "nicac3source", "nicdtssource", "nicmpg123source", "bassaudiosource"
                     Return Clip.Open(name, Resolve(args(0)), False, True)
                 Case "directshowsource"
                     ' DirectShow opens a script through AviSynth's own file handler.
                     If Resolve(args(0)).ToLower().EndsWith(".avs") Then Return Script.Load(Resolve(args(0)))
                     Return Clip.Open("DirectShowSource", Resolve(args(0)), CBool(Arg(args, names, 99, "video", True)), CBool(Arg(args, names, 99, "audio", True)), CDbl(Arg(args, names, 1, "fps", 0)))
-                Case "avisource", "opendmlsource", "avifilesource"
-                    Return Clip.Open(name, Resolve(args(0)), True, True)
-                Case "ffmpegsource2"
-                    Return Clip.Open(name, Resolve(args(0)), True, CInt(Arg(args, names, 99, "atrack", -2)) <> -2)
                 Case "mpeg2source", "avcsource"
                     ' The index file (.d2v / .dga) names the source file it was made from.
                     Dim index As String = Resolve(args(0))
@@ -568,38 +564,24 @@ Namespace AviSynth
                     c.AIn = New List(Of Clip) From {a}
                     c.HasAudio = a.HasAudio : c.Rate = a.Rate : c.Channels = a.Channels : c.Samples = a.Samples
                     Return c
-                Case "unalignedsplice", "alignedsplice"
-                    Return Splice(args, n = "alignedsplice")
             End Select
 
             c = ClipArg(name, args, names, env)
             Select Case n
-                Case "width" : Return c.Width
-                Case "height" : Return c.Height
-                Case "framecount" : Return CInt(c.Frames)
-                Case "framerate" : Return c.FpsNum / c.FpsDen
-                Case "frameratenumerator" : Return CInt(c.FpsNum)
-                Case "frameratedenominator" : Return CInt(c.FpsDen)
-                Case "hasvideo" : Return c.HasVideo
-                Case "hasaudio" : Return c.HasAudio
                 Case "audiochannels" : Return If(c.HasAudio, c.Channels, 0)
-                Case "audiorate" : Return If(c.HasAudio, c.Rate, 0)
-                Case "audiolength" : Return If(c.HasAudio, CInt(c.Samples), 0)
-                Case "isyv12", "isplanar" : Return c.PixFmt = "yuv420p" Or c.PixFmt = "yuvj420p"
-                Case "isrgb" : Return c.PixFmt.Contains("rgb") Or c.PixFmt.Contains("bgr")
-                Case "isrgb32" : Return c.PixFmt = "bgra" Or c.PixFmt = "rgba"
-                Case "isrgb24" : Return c.PixFmt = "bgr24" Or c.PixFmt = "rgb24"
-                Case "isyuy2" : Return c.PixFmt = "yuyv422"
-                Case "isyuv" : Return c.PixFmt.StartsWith("yuv")
-                Case "converttoyv12", "converttorgb32", "converttorgb24", "converttorgb", "converttoyuy2"
-                    Dim fmt As String = If(n = "converttoyv12", "yuv420p", If(n = "converttoyuy2", "yuyv422", If(n = "converttorgb24", "bgr24", "bgra")))
+                Case "isyv12" : Return c.PixFmt = "yuv420p" Or c.PixFmt = "yuvj420p"
+                Case "converttoyv12", "converttorgb32"
+                    Dim fmt As String = If(n = "converttoyv12", "yuv420p", "bgra")
                     If c.PixFmt = fmt Then Return c
                     c = c.WithVideo("format=" & fmt)
                     c.PixFmt = fmt
                     Return c
-                Case "fielddeinterlace", "telecide", "assumetff", "assumebff", "assumeframebased", "assumefieldbased",
-                     "converttoaudio16bit", "converttoaudio24bit", "converttoaudio32bit", "converttoaudiofloat", "converttoaudio8bit"
-                    Return c
+                Case "fielddeinterlace"
+                    ' Decomb's FieldDeinterlace: every frame deinterlaced, one frame per frame.
+                    Return c.WithVideo("yadif=mode=0")
+                Case "telecide"
+                    ' Decomb's Telecide: fields matched back into progressive frames, the frames still combed deinterlaced.
+                    Return c.WithVideo("fieldmatch,yadif=deint=interlaced")
                 Case "trim"
                     Dim first As Integer = CInt(Arg(args, names, 0, "first_frame", 0)), last As Integer = CInt(Arg(args, names, 1, "last_frame", 0))
                     If last < 0 Then last = first - last - 1
@@ -657,10 +639,6 @@ Namespace AviSynth
                     c = c.Derive()
                     c.HasAudio = False
                     Return c
-                Case "killvideo"
-                    c = c.Derive()
-                    c.HasVideo = False
-                    Return c
                 Case "delayaudio"
                     Dim k As Long = CLng(Math.Round(CDbl(args(0)) * c.Rate))
                     If Not c.HasAudio Or k = 0 Then Return c
@@ -670,9 +648,6 @@ Namespace AviSynth
                 Case "normalize"
                     If Not c.HasAudio Then Return c
                     Return c.Normalize(CDbl(Arg(args, names, 0, "volume", 1.0)))
-                Case "amplify", "amplifydb"
-                    If Not c.HasAudio Then Return c
-                    Return c.WithAudio("volume=" & Clip.Num(CDbl(args(0))) & If(n = "amplifydb", "dB", ""))
                 Case "ssrc", "resampleaudio"
                     Dim rate As Integer = CInt(args(0))
                     If Not c.HasAudio Or rate = c.Rate Then Return c
@@ -680,7 +655,7 @@ Namespace AviSynth
                     r.Samples = CLng(Math.Round(CDbl(c.Samples) * rate / c.Rate))
                     r.Rate = rate
                     Return r
-                Case "getchannel", "getchannels"
+                Case "getchannel"
                     Dim pan As String = "pan=" & args.Count & "c"
                     For i As Integer = 0 To args.Count - 1
                         If CInt(args(i)) < 1 Or CInt(args(i)) > c.Channels Then Throw New AvsError("GetChannel: Attempted to retrieve a channel that doesn't exist!")
@@ -688,15 +663,6 @@ Namespace AviSynth
                     Next
                     Dim r As Clip = c.WithAudio(pan)
                     r.Channels = args.Count
-                    Return r
-                Case "converttomono"
-                    If c.Channels = 1 Then Return c
-                    Dim pan As String = "pan=mono|c0="
-                    For i As Integer = 0 To c.Channels - 1
-                        pan &= If(i > 0, "+", "") & Clip.Num(1 / c.Channels) & "*c" & i
-                    Next
-                    Dim r As Clip = c.WithAudio(pan)
-                    r.Channels = 1
                     Return r
                 Case "mixaudio"
                     Dim b As Clip = ClipArg(name, args, names, env)
@@ -710,16 +676,6 @@ Namespace AviSynth
                     Next
                     Dim r As Clip = c.WithAudio(pan)
                     r.AIn.Add(b)
-                    Return r
-                Case "mergechannels"
-                    Dim r As Clip = c.Derive()
-                    While args.Count > 0
-                        Dim b As Clip = ClipArg(name, args, names, env)
-                        If b.Rate <> c.Rate Then Throw New AvsError("MergeChannels: Clips must have same sample rate!")
-                        r.AIn.Add(b)
-                        r.Channels += b.Channels
-                    End While
-                    If r.AIn.Count > 1 Then r.AF = "amerge=inputs=" & r.AIn.Count
                     Return r
                 Case "imagewriter"
                     Dim prefix As String = CStr(Arg(args, names, 0, "file", "c:\")).Replace("\"c, "/"c)
@@ -740,19 +696,11 @@ Namespace AviSynth
             Throw New AvsError("Script error: there is no function named """ & name & """")
         End Function
 
-        ' Clip + Clip (UnalignedSplice: the audio runs on unchanged) and ++ (AlignedSplice: each clip's
-        ' audio cut or padded to its video first). The result keeps the first clip's frame rate.
-        Function Splice(ByVal args As List(Of Object), ByVal aligned As Boolean) As Clip
+        ' Clip + Clip (UnalignedSplice: the audio runs on unchanged). The result keeps the first clip's frame rate.
+        Function Splice(ByVal args As List(Of Object)) As Clip
             Dim clips As New List(Of Clip)
             For Each a As Object In args
-                Dim c As Clip = CType(a, Clip)
-                If aligned And c.HasAudio And c.HasVideo Then
-                    Dim s As Long = c.FrameToSample(c.Frames)
-                    Dim ac As Clip = c.WithAudio("apad=whole_len=" & s & ",atrim=end_sample=" & s)
-                    ac.Samples = s
-                    c = ac
-                End If
-                clips.Add(c)
+                clips.Add(CType(a, Clip))
             Next
             Dim r As Clip = clips(0).Derive()
             r.VIn = clips : r.AIn = clips

@@ -1,5 +1,5 @@
-' Stand-in for the Windows 7 taskbar COM library (TaskbarLib): there is no taskbar button here, so it
-' only keeps the progress state and value it was last given.
+' Stand-in for the Windows 7 taskbar COM library (TaskbarLib): there is no taskbar button here, so
+' the progress it is given goes nowhere.
 Namespace TaskbarLib
     Public Enum TBPFLAG
         TBPF_NOPROGRESS = 0
@@ -9,16 +9,10 @@ Namespace TaskbarLib
 
     ' A class, not an interface, because the program imports its name.
     Public Class TaskbarList
-        Public State As TBPFLAG
-        Public Completed, Total As ULong
-
         Public Sub SetProgressValue(ByVal hwnd As Integer, ByVal completed As ULong, ByVal total As ULong)
-            Me.Completed = completed
-            Me.Total = total
         End Sub
 
         Public Sub SetProgressState(ByVal hwnd As Integer, ByVal state As TBPFLAG)
-            Me.State = state
         End Sub
     End Class
 

@@ -68,10 +68,10 @@ Module Cmd
             Dim builtin As Boolean = True
             Select Case stage(0).ToLower
                 Case "echo" : code = Echo(stage, output)
-                Case "del", "erase" : code = Del(stage)
+                Case "del" : code = Del(stage)
                 Case "dir" : code = DirBare(stage, output)
                 Case "move" : code = Move(stage, output)
-                Case "rd", "rmdir" : code = Rd(stage)
+                Case "rd" : code = Rd(stage)
                 Case "shutdown" : code = Shutdown(stage, output)
                 Case Else : builtin = False
             End Select
@@ -180,7 +180,7 @@ Module Cmd
         Return Nothing
     End Function
 
-    ' Arguments of a built-in command that are not switches such as /b, /q or /s.
+    ' Arguments of a built-in command that are not switches such as /b.
     Function Operands(ByVal stage As List(Of String)) As List(Of String)
         Dim list As New List(Of String)
         For j As Integer = 1 To stage.Count - 1
@@ -264,7 +264,7 @@ Module Cmd
         Dim code As Integer = 0
         For Each folder As String In Operands(stage)
             Try
-                Directory.Delete(folder, HasSwitch(stage, "/s"))
+                Directory.Delete(folder)
             Catch ex As Exception
                 Console.Error.WriteLine(ex.Message)
                 code = 1
@@ -277,7 +277,6 @@ Module Cmd
     Function Shutdown(ByVal stage As List(Of String), ByVal output As TextWriter) As Integer
         Dim action As String = "shut down"
         If HasSwitch(stage, "/h") Then action = "hibernate"
-        If HasSwitch(stage, "/r") Then action = "restart"
         output.WriteLine(String.Join(" ", stage.ToArray) & ": Windows would " & action & " the computer now; this stand-in does nothing.")
         Return 0
     End Function

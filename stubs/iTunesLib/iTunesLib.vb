@@ -2,11 +2,6 @@
 ' at <application data>/iTunesLib/Library.txt.
 Namespace iTunesLib
     Public Class IITOperationStatus
-        Public ReadOnly Path As String
-
-        Public Sub New(ByVal path As String)
-            Me.Path = path
-        End Sub
     End Class
 
     Public Class IITLibraryPlaylist
@@ -18,7 +13,7 @@ Namespace iTunesLib
             Dim full As String = System.IO.Path.GetFullPath(filePath)
             Directory.CreateDirectory(System.IO.Path.GetDirectoryName(LibraryFile))
             File.AppendAllText(LibraryFile, full & Environment.NewLine)
-            Return New IITOperationStatus(full)
+            Return New IITOperationStatus
         End Function
     End Class
 

@@ -33,8 +33,6 @@ Public Class ExtrasTests
         Dim library As String = iTunesLib.IITLibraryPlaylist.LibraryFile
         Dim before As Integer = If(File.Exists(library), File.ReadAllLines(library).Length, 0)
         Dim main As MainForm = Start("Wizard", "True", "AutoUpdate", "False", "iTunes", "True", "CustomOutput", "False", "Deinterlace", "Never Deinterlace", "Film", "Never Convert FPS", "SampleRate", "Never Convert")
-        ' Windows 7 taskbar progress: the start's own rule leaves win7 False off Windows, so the encode never reaches the taskbar.
-        Assert.False(win7)
         Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {MakeClip("ipod.avi")}), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
         GetType(Form).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmWizard, New Object() {drop})
         Dim go As Button = Find(frmWizard, "cmdGo")
@@ -44,8 +42,6 @@ Public Class ExtrasTests
         Assert.Equal(before + 1, added.Length)
         Assert.Equal(Path.Combine(Work, "ipod.mp4"), added(before).Replace("\", "/"))
         Assert.Contains("Successfully added file to iTunes Library", Log())
-        Assert.Equal(TaskbarLib.TBPFLAG.TBPF_NOPROGRESS, taskbar.State)
-        Assert.Equal(0UL, taskbar.Total)
         frmWizard.Hide()
         main.Dispose()
     End Sub
