@@ -113,6 +113,10 @@ Public Class ClassicTests
         Dim form As MainForm = Start(AllOpen)
         AddJob(form, MakeClip("one.mkv"))
         AddJob(form, MakeClip("two.mkv"))
+        ' A double-click loads the job, not the window's last clip.
+        CType(Find(form, "JobQueue"), ListView).Items(0).Selected = True
+        Raise(Find(form, "JobQueue"), "OnDoubleClick", EventArgs.Empty)
+        Assert.EndsWith("one.mkv", editVid.Video)
         Dim pass1 As ProgressBar = Find(form, "barPass1")
         Dim percent As Boolean, moved As Boolean
         Dim go As Button = StartQueue(form)

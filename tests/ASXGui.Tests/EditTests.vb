@@ -134,17 +134,20 @@ Public Class EditTests
     <Fact>
     Public Sub NewSourceGetsItsOwnKeyAndCancelRemovesItsFiles()
         AppFolder.Reset()
-        Start(MakeClip("one.avi"))
-        Dim other As String = MakeClip("two.avi", "320x240")
+        Start(MakeClip("one.mpg", extra:="-c:v mpeg2video -c:a mp2 -f vob"))
+        Dim other As String = MakeClip("two.mpg", "320x240", extra:="-c:v mpeg2video -c:a mp2 -f vob")
         Dim edit As Edit = OpenEdit(0)
+        Dim index As String = editVid.mpeginfo
         Drop(Ctl(edit, "txtVideo"), New String() {other})
         Assert.True(Pump(Function() Ctl(edit, "lblResolution").Text.Replace(" ", "") = "320x240"))
         Dim key As String = editVid.key
         Assert.NotEqual(videoList(0).key, key)
+        ' An MPEG-2 source is indexed anew, not read through the first one's .d2v.
+        Assert.NotEqual(index, editVid.mpeginfo)
         Assert.NotEmpty(Directory.GetFiles(tempDir, key & "*"))
         Finish(edit, "cmdCancel")
         Assert.Empty(Directory.GetFiles(tempDir, key & "*"))
-        Assert.EndsWith("one.avi", videoList(0).Video)
+        Assert.EndsWith("one.mpg", videoList(0).Video)
     End Sub
 
     ''' <summary>Saving under a name already in Profiles.ini replaces that profile; Del removes it.</summary>

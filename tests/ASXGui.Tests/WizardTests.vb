@@ -242,24 +242,30 @@ Public Class WizardTests
         go.PerformClick()
         Assert.True(Pump(Function() frmWizard.IsDisposed, 120))
         Assert.True(File.Exists(output))
+        ' Exiting closes encode.log, so its tail is written.
+        Assert.EndsWith("Muxing Finished", File.ReadAllText(Path.Combine(Program, "encode.log")).TrimEnd())
     End Sub
 
     <Fact>
     Public Sub AppendJoinsTheClipsIntoOneFile()
         AppFolder.Reset()
         Start()
-        Drop(MakeClip("one.avi"), MakeClip("two.avi", "720x576"))
+        Drop(MakeClip("one.avi"), MakeClip("two.mkv", "720x576", extra:="-c:v mpeg2video -c:a ac3"))
         AppendSettings("optMKV", "cmdOK")
         Assert.Contains("Format=        1", File.ReadAllLines(Path.Combine(Program, "Append.ini")))
         CType(Find("chkAppend"), CheckBox).Checked = True
         AnswerFileDialog(frmWizard.saveFile)
         Encode()
-        Assert.Equal(New String() {"one.avi|Done", "two.avi|Done"}, Rows())
+        Assert.Equal(New String() {"one.avi|Done", "two.mkv|Done"}, Rows())
         ' One file at the larger clip's size, as long as both.
         Dim streams As String() = Probe(Path.Combine(Work, "one.mkv"))
         Assert.Equal("h264,720,576", streams(0))
         Assert.Equal("ac3", streams(1).Split(","c)(0))
         Assert.InRange(Val(streams(2)), 3.9, 4.3)
+        ' The MPEG-2-in-Matroska part keeps its sound.
+        Dim volume As Process = Process.Start(New ProcessStartInfo("ffmpeg", "-ss 2.5 -i """ & Path.Combine(Work, "one.mkv") & """ -af volumedetect -f null -") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim mean As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(volume.StandardError.ReadToEnd(), "mean_volume: (\S+)")
+        Assert.True(mean.Success AndAlso Val(mean.Groups(1).Value) > -40, mean.Value)
     End Sub
 
     <Fact>
