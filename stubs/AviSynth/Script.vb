@@ -1,6 +1,6 @@
 ' Stand-in for the AviSynth frameserver, part 2: reads the script language (.avs) in the subset this
-' program, its tool scripts and a user's plain scripts use (statements, variables, functions, the
-' ternary operator, + splicing, calls with implicit Last) and evaluates it into a Clip.
+' program and its tool scripts use (statements, variables, functions, the ternary operator, + splicing,
+' calls with implicit Last) and evaluates it into a Clip.
 Imports System.Globalization
 Imports System.Linq
 
@@ -91,14 +91,14 @@ Namespace AviSynth
 #Region "Reading"
         Shared Function Lex(ByVal text As String) As List(Of Token)
             Dim t As New List(Of Token)
-            Dim i As Integer = 0, line As Integer = 1, lineStart As Boolean = True
+            Dim i As Integer = 0, line As Integer = 1
             Dim add = Sub(kind As Char, s As String, v As Object) t.Add(New Token With {.Kind = kind, .Text = s, .Value = v, .Line = line})
             While i < text.Length
                 Dim ch As Char = text(i)
                 Dim nx As Char = If(i + 1 < text.Length, text(i + 1), ChrW(0))
                 If ch = ChrW(10) Then
                     If t.Count > 0 AndAlso t.Last().Kind <> "l"c Then add("l"c, "", Nothing)
-                    line += 1 : i += 1 : lineStart = True
+                    line += 1 : i += 1
                     Continue While
                 End If
                 If ch = " "c Or ch = ChrW(9) Or ch = ChrW(13) Then i += 1 : Continue While
@@ -106,72 +106,26 @@ Namespace AviSynth
                     While i < text.Length AndAlso text(i) <> ChrW(10) : i += 1 : End While
                     Continue While
                 End If
-                If ch = "/"c And nx = "*"c Then
-                    Dim en As Integer = text.IndexOf("*/", i + 2)
-                    If en < 0 Then en = text.Length
-                    line += text.Substring(i, en - i).Count(Function(c) c = ChrW(10))
-                    i = en + 2
-                    Continue While
-                End If
-                If ch = "["c And nx = "*"c Then
-                    ' [* *] comments nest.
-                    Dim depth As Integer = 0
-                    Do While i < text.Length
-                        If text(i) = "["c AndAlso i + 1 < text.Length AndAlso text(i + 1) = "*"c Then
-                            depth += 1 : i += 1
-                        ElseIf text(i) = "*"c AndAlso i + 1 < text.Length AndAlso text(i + 1) = "]"c Then
-                            depth -= 1 : i += 1
-                        ElseIf text(i) = ChrW(10) Then
-                            line += 1
-                        End If
-                        i += 1
-                        If depth = 0 Then Exit Do
-                    Loop
-                    Continue While
-                End If
-                If ch = "\"c Then
-                    ' A backslash at the start of a line joins it to the one before; at the end, to the next.
-                    If lineStart Then
-                        If t.Count > 0 AndAlso t.Last().Kind = "l"c Then t.RemoveAt(t.Count - 1)
-                        i += 1
-                    Else
-                        i += 1
-                        While i < text.Length AndAlso (text(i) = " "c Or text(i) = ChrW(9) Or text(i) = ChrW(13)) : i += 1 : End While
-                        If i < text.Length AndAlso text(i) = ChrW(10) Then i += 1 : line += 1
-                    End If
-                    Continue While
-                End If
-                lineStart = False
                 If Char.IsDigit(ch) Or (ch = "."c And Char.IsDigit(nx)) Then
                     Dim st As Integer = i
                     While i < text.Length AndAlso (Char.IsDigit(text(i)) Or text(i) = "."c) : i += 1 : End While
                     Dim s As String = text.Substring(st, i - st)
                     If s.Contains(".") Then add("n"c, s, Double.Parse(s, CultureInfo.InvariantCulture)) Else add("n"c, s, Integer.Parse(s))
-                ElseIf ch = "$"c Then
-                    Dim st As Integer = i + 1
-                    i += 1
-                    While i < text.Length AndAlso Uri.IsHexDigit(text(i)) : i += 1 : End While
-                    add("n"c, text.Substring(st - 1, i - st + 1), Convert.ToInt32(text.Substring(st, i - st), 16))
                 ElseIf Char.IsLetter(ch) Or ch = "_"c Then
                     Dim st As Integer = i
                     While i < text.Length AndAlso (Char.IsLetterOrDigit(text(i)) Or text(i) = "_"c) : i += 1 : End While
-                    Dim s As String = text.Substring(st, i - st)
-                    If s = "__END__" Then Exit While
-                    add("i"c, s, Nothing)
+                    add("i"c, text.Substring(st, i - st), Nothing)
                 ElseIf ch = """"c Then
-                    Dim quote As String = If(text.Substring(i).StartsWith(""""""""), """""""", """")
-                    Dim st As Integer = i + quote.Length
-                    Dim en As Integer = text.IndexOf(quote, st)
+                    Dim en As Integer = text.IndexOf(""""c, i + 1)
                     If en < 0 Then Throw New AvsError("Script error: unterminated string" & vbLf & "(line " & line & ")")
-                    Dim s As String = text.Substring(st, en - st)
-                    line += s.Count(Function(c) c = ChrW(10))
+                    Dim s As String = text.Substring(i + 1, en - i - 1)
                     add("s"c, s, s)
-                    i = en + quote.Length
+                    i = en + 1
                 Else
                     Dim two As String = If(i + 1 < text.Length, text.Substring(i, 2), "")
-                    If {"==", "!=", "<>", "<=", ">=", "&&", "||"}.Contains(two) Then
+                    If two = "==" Then
                         add("o"c, two, Nothing) : i += 2
-                    ElseIf "(),=.?:+-*/%!<>{}".Contains(ch) Then
+                    ElseIf "(),=.?:+->{}".Contains(ch) Then
                         add("o"c, ch, Nothing) : i += 1
                     Else
                         Throw New AvsError("Script error: unexpected character """ & ch & """" & vbLf & "(line " & line & ")")
@@ -260,13 +214,6 @@ Namespace AviSynth
                     r.Kids.Add(Expr())
                     Return r
                 End If
-                If IsName("global") And Peek(1).Kind = "i"c And IsOp("=", 2) Then
-                    pos += 1
-                    Dim g As Node = NewNode("global", Take().Text)
-                    pos += 1
-                    g.Kids.Add(Expr())
-                    Return g
-                End If
                 If Peek().Kind = "i"c And IsOp("=", 1) Then
                     Dim a As Node = NewNode("assign", Take().Text)
                     pos += 1
@@ -291,7 +238,7 @@ Namespace AviSynth
                 Return c
             End Function
 
-            Shared Levels()() As String = {New String() {"||"}, New String() {"&&"}, New String() {"==", "!=", "<>", "<", ">", "<=", ">="}, New String() {"+", "-"}, New String() {"*", "/", "%"}}
+            Shared Levels()() As String = {New String() {"==", ">"}, New String() {"+", "-"}}
 
             Function Binary(ByVal level As Integer) As Node
                 If level = Levels.Length Then Return Unary()
@@ -306,7 +253,7 @@ Namespace AviSynth
             End Function
 
             Function Unary() As Node
-                If IsOp("-") Or IsOp("!") Then
+                If IsOp("-") Then
                     Dim u As Node = NewNode("unary", Take().Text)
                     u.Kids.Add(Unary())
                     Return u
@@ -381,7 +328,6 @@ Namespace AviSynth
                     Select Case s.Kind
                         Case "func" : functions(s.Name) = s
                         Case "assign" : env.Vars(s.Name) = Eval(s.Kids(0), env)
-                        Case "global" : root.Vars(s.Name) = Eval(s.Kids(0), env)
                         Case "return"
                             Throw New ReturnSignal With {.Value = Eval(s.Kids(0), env)}
                         Case Else
@@ -416,46 +362,23 @@ Namespace AviSynth
                     Return If(CBool(Eval(n.Kids(0), env)), Eval(n.Kids(1), env), Eval(n.Kids(2), env))
                 Case "unary"
                     Dim v As Object = Eval(n.Kids(0), env)
-                    If n.Name = "!" Then Return Not CBool(v)
                     If TypeOf v Is Integer Then Return -CInt(v)
                     Return -CDbl(v)
                 Case Else
-                    If n.Name = "&&" Then Return CBool(Eval(n.Kids(0), env)) AndAlso CBool(Eval(n.Kids(1), env))
-                    If n.Name = "||" Then Return CBool(Eval(n.Kids(0), env)) OrElse CBool(Eval(n.Kids(1), env))
                     Return Operate(n.Name, Eval(n.Kids(0), env), Eval(n.Kids(1), env))
             End Select
         End Function
 
         Function Operate(ByVal op As String, ByVal a As Object, ByVal b As Object) As Object
             If TypeOf a Is Clip And TypeOf b Is Clip And op = "+" Then Return Splice(New List(Of Object) From {a, b})
-            If TypeOf a Is String And TypeOf b Is String Then
-                Dim c As Integer = String.Compare(CStr(a), CStr(b), StringComparison.OrdinalIgnoreCase)
-                Select Case op
-                    Case "+" : Return CStr(a) & CStr(b)
-                    Case "==" : Return c = 0
-                    Case "!=", "<>" : Return c <> 0
-                    Case "<" : Return c < 0
-                    Case ">" : Return c > 0
-                    Case "<=" : Return c <= 0
-                    Case ">=" : Return c >= 0
-                End Select
-            End If
-            If TypeOf a Is Boolean And TypeOf b Is Boolean And (op = "==" Or op = "!=" Or op = "<>") Then Return (CBool(a) = CBool(b)) = (op = "==")
             If (TypeOf a Is Integer Or TypeOf a Is Double) And (TypeOf b Is Integer Or TypeOf b Is Double) Then
                 Dim ints As Boolean = TypeOf a Is Integer And TypeOf b Is Integer
                 Dim x As Double = CDbl(a), y As Double = CDbl(b)
                 Select Case op
                     Case "+" : If ints Then Return CInt(a) + CInt(b) Else Return x + y
                     Case "-" : If ints Then Return CInt(a) - CInt(b) Else Return x - y
-                    Case "*" : If ints Then Return CInt(a) * CInt(b) Else Return x * y
-                    Case "/" : If ints Then Return CInt(a) \ CInt(b) Else Return x / y
-                    Case "%" : If ints Then Return CInt(a) Mod CInt(b) Else Return x Mod y
                     Case "==" : Return x = y
-                    Case "!=", "<>" : Return x <> y
-                    Case "<" : Return x < y
                     Case ">" : Return x > y
-                    Case "<=" : Return x <= y
-                    Case ">=" : Return x >= y
                 End Select
             End If
             Throw New AvsError("Evaluate: operands of `" & op & "' must be of matching types")
