@@ -5,8 +5,8 @@
 ' With Debian's ffprobe and ffmpeg it writes the index file (the source path, then a
 ' "FINISHED nn.nn% FILM|VIDEO" line counted from the frames' repeat-field flags), demuxes every audio
 ' track beside it as "out T80 2_0ch 448Kbps DELAY -5ms.ac3" (a transport stream: "out PID 101 ..."),
-' the delay being the track's start against the video's, and fills DGIndex's template: __vid__ the
-' index file, __aud__ the first audio track, __del__ its delay in seconds.
+' the delay being the track's start against the video's, and fills DGIndex's template: __aud__ the
+' first audio track, __del__ its delay in seconds.
 Module DGIndex
 
     Function Main(ByVal args As String()) As Integer
@@ -16,7 +16,7 @@ Module DGIndex
             video = Bracket(line, "-AIF=[") : output = Bracket(line, "-OF=[") : template = Bracket(line, "-AT=[")
             index = output & ".d2v" : header = "DGIndexProjectFile16"
         Else
-            video = args(Array.IndexOf(args, "-i") + 1).Replace("\", "/") : output = args(Array.IndexOf(args, "-o") + 1).Replace("\", "/")
+            video = args(Array.IndexOf(args, "-i") + 1) : output = args(Array.IndexOf(args, "-o") + 1)
             index = output : template = "" : header = "DGAVCIndexFile"
         End If
         If Not File.Exists(video) Then Console.Error.WriteLine("Cannot open " & video) : Return 1
@@ -87,7 +87,7 @@ Module DGIndex
             "FINISHED  " & film.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "% " & If(film >= 50, "FILM", "VIDEO") & vbCrLf)
 
         If template <> "" AndAlso File.Exists(template) Then
-            File.WriteAllText(output & ".avs", File.ReadAllText(template).Replace("__vid__", index).Replace("__aud__", firstAudio).Replace("__del__", (firstDelay / 1000).ToString(Globalization.CultureInfo.InvariantCulture)))
+            File.WriteAllText(output & ".avs", File.ReadAllText(template).Replace("__aud__", firstAudio).Replace("__del__", (firstDelay / 1000).ToString(Globalization.CultureInfo.InvariantCulture)))
         End If
         Return 0
     End Function

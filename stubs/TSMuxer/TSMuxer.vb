@@ -6,10 +6,10 @@
 ' gets BDMV/STREAM/00000.m2ts (no playlist or clip info files); the other MUXOPT options are not carried over.
 Module TSMuxer
     Function Main(args As String()) As Integer
-        Dim output As String = args(1).Replace("\", "/"), inputs As String = "", maps As String = "", length As Double = 0
+        Dim output As String = args(1), inputs As String = "", maps As String = "", length As Double = 0
         Dim temps As New List(Of String), n As Integer = 0
         Try
-            For Each line As String In File.ReadAllLines(args(0).Replace("\", "/"))
+            For Each line As String In File.ReadAllLines(args(0))
                 If line.StartsWith("MUXOPT") And line.Contains("--blu-ray") Then
                     Directory.CreateDirectory(output & "/BDMV/STREAM")
                     output &= "/BDMV/STREAM/00000.m2ts"

@@ -19,7 +19,7 @@ Module UpdateServer
         Directory.CreateDirectory(work)
         File.WriteAllText(Path.Combine(work, "version.txt"), versionText)
         Dim file7z As String = Path.Combine(work, "ASXGui.7z")
-        Process.Start("7z", "a -bd -mtm=off -xr!*.7z """ & file7z & """ """ & Path.Combine(folder, "*") & """").WaitForExit()
+        Process.Start("7z", "a -bd -mtm=off """ & file7z & """ """ & Path.Combine(folder, "*") & """").WaitForExit()
         Process.Start("7z", "a -bd -mtm=off """ & file7z & """ """ & Path.Combine(work, "version.txt") & """").WaitForExit()
         archive = File.ReadAllBytes(file7z)
 
@@ -41,16 +41,12 @@ Module UpdateServer
         If url = "/app/version.txt" Then body = Text.Encoding.ASCII.GetBytes(versionText)
         If url = "/asxgui/ASXGui.7z" Then body = archive
         Try
-            If body Is Nothing Then
-                context.Response.StatusCode = 404
-            Else
-                context.Response.ContentLength64 = body.Length
-                Dim chunk As Integer = If(slow And body Is archive, 2048, body.Length)
-                For i As Integer = 0 To body.Length - 1 Step chunk
-                    context.Response.OutputStream.Write(body, i, Math.Min(chunk, body.Length - i))
-                    If chunk < body.Length Then Threading.Thread.Sleep(200)
-                Next
-            End If
+            context.Response.ContentLength64 = body.Length
+            Dim chunk As Integer = If(slow And body Is archive, 2048, body.Length)
+            For i As Integer = 0 To body.Length - 1 Step chunk
+                context.Response.OutputStream.Write(body, i, Math.Min(chunk, body.Length - i))
+                If chunk < body.Length Then Threading.Thread.Sleep(200)
+            Next
             context.Response.Close()
         Catch ex As Exception
             Console.WriteLine(url & ": " & ex.Message)

@@ -1,7 +1,6 @@
 ' Thin wrapper around Debian's MediaInfo command line (/usr/bin/mediainfo), which does the work. It
 ' stands in toolDir for the Windows mediainfo the program calls, only where the real one differs
-' from what the program's parsers need: backslashes in paths become slashes, a call without
-' --Language gets toolDir's ASXGui.csv (label in columns 1-32, value from column 36), and the
+' from what the program's parsers need: a call without --Language gets toolDir's ASXGui.csv (label in columns 1-32, value from column 36), and the
 ' "Frame rate" line of an audio section (AC-3 frames per second), which the parsers would take for
 ' the video's frame rate, is left out.
 Module MediaInfo
@@ -10,9 +9,8 @@ Module MediaInfo
         Dim arguments As New List(Of String)
         Dim language As Boolean = False
         For Each a As String In args
-            a = a.Replace("\", "/")
             If a.StartsWith("--Language=") Then language = True
-            arguments.Add("""" & a.Replace("""", "\""") & """")
+            arguments.Add("""" & a & """")
         Next
         If Not language Then arguments.Add("""--Language=file://" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ASXGui.csv") & """")
 

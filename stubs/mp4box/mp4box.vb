@@ -1,7 +1,7 @@
 ' Stand-in for GPAC's MP4Box (not in Debian), for the call the program makes:
 '   mp4box [-ipod] -add "file[#trackID[:fps=rate]]" [-add ...] -new "out.mp4"
 ' Each -add input is imported by Debian's ffmpeg (stream copy into a temporary MP4: the track with that ID, or every
-' track; a raw H.264 stream is timed at the :fps= rate; subtitles become MP4 timed text), printing
+' track; the :fps= rate is kept by the MP4 input itself; subtitles become MP4 timed text), printing
 ' "Importing <file>: |====| (n/100)"; then all are written into the -new file, an iPod MP4 with -ipod, printing
 ' "ISO File Writing: |====| (n/100)" (standard output). ffmpeg runs as byname/MP4Box, so that the Stop button, which
 ' kills processes by the name MP4Box, ends the muxing.
@@ -13,21 +13,17 @@ Module mp4box
         For i As Integer = 0 To args.Length - 1
             Select Case args(i)
                 Case "-ipod" : muxer = "ipod"
-                Case "-add" : i += 1 : adds.Add(args(i).Replace("\", "/"))
-                Case "-new" : i += 1 : output = args(i).Replace("\", "/")
+                Case "-add" : i += 1 : adds.Add(args(i))
+                Case "-new" : i += 1 : output = args(i)
             End Select
         Next
         Dim temps As New List(Of String), inputs As String = "", maps As String = "", total As Long = 0, rc As Integer
         Try
             For Each add As String In adds
-                Dim file As String = add.Split("#"c)(0), opts As String() = (add & "#").Split("#"c)(1).Split(":"c)
-                Dim raw As Boolean = Probe(file).Contains("format_name=h264")
-                Dim map As String = If(opts(0) = "", "0", If(raw, "0:0", "0:i:" & opts(0))), rate As String = ""
-                For Each opt As String In opts
-                    If opt.StartsWith("fps=") And raw Then rate = "-r " & opt.Substring(4) & " "
-                Next
+                Dim file As String = add.Split("#"c)(0), track As String = (add & "#").Split("#"c)(1).Split(":"c)(0)
+                Dim map As String = If(track = "", "0", "0:i:" & track)
                 temps.Add(Path.GetTempFileName())
-                rc = Run(rate & "-i """ & file & """ -map " & map & " -c copy -c:s mov_text -f mp4 -y """ & temps(temps.Count - 1) & """", "Importing " & Path.GetFileName(file) & ":", New FileInfo(file).Length)
+                rc = Run("-i """ & file & """ -map " & map & " -c copy -c:s mov_text -f mp4 -y """ & temps(temps.Count - 1) & """", "Importing " & Path.GetFileName(file) & ":", New FileInfo(file).Length)
                 If rc <> 0 Then Return rc
                 inputs &= " -i """ & temps(temps.Count - 1) & """"
                 maps &= " -map " & temps.Count - 1
@@ -60,12 +56,4 @@ Module mp4box
     Sub Show(label As String, percent As Integer)
         Console.WriteLine(label & " |" & New String("="c, percent \ 5).PadRight(20) & "| (" & percent & "/100)")
     End Sub
-
-    Function Probe(file As String) As String
-        Dim p As New Process
-        p.StartInfo = New ProcessStartInfo("ffprobe", "-v error -show_entries format=format_name -of default=nw=1 """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        p.Start()
-        Probe = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-    End Function
 End Module

@@ -1,22 +1,20 @@
 ' Stand-in for Nero's AAC encoder (neroAacEnc), which can't be had here. As the program calls it:
-'   neroaacenc -ignorelength [-lc|-he|-hev2] -br <bits per second> -if <wav file, or - for standard input> -of <out.mp4>
+'   neroaacenc -ignorelength [-lc|-he|-hev2] -br <bits per second> -if - -of <out.mp4>   (WAV on standard input)
 ' Debian's ffmpeg encodes the WAV to AAC in an MP4 file; its own encoder makes AAC-LC only, so -he and -hev2 give LC too.
 ' Progress goes to standard error as "Processed N seconds...". ffmpeg runs as byname/neroAacEnc, so that the Stop
 ' button, which kills processes by the name neroAacEnc, ends the encoding.
 Module neroaacenc
     Function Main(args As String()) As Integer
-        Dim input As String = "pipe:0", output As String = "", bitrate As String = "128000", wav As String = ""
+        Dim output As String = "", bitrate As String = ""
         For i As Integer = 0 To args.Length - 1
             Select Case args(i)
-                Case "-ignorelength" : wav = "-f wav -ignore_length 1 "
                 Case "-br" : i += 1 : bitrate = args(i)
-                Case "-if" : i += 1 : If args(i) <> "-" Then input = args(i).Replace("\", "/")
-                Case "-of" : i += 1 : output = args(i).Replace("\", "/")
+                Case "-of" : i += 1 : output = args(i)
             End Select
         Next
         Dim p As New Process
         p.StartInfo = New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "byname", "neroAacEnc"), _
-            "-hide_banner -nostats -loglevel error -progress pipe:1 " & wav & "-i """ & input & """ -vn -c:a aac -b:a " & bitrate & _
+            "-hide_banner -nostats -loglevel error -progress pipe:1 -f wav -ignore_length 1 -i pipe:0 -vn -c:a aac -b:a " & bitrate & _
             " -f mp4 -y """ & output & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         p.Start()
         Dim line As String = p.StandardOutput.ReadLine(), shown As Long = -1

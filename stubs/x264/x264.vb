@@ -1,6 +1,6 @@
 ' Stand-in for the Windows x264.exe in the tools folder: a wrapper that hands the encode on to
 ' Debian's x264 (/usr/bin/x264). The .avs input is rendered by the AviSynth stand-in with ffmpeg as
-' y4m into x264's stdin; the rest is translated for it: --fullrange on/off -> --range pc/tv, a bare
+' y4m into x264's stdin; the rest is translated for it: --fullrange on -> --range pc, a bare
 ' --nal-hrd -> --nal-hrd vbr, NUL (the Windows null device) -> /dev/null, backslashes in paths. An
 ' .mp4 output (not among Debian x264's muxers) is written as Matroska, then remuxed by ffmpeg.
 ' x264's own progress and error lines stay on stderr; its exit code is passed on.
@@ -16,12 +16,11 @@ Module X264
             If t = "--fullrange" Then
                 i += 1
                 a.Add("--range")
-                a.Add(If(i < args.Length AndAlso args(i).ToLower() = "off", "tv", "pc"))
+                a.Add("pc")
             ElseIf t = "--nal-hrd" Then
                 a.Add(t)
-                If i + 1 < args.Length AndAlso {"none", "vbr", "cbr"}.Contains(args(i + 1)) Then i += 1
-                a.Add(If(i < args.Length AndAlso args(i) <> t, args(i), "vbr"))
-            ElseIf (t = "--output" Or t = "-o") And i + 1 < args.Length Then
+                a.Add("vbr")
+            ElseIf t = "--output" And i + 1 < args.Length Then
                 i += 1
                 output = If(args(i).ToUpper() = "NUL", "/dev/null", AviSynth.Script.LocalPath(args(i), Directory.GetCurrentDirectory()))
                 encoded = If(output.ToLower().EndsWith(".mp4"), output & ".x264.mkv", output)
@@ -37,36 +36,30 @@ Module X264
         End While
 
         Dim x264 As New ProcessStartInfo("/usr/bin/x264") With {.UseShellExecute = False}
-        Dim ffmpeg As Process = Nothing
-        If script IsNot Nothing Then
-            Dim clip As AviSynth.Clip
-            Try
-                clip = AviSynth.Script.Load(script)
-                If Not clip.HasVideo Then Throw New AviSynth.AvsError("script has no video data")
-            Catch ex As AviSynth.AvsError
-                Console.Error.WriteLine("avs [error]: " & ex.Text.Replace(vbLf, " "))
-                Console.Error.WriteLine("x264 [error]: could not open input file `" & script & "'")
-                Return 1
-            End Try
-            a.InsertRange(0, {"--demuxer", "y4m"})
-            If Not a.Contains("--frames") Then a.InsertRange(0, {"--frames", CStr(clip.Frames)})
-            x264.RedirectStandardInput = True
-            ffmpeg = Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", AviSynth.Graph.Command(clip, True, False, "-pix_fmt yuv420p -f yuv4mpegpipe pipe:1")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        End If
+        Dim clip As AviSynth.Clip
+        Try
+            clip = AviSynth.Script.Load(script)
+            If Not clip.HasVideo Then Throw New AviSynth.AvsError("script has no video data")
+        Catch ex As AviSynth.AvsError
+            Console.Error.WriteLine("avs [error]: " & ex.Text.Replace(vbLf, " "))
+            Console.Error.WriteLine("x264 [error]: could not open input file `" & script & "'")
+            Return 1
+        End Try
+        a.InsertRange(0, {"--frames", CStr(clip.Frames), "--demuxer", "y4m"})
+        x264.RedirectStandardInput = True
+        Dim ffmpeg As Process = Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", AviSynth.Graph.Command(clip, True, False, "-pix_fmt yuv420p -f yuv4mpegpipe pipe:1")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         x264.Arguments = String.Join(" ", a.Select(Function(x) If(x.Contains(" ") Or x = "", """" & x & """", x)))
         Dim p As Process = Process.Start(x264)
-        If ffmpeg IsNot Nothing Then
-            Try
-                ffmpeg.StandardOutput.BaseStream.CopyTo(p.StandardInput.BaseStream)
-            Catch ex As IOException
-            End Try
-            Try
-                p.StandardInput.Close()
-            Catch ex As IOException
-            End Try
-        End If
+        Try
+            ffmpeg.StandardOutput.BaseStream.CopyTo(p.StandardInput.BaseStream)
+        Catch ex As IOException
+        End Try
+        Try
+            p.StandardInput.Close()
+        Catch ex As IOException
+        End Try
         p.WaitForExit()
-        If ffmpeg IsNot Nothing AndAlso Not ffmpeg.HasExited Then ffmpeg.Kill()
+        If Not ffmpeg.HasExited Then ffmpeg.Kill()
         If p.ExitCode <> 0 Or encoded = output Then Return p.ExitCode
         Dim remux As Process = Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-nostdin -v error -y -i """ & encoded & """ -map 0 -c copy """ & output & """") With {.UseShellExecute = False})
         remux.WaitForExit()

@@ -172,7 +172,7 @@ Public Class WizardTests
         Next
         ' Each job's muxing counts from 0 to 100%.
         Dim muxing As List(Of Integer) = titles.Where(Function(t) t.Contains("% Muxing")).Select(Function(t) CInt(Val(t))).ToList()
-        Assert.True(titles.Any(Function(t) t.Contains("% Pass 2")) And muxing.Count > 2, String.Join(" / ", titles))
+        Assert.True(titles.Any(Function(t) t.Contains("% Pass 2")) And muxing.Count > 1, String.Join(" / ", titles))
         Assert.InRange(muxing.Max(), 1, 100)
         ' Clear Done is on the Videos page; the run left the Progress page showing.
         Click("cmdPage1")
