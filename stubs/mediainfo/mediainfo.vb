@@ -1,8 +1,8 @@
 ' Thin wrapper around Debian's MediaInfo command line (/usr/bin/mediainfo), which does the work. It
 ' stands in toolDir for the Windows mediainfo the program calls, only where the real one differs
-' from what the program's parsers need: a call without --Language gets toolDir's ASXGui.csv (label in columns 1-32, value from column 36), and the
-' "Frame rate" line of an audio section (AC-3 frames per second), which the parsers would take for
-' the video's frame rate, is left out.
+' from what the program's parsers need: a call without --Language gets toolDir's ASXGui.csv (label
+' in columns 1-32, value from column 36), and the "Frame rate" line of an audio section (AC-3 frames
+' per second), which the parsers would take for the video's frame rate, is left out.
 Module MediaInfo
 
     Function Main(ByVal args As String()) As Integer
