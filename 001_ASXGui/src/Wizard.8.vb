@@ -94,7 +94,7 @@ Partial Public Class Wizard
                 barFinal.Value = muxmax
             End If
             If chkAppend.Checked = False Then
-                lblOutFile.Text = videoList.Item(currentjob).outfile
+                If currentjob < videoList.Count Then lblOutFile.Text = videoList.Item(currentjob).outfile
             Else
                 lblOutFile.Text = appendadvanced.outfile
             End If
