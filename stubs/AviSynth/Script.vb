@@ -504,7 +504,7 @@ Namespace AviSynth
                     Return c.WithVideo("yadif=mode=0")
                 Case "telecide"
                     ' Decomb's Telecide: fields matched back into progressive frames, the frames still combed deinterlaced.
-                    Return c.WithVideo("fieldmatch=combmatch=full:combpel=10,yadif=deint=interlaced")
+                    Return c.WithVideo("fieldmatch=combmatch=full:cthresh=60:combpel=9,yadif=deint=interlaced")
                 Case "trim"
                     Dim first As Integer = CInt(Arg(args, names, 0, "first_frame", 0)), last As Integer = CInt(Arg(args, names, 1, "last_frame", 0))
                     If last < 0 Then last = first - last - 1
