@@ -456,6 +456,11 @@ Partial Public Class Append
                 editVid.OutputABitrate = Val(cboABitrate.Text)
         End Select
 
+        editVid.TotalABitrate = editVid.OutputABitrate
+        If editVid.usemaxrate = True And editVid.maxbitrate < editVid.OutputVBitrate Then
+            editVid.OutputVBitrate = editVid.maxbitrate
+        End If
+
         'Calculate file size
         editVid.outputfilesize = (editVid.OutputVBitrate + editVid.TotalABitrate) * 125 * editVid.length
         ' The size label steps in powers of 1024, while the bitrate label below steps in powers of
@@ -473,11 +478,6 @@ Partial Public Class Append
 
         'Display audio bitrate
         lblOABitrate.Text = editVid.OutputABitrate & " kbps"
-
-        'Determine max bitrate
-        If editVid.usemaxrate = True And editVid.maxbitrate < editVid.OutputVBitrate Then
-            editVid.OutputVBitrate = editVid.maxbitrate
-        End If
 
         'Display video bitrate
         Select Case editVid.OutputVBitrate
