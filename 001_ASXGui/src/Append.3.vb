@@ -96,6 +96,7 @@ Partial Public Class Append
         ' This body is repeated in chkCQ_CheckedChanged, so the two must be changed together.
         ' Constant quality turns off every bitrate control, and the file size target is allowed
         ' only when a custom bitrate is not selected.
+        If Not (chk1Pass.Checked) Then chkCQ.Checked = False
         chkCQ.Visible = chk1Pass.Checked
         cboCQ.Visible = chk1Pass.Checked And chkCQ.Checked
         optAutoBitrate.Enabled = Not (chkCQ.Checked)
