@@ -17,7 +17,7 @@ Partial Public Class Append
         ' The output timer stays off while editVid and the tracks are being changed, and is
         ' switched back on at the end.
         tmrOutput.Enabled = False
-        If File.Exists(appdir & "\Profiles.ini") = False Then Exit Sub
+        If File.Exists(appdir & "\Profiles.ini") = False Then tmrOutput.Enabled = True : Exit Sub
         ' This runs before the file is read, so any key listed in the profile overrides what it
         ' sets.
         Set_defaults()
