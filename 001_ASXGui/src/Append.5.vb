@@ -69,7 +69,7 @@ Partial Public Class Append
             End If
         End If
         'If not max size or custom size was checked
-        If editVid.MaxSize = False Or editVid.CustomSize = True Then
+        If editVid.MaxSize = False And editVid.CustomSize = False Then
             Select Case tempsettings.sizemode
                 Case 0
                     optMaxSize.Checked = True
