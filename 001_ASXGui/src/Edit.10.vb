@@ -184,7 +184,9 @@ Partial Public Class Edit
             Dim escreen As System.IO.FileStream
             Dim image As System.Drawing.Bitmap
             escreen = New System.IO.FileStream(editVid.screenshot, IO.FileMode.Open)
-            image = New System.Drawing.Bitmap(escreen)
+            Using loaded As New System.Drawing.Bitmap(escreen)
+                image = New System.Drawing.Bitmap(loaded)
+            End Using
             escreen.Close()
             imgScreen.Image = image
             ' Moves the slider back to the position stored in editVid.trackbar once the preview is
@@ -220,7 +222,9 @@ Partial Public Class Edit
             Dim escreen As System.IO.FileStream
             Dim image As System.Drawing.Bitmap
             escreen = New System.IO.FileStream(editVid.screenshot, IO.FileMode.Open)
-            image = New System.Drawing.Bitmap(escreen)
+            Using loaded As New System.Drawing.Bitmap(escreen)
+                image = New System.Drawing.Bitmap(loaded)
+            End Using
             escreen.Close()
             imgScreen.Image = image
             imgLoad.Visible = False
