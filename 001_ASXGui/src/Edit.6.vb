@@ -31,7 +31,7 @@ Partial Public Class Edit
                 ' An ending of "MPEG Video" or "DVD-Video" counts only if the format also starts
                 ' with an MPEG-TS, BDAV, MPEG-PS or MPEG Video container name.
                 If Not (Mid(Format, 1, 7) = "MPEG-TS" Or Mid(Format, 1, 4) = "BDAV" _
-                Or Mid(Format, 1, 7) = "MPEG-PS" Or Mid(Format, 1, 9) = "MPEG Video") Then mpgaudio = False
+                Or Mid(Format, 1, 7) = "MPEG-PS" Or Mid(Format, 1, 10) = "MPEG Video") Then mpgaudio = False
 
             End If
 
@@ -61,7 +61,7 @@ Partial Public Class Edit
             edittracklist(currenttrack) = tempt
         End If
 
-        currenttrack = currenttrack + 1
+        currenttrack = edittracklist.Count
 
 
         ' The new track starts with an empty path and no delay. Its other options copy the
@@ -318,6 +318,7 @@ repair:
 
         ' Keeps currenttrack inside the shortened list when the removed track was the last one.
         If currenttrack >= edittracklist.Count Then currenttrack = edittracklist.Count - 1
+        lblTrack.Text = currenttrack + 1 & " / " & edittracklist.Count
         txtAudio.Text = edittracklist(CInt(currenttrack)).path
         ' With one track left, the job goes back to a single audio source.
         If edittracklist.Count = 1 Then editVid.separatefile = False
@@ -504,8 +505,10 @@ repair:
         txtSubtitles.Text = editVid.subtitle
         chkFastPass1.Checked = editVid.fastpass1
         chkRemuxVideo.Checked = editVid.remuxvideo
-        chkSample.Checked = editVid.forcesample
-        cboSample.Text = editVid.samplerate
+        If editVid.separatefile = False Then
+            chkSample.Checked = editVid.forcesample
+            cboSample.Text = editVid.samplerate
+        End If
         numCQ.Value = editVid.Quality
 
         ' With no saved preview the timer starts. A missing file clears the path, so the next load
@@ -514,7 +517,9 @@ repair:
             tmrScreen.Enabled = True
         ElseIf File.Exists(editVid.screenshot) Then
             Dim fstream As New IO.FileStream(editVid.screenshot, IO.FileMode.Open)
-            Dim imgScreenbmp As New Bitmap(CType(fstream, IO.Stream))
+            Dim srcScreenbmp As New Bitmap(CType(fstream, IO.Stream))
+            Dim imgScreenbmp As New Bitmap(srcScreenbmp)
+            srcScreenbmp.Dispose()
             fstream.Close()
 
             imgScreen.Image = CType(imgScreenbmp, Image)
@@ -525,7 +530,8 @@ repair:
             editVid.screenshot = ""
         End If
 
-        enterdrop = False
+        ' Single-audio jobs have no combo items, so text sync stays off for them.
+        enterdrop = Not editVid.separatefile
         ' From here on, selecting a track in the combo reloads its options.
         loaded = True
     End Sub
