@@ -20,11 +20,12 @@ Partial Public Class Edit
         ' key that touches it.
         Dim track As Module1.track = edittracklist(currenttrack)
 
-        ' The timer stays off while editVid is rewritten key by key, and is turned on again only
-        ' after Load_Settings has refreshed the controls.
+        ' The timer stays off while editVid is rewritten key by key, and is turned on again after
+        ' Load_Settings has refreshed the controls, or at once when there is no profiles file.
         tmrOutput.Enabled = False
 
         If Not File.Exists(appdir & "\Profiles.ini") Then
+            tmrOutput.Enabled = True
             Exit Sub
         End If
 
