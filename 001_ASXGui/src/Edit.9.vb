@@ -549,7 +549,7 @@ Partial Public Class Edit
                     editVid.outputWidth = editVid.MaxWidth
                     editVid.outputHeight = editVid.MaxWidth / editVid.outputAspect
                 Else
-                    editVid.outputHeight = editVid.MaxWidth
+                    editVid.outputHeight = editVid.MaxHeight
                     editVid.outputWidth = editVid.MaxHeight * editVid.outputAspect
                 End If
             End If
@@ -794,6 +794,9 @@ Partial Public Class Edit
             If editVid.usemaxrate And editVid.maxbitrate < editVid.OutputVBitrate Then editVid.OutputVBitrate = editVid.maxbitrate
             If editVid.remuxvideo Then
                 editVid.OutputVBitrate = Val(lblVBitrate.Text)
+                If lblVBitrate.Text.EndsWith("Mbps") Then
+                    editVid.OutputVBitrate = editVid.OutputVBitrate * 1000
+                End If
             End If
             Select Case editVid.OutputVBitrate
                 Case Is < 1000
