@@ -15,8 +15,11 @@ Public Class ExportProfile
     Private Sub cmdExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExport.Click
         If optFile.Checked Then 'write to file
             Dim k As Integer
-            Dim fs As StreamWriter = File.CreateText(txtFile.Text)
-            Dim fs2 As StreamReader = File.OpenText(appdir & "\Profiles.ini")
+            Dim fs As StreamWriter = Nothing
+            Dim fs2 As StreamReader = Nothing
+            Try
+                fs = File.CreateText(txtFile.Text)
+                fs2 = File.OpenText(appdir & "\Profiles.ini")
             Do While fs2.Peek > -1 'read the file
                 ' Keeps the window responsive while the store is read line by line.
                 Application.DoEvents()
@@ -44,6 +47,12 @@ Public Class ExportProfile
             Loop
             fs.Close()
             fs2.Close()
+            Catch ex As Exception
+                If fs IsNot Nothing Then fs.Close()
+                If fs2 IsNot Nothing Then fs2.Close()
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
             ' Each name is prefixed with a line break so the message lists one profile per line.
             Dim settings As String = ""
             For Each t As Object In cboSettings.CheckedItems
