@@ -5,6 +5,8 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class MainForm
 
+    Private savingProfile As Boolean
+
     ''' <summary>
     ''' Writes the current settings as a block starting with "Profile=&lt;name&gt;" and ending with
     ''' "END". The block goes into Profiles.ini and replaces any block with the same name. The combo
@@ -16,11 +18,14 @@ Partial Public Class MainForm
         Dim int1 As Integer
         Dim int2 As Integer
         Dim int3 As Integer
-        Dim myReader5 As StreamReader
-        Dim myWriter5 As StreamWriter
+        Dim myReader5 As StreamReader = Nothing
+        Dim myWriter5 As StreamWriter = Nothing
         Dim Line As String
         Dim displayline As String
         Dim intFound2 As Integer
+        Dim tmpMoved As Boolean
+
+        If savingProfile Then Exit Sub
 
 
         ' Adds the name to profilelist only when it isn't already there, so saving twice under one
@@ -171,10 +176,16 @@ Partial Public Class MainForm
         IIf(editVid.aud = True, "AUD=           " & editVid.aud & vbCrLf, "") & _
         IIf(editVid.nalhrd = True, "NAL-HRD=       " & editVid.nalhrd & vbCrLf, "") & _
         "END" & vbCrLf
+        savingProfile = True
+        cboSettings.Enabled = False
+        Try
         ' The old file is renamed so a fresh Profiles.ini can be written while the old contents
-        ' are read back. File.Move throws if Profiles.tmp already exists.
+        ' are read back. A leftover Profiles.tmp is removed first, since File.Move throws if it
+        ' already exists.
         If IO.File.Exists(appdir & "\Profiles.ini") Then
+            If IO.File.Exists(appdir & "\Profiles.tmp") Then IO.File.Delete(appdir & "\Profiles.tmp")
             IO.File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
+            tmpMoved = True
         End If
         myWriter5 = IO.File.CreateText(appdir & "\Profiles.ini")
         If IO.File.Exists(appdir & "\Profiles.tmp") Then
@@ -243,6 +254,20 @@ Partial Public Class MainForm
             ' Setting Sorted reorders the items already added and keeps later additions in order.
             cboSettings.Sorted = True
         End If
+        Catch
+            If myReader5 IsNot Nothing Then myReader5.Close()
+            If myWriter5 IsNot Nothing Then myWriter5.Close()
+            If tmpMoved And IO.File.Exists(appdir & "\Profiles.tmp") Then
+                If IO.File.Exists(appdir & "\Profiles.ini") Then IO.File.Delete(appdir & "\Profiles.ini")
+                IO.File.Move(appdir & "\Profiles.tmp", appdir & "\Profiles.ini")
+            End If
+            Throw
+        Finally
+            If myReader5 IsNot Nothing Then myReader5.Close()
+            If myWriter5 IsNot Nothing Then myWriter5.Close()
+            cboSettings.Enabled = True
+            savingProfile = False
+        End Try
 
     End Sub
 End Class
