@@ -17,6 +17,7 @@ Partial Public Class MainForm
         If rtn = MsgBoxResult.No Then
             Exit Sub
         End If
+        cmdDel.Enabled = False
 
         t = ""
         z = 0
@@ -69,6 +70,7 @@ Partial Public Class MainForm
         ' Reload Profiles into combo box.
         cboSettings.Items.Clear()
         If (Not IO.File.Exists(appdir & "\Profiles.ini")) Then
+            cmdDel.Enabled = True
             Exit Sub
         End If
         inputstream = IO.File.OpenText(appdir & "\Profiles.ini")
@@ -83,6 +85,7 @@ Partial Public Class MainForm
             End If
         Loop
         inputstream.Close()
+        cmdDel.Enabled = True
 
         cboSettings.Sorted = True
         ' Clears the shown text so the deleted profile's name does not stay in the box.
