@@ -278,10 +278,10 @@ Partial Public Class MainForm
                 txtAudio.Text = strATrack
                 Dim curtrack As track
                 curtrack = edittracklist(currenttrack)
-                If editVid.mpgaudio.Length > 6 Then
+                If Len(strATrack) > 6 Then
                     Dim i As Integer
-                    For i = 1 To Len(editVid.mpgaudio) - 6
-                        If Mid(editVid.mpgaudio, i, 6) = "DELAY " Then
+                    For i = 1 To Len(strATrack) - 6
+                        If Mid(strATrack, i, 6) = "DELAY " Then
                             curtrack.delay = Val(Mid(strATrack, i + 6, Len(strATrack) - i + 5)) / 1000
 
                         End If
