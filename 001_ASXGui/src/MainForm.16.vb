@@ -178,7 +178,7 @@ Partial Public Class MainForm
         ' 1920x1440.
         If editVid.inputAspect * editVid.inputHeight > editVid.inputWidth Then
             editVid.scaledWidth = CInt(editVid.inputAspect * editVid.inputHeight) : editVid.scaledHeight = editVid.inputHeight
-        Else
+        ElseIf editVid.inputAspect > 0 Then
             editVid.scaledHeight = CInt(editVid.inputWidth / editVid.inputAspect) : editVid.scaledWidth = editVid.inputWidth
         End If
 
@@ -242,10 +242,10 @@ Partial Public Class MainForm
             hours = 0 : minutes = 0 : seconds = 0
             hours = CInt(Int(editVid.length / 3600)) : minutes = CInt(Int((editVid.length - hours * 3600) / 60)) : seconds = CInt(Int(editVid.length - (hours * 3600) - (minutes * 60)))
 
-            lblOLength.Text = ""
+            lblLength.Text = ""
             If hours > 0 Then lblLength.Text = hours & "hr "
-            If minutes > 0 Then lblLength.Text = lblOLength.Text & minutes & "mn "
-            If seconds > 0 Then lblLength.Text = lblOLength.Text & seconds & "s"
+            If minutes > 0 Then lblLength.Text = lblLength.Text & minutes & "mn "
+            If seconds > 0 Then lblLength.Text = lblLength.Text & seconds & "s"
             If IO.File.Exists(editVid.trackinfo) Then
                 Dim reader_3 As IO.StreamReader = IO.File.OpenText(editVid.trackinfo)
                 cboATrack.Items.Clear()
@@ -266,6 +266,7 @@ Partial Public Class MainForm
                             If Mid(tempLine, Len(tempLine) - 3, 4) = "FILM" Then editVid.film = True : editVid.percentfilm = Mid(tempLine, 9, Len(tempLine) - 8)
                         End If
                     Loop
+                    reader.Close()
                 End If
             End If
         End If
