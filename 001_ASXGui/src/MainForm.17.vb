@@ -33,9 +33,9 @@ Partial Public Class MainForm
 	Sub OptSeparateCheckedChanged(sender As Object, e As EventArgs) Handles optSeparate.CheckedChanged
 		txtAudio.Enabled = True
 		enterdrop = True
+		If currenttrack < 0 Then currenttrack = 0
 		txtAudio.Text = txtAudio.Items.Item(currenttrack)
 		enterdrop = False
-		If currenttrack < 0 Then currenttrack = 0
 		lblTrack.Text = (currenttrack + 1) & " / " & edittracklist.Count
 		txtAudio.SelectedIndex = currenttrack
 	End Sub
@@ -243,7 +243,7 @@ abort:
             ' ends in "MPEG Video" or "DVD-Video" count only inside one of the listed containers.
             If Len(t) >= 10 Then
                 If Mid(t, Len(t) - 9, 10) = "MPEG Video" Or Mid(t, Len(t) - 8, 9) = "DVD-Video" Then Mpgvid = True
-                If Not (Mid(t, 1, 7) = "MPEG-TS" Or Mid(t, 1, 4) = "BDAV" Or Mid(t, 1, 7) = "MPEG-PS" Or Mid(t, 1, 9) = "MPEG Video") Then Mpgvid = False
+                If Not (Mid(t, 1, 7) = "MPEG-TS" Or Mid(t, 1, 4) = "BDAV" Or Mid(t, 1, 7) = "MPEG-PS" Or Mid(t, 1, 10) = "MPEG Video") Then Mpgvid = False
             End If
             If Len(t) >= 9 Then
                 If t = "AVC / AVC" Then Mpgvid = True
@@ -267,7 +267,7 @@ abort:
             If Mpgvid = True Then cur.delay = editVid.delay
             edittracklist(currenttrack) = cur
         End If
-        currenttrack = currenttrack + 1
+        currenttrack = edittracklist.Count
         newtrack.path = ""
         newtrack.delay = 0
         ' A new track starts with the audio options currently shown in the controls.
@@ -402,6 +402,7 @@ abort:
 		File.Delete(tempDir & "\crop.avs")
 		File.Delete(tempDir & "\crop.avi")
 
+        Try
         sr = File.OpenText(tempDir & "\" & editVid.key & ".cropinfo")
         While (sr.Peek() > -1)
             ' Keeps the crop window painting while the report is read.
@@ -454,8 +455,12 @@ abort:
 		' The per-job report is removed once its values are stored on the job.
 		File.Delete(tempDir & "\" & editVid.key & ".cropinfo")
 		editVid.autocropped = True
-		tmrOutput.Enabled = True
-		Enabled = True
-		cropform.Close()
+		Finally
+			If sr IsNot Nothing Then sr.Close()
+			If editVid.autocropped = False Then chkAutoCrop.Checked = False
+			tmrOutput.Enabled = True
+			Enabled = True
+			cropform.Close()
+		End Try
 	End Sub
 End Class
