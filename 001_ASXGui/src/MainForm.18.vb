@@ -213,9 +213,11 @@ cont:
             End If
             If filetype = 1 Then
                 AVSAudio()
-                Dim currenttrack2 As track = edittracklist(track)
-                currenttrack2.avsaudio = (editVid.avsaudio = 1)
-                edittracklist(track) = currenttrack2
+                If track > -1 Then
+                    Dim currenttrack2 As track = edittracklist(track)
+                    currenttrack2.avsaudio = (editVid.avsaudio = 1)
+                    edittracklist(track) = currenttrack2
+                End If
             Else
 
                 ' Shell waits for completion (True), so the .audioinfo file is complete before the
