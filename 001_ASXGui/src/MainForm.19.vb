@@ -645,6 +645,7 @@ Partial Public Class MainForm
             Else
                 strtemp = "Format for iPod: No"
             End If
+            lWrite.WriteLine(strtemp)
         End If
         If editVid.remuxvideo = False Then
             lWrite.WriteLine("Recompress Video: Yes")
@@ -736,11 +737,12 @@ Partial Public Class MainForm
             If useDG = True Then avswrite.WriteLine("Loadplugin(""" & toolDir & "\dgdecode.dll"")")
             If useDGAVC = True Then avswrite.WriteLine("Loadplugin(""" & toolDir & "\dgavcdecode.dll"")")
             ' decomb.dll supplies FieldDeinterlace, Telecide and Decimate used by the frame rate
-            ' change. yadif.dll is loaded only for plain deinterlacing.
+            ' change. yadif.dll is loaded for plain and double-rate deinterlacing.
             If editVid.Deinterlace = True Then
                 If editVid.changefps = True Then
                     avswrite.WriteLine("Loadplugin(""" & toolDir & "\decomb.dll"")")
-                Else
+                End If
+                If editVid.changefps = False Or editVid.DoubleFPS = True Then
                     avswrite.WriteLine("Load_Stdcall_plugin(""" & toolDir & "\yadif.dll"")")
                 End If
             End If
@@ -1456,7 +1458,7 @@ Partial Public Class MainForm
             ' frame. It uses MaxWidth/MaxHeight and OAspect when UseOAspect is set, and falls back
             ' to 1:1 otherwise.
             If editVid.UseOAspect = True Then
-                pass1qualres = Int(editVid.outputWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
+                pass1qualres = Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
             Else
                 pass1qualres = 1 & ":" & 1
             End If
@@ -1880,6 +1882,7 @@ Partial Public Class MainForm
 
             'Status check
             If strcmdGo = "Start Encoding" Then
+                audioairead.Close()
                 GoTo cancelencode
             End If
 
