@@ -543,7 +543,7 @@ Partial Public Class MainForm
 					editVid.outputWidth = editVid.MaxWidth
 					editVid.outputHeight = editVid.MaxWidth/editVid.outputAspect
 				Else
-					editVid.outputHeight = editVid.MaxWidth
+					editVid.outputHeight = editVid.MaxHeight
 					editVid.outputWidth = editVid.MaxHeight*editVid.outputAspect
 				End If
 			End If
@@ -811,7 +811,11 @@ Partial Public Class MainForm
 			End If
 			
 			If editVid.remuxvideo Then
-				editVid.OutputVBitrate = Val(lblVBitrate.Text)
+				Dim templine As String = lblVBitrate.Text
+				editVid.OutputVBitrate = Val(templine)
+				If templine.EndsWith("Mbps") Then
+					editVid.OutputVBitrate = editVid.OutputVBitrate*1000
+				End If
 			End If
 			Select Case editVid.OutputVBitrate
 					Case Is < 1000
