@@ -28,12 +28,13 @@ Partial Public Class MainForm
 
             Dim found As Boolean = False
 
-            ' Scans backwards for the last "." and stops at position 2, so the first character is
-            ' never taken as the dot. With "C:\v\clip.avi", pos ends at 10 and the name becomes
-            ' "C:\v\clip".
+            ' Scans backwards for the last "." and stops at a path separator or at position 2, so
+            ' the first character is never taken as the dot. With "C:\v\clip.avi", pos ends at 10
+            ' and the name becomes "C:\v\clip".
             pos = Len(editVid.outfile)
             While pos > 1 And found = False
                 pos -= 1
+                If (Mid(editVid.outfile, pos, 1) = "\" Or Mid(editVid.outfile, pos, 1) = "/") Then Exit While
                 If (Mid(editVid.outfile, pos, 1) = ".") Then found = True
 
             End While
@@ -119,6 +120,7 @@ Partial Public Class MainForm
             pos = Len(editVid.outfile)
             While pos > 1 And found = False
                 pos -= 1
+                If (Mid(editVid.outfile, pos, 1) = "\" Or Mid(editVid.outfile, pos, 1) = "/") Then Exit While
                 If (Mid(editVid.outfile, pos, 1) = ".") Then found = True
 
             End While
