@@ -669,7 +669,11 @@ Partial Public Class MainForm
         If File.Exists(appdir & "\append.bin") Then
             Dim deserializer As New BinaryFormatter
             Dim fileToLoad() As Byte = My.Computer.FileSystem.ReadAllBytes(appdir & "\append.bin")
-            appendadvanced = deserializer.Deserialize(New MemoryStream(fileToLoad))
+            Try
+                appendadvanced = deserializer.Deserialize(New MemoryStream(fileToLoad))
+            Catch ex As Exception
+                ' An unreadable append.bin leaves the value taken from editVid.
+            End Try
         End If
 
         ' The profile list and saved settings are applied only after every settings, profile and
