@@ -97,9 +97,10 @@ Public Class ProfileUpdater
     Private Sub Update_Choice()
 
         Dim sw2 As IO.StreamWriter
-        ' In Custom mode the checked names are appended, so AlwaysUpdate.ini grows on every run
-        ' and may hold duplicates, which the reader in Load tolerates. In Always mode the file is
-        ' removed, since every changed profile is updated regardless.
+        ' In Custom mode the checked names are appended when chkUpdate is checked, so
+        ' AlwaysUpdate.ini grows on such runs and may hold duplicates, which the reader in Load
+        ' tolerates. In Always mode the file is removed, since every changed profile is updated
+        ' regardless.
         If strUpdateProfile = "Custom" Then
             If Not File.Exists(appdir & "\AlwaysUpdate.ini") Then
                 sw2 = IO.File.CreateText(appdir & "\AlwaysUpdate.ini")
@@ -107,9 +108,11 @@ Public Class ProfileUpdater
                 sw2 = IO.File.AppendText(appdir & "\AlwaysUpdate.ini")
             End If
 
-            For Each itm In chkProfiles.CheckedItems
-                sw2.WriteLine(itm.ToString)
-            Next
+            If chkUpdate.Checked Then
+                For Each itm In chkProfiles.CheckedItems
+                    sw2.WriteLine(itm.ToString)
+                Next
+            End If
 
             sw2.Close()
         Else
@@ -1009,7 +1012,7 @@ Public Class ProfileUpdater
                     Case "Quant=         " 'Quality OLD
                         addvid.Quality = Val(pro)
                     Case "Quality=       " 'Quality
-                        addvid.Quality = Val(pro)
+                        addvid.Quality = Val(Replace(pro, ",", "."))
                     Case "AutoSize=      " 'SIZE VERY IMPORTANT
                         If pro = "True" Then
                             addvid.CustomSize = False
@@ -1247,7 +1250,7 @@ Public Class ProfileUpdater
                                 addvid.adaptive = Val(pro)
                         End Select
                     Case "PsyRD=         "
-                        addvid.psyrd = Val(pro)
+                        addvid.psyrd = Val(Replace(pro, ",", "."))
                     Case "PsyTrellis=    "
                         addvid.psytrellis = Val(pro)
                     Case "Inter=         "
@@ -1257,7 +1260,7 @@ Public Class ProfileUpdater
                     Case "AQMode=        "
                         addvid.aqmode = Val(pro)
                     Case "AQStrength=    "
-                        addvid.aqstrength = Val(pro)
+                        addvid.aqstrength = Val(Replace(pro, ",", "."))
                     Case "RemuxVideo=    "
                         addvid.remuxvideo = pro
                     Case "ADirectshow=   "
@@ -1432,7 +1435,7 @@ IIf(prof.CQ = True And prof.onepass = True, "CQ=            " & CStr(prof.CQ) & 
 IIf(prof.Quality > 0 And prof.CQ = True And prof.onepass = True, "Quality=         " & CStr(prof.Quality) & vbCrLf, "") & _
 IIf(prof.CustomSize = True, "AutoSize=      " & CStr(Not prof.CustomSize) & vbCrLf, "") & _
 IIf(prof.UseAspect = True, "Aspect=        " & CStr(prof.UseAspect) & vbCrLf, "") & _
-IIf(prof.AspectRatio <> 16 / 9 And prof.UseAspect = True, "Ratio=         " & CStr(prof.AspectRatio) & vbCrLf, "") & _
+IIf(prof.AspectRatio <> 16 / 9 And prof.UseAspect = True, "Ratio=         " & prof.AspectRatio.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
 IIf(prof.CustomX > 0 And prof.CustomSize = True, "CustomX=       " & CStr(prof.CustomX) & vbCrLf, "") & _
 IIf(prof.CustomY > 0 And prof.CustomSize = True, "CustomY=       " & CStr(prof.CustomY) & vbCrLf, "") & _
 IIf(prof.MaxSize = True, "MaxSize=       " & CStr(prof.MaxSize) & vbCrLf, "") & _
