@@ -5,6 +5,8 @@ Imports System.IO
 Partial Public Class Wizard
 	Inherits System.Windows.Forms.Form
 
+	Private encWorker As Thread
+
 	Public Sub LstVideosSelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 	End Sub
 	
@@ -13,6 +15,13 @@ Partial Public Class Wizard
 			If MsgBox("Are you sure you want to stop encoding?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 			strcmdGo = "Start Encoding"
 		Else
+			If encWorker IsNot Nothing AndAlso encWorker.IsAlive Then
+				If Not restartencode Then
+					MsgBox("Wait for the current video to finish")
+					Exit Sub
+				End If
+				encWorker.Join()
+			End If
             If videoList.Count = 0 Then
                 MsgBox("Add Videos First")
 				Exit Sub
@@ -69,11 +78,19 @@ Partial Public Class Wizard
                     saveFile.FileName = Mid(videoList(0).outfile, 1, Len(videoList(0).outfile) - 4)
                 End If
 				saveFile.Title = "Save Appended File"
-                saveFile.ShowDialog()
+                If saveFile.ShowDialog() <> DialogResult.OK Then
+                    cmdGo.Text = "Start Encoding"
+                    strcmdGo = "Start Encoding"
+                    For i = 0 To videoList.Count - 1
+                        If Not videoList(i).encoded Then lstVideos.Items(i).SubItems(1).Text = "Waiting..."
+                    Next
+                    Exit Sub
+                End If
                 appendadvanced.outfile = saveFile.FileName
 			End If
 			' Lowest priority lets the UI thread keep running while encoding.
 			encThread.Priority = ThreadPriority.Lowest
+			encWorker = encThread
 			encThread.Start()
 			' The window title is saved before the timer starts.
 			tmpMeText = Me.Text
