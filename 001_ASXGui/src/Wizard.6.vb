@@ -253,7 +253,7 @@ Partial Public Class Wizard
                     End Select
                 End If
             Case 3
-                If Not (outwidth2 <= 352 And outheight2 <= 480 And outputfps2 <= 61.4 Or outwidth2 <= 352 And outheight2 <= 576 And outputfps2 <= 5.1 Or outwidth2 <= 720 And outheight2 <= 480 And outputfps2 <= 30 Or outwidth2 <= 720 And outheight2 <= 576 And outputfps2 <= 25) Then
+                If Not (outwidth2 <= 352 And outheight2 <= 480 And outputfps2 <= 61.4 Or outwidth2 <= 352 And outheight2 <= 576 And outputfps2 <= 51.1 Or outwidth2 <= 720 And outheight2 <= 480 And outputfps2 <= 30 Or outwidth2 <= 720 And outheight2 <= 576 And outputfps2 <= 25) Then
                     Select Case outputfps2
                         Case Is > 61.4
                             editVid.changefps = True
@@ -691,12 +691,13 @@ Partial Public Class Wizard
             'write the Yadif or Decomb load plugin line if deinterlace is used
             If editVid.Deinterlace = True Then
                     ' Decomb supplies the Telecide, Decimate and FieldDeinterlace calls used when
-                    ' the frame rate changes; yadif is loaded only otherwise.
+                    ' the frame rate changes; yadif is loaded otherwise, and also for double frame rate.
                     If editVid.changefps = True Then
                         fwriter.WriteLine("Loadplugin(""" & toolDir & "\decomb.dll"")")
                     Else
                         fwriter.WriteLine("Load_Stdcall_plugin(""" & toolDir & "\yadif.dll"")")
                     End If
+                    If editVid.changefps = True And editVid.DoubleFPS = True Then fwriter.WriteLine("Load_Stdcall_plugin(""" & toolDir & "\yadif.dll"")")
                 End If
             'writes the autocrop plugin line if autocrop is used
             If editVid.autocrop = True Then fwriter.WriteLine("Loadplugin(""" & toolDir & "\autocrop.dll"")")
@@ -1008,9 +1009,9 @@ Partial Public Class Wizard
                     ' division defined.
                     If irs1 = 0 Then irs1 = 1
                     ' This gives the least common multiple. Example 44100*48000/300 = 7,056,000.
-                    ' The product is computed in Integer, so forceSR * inputsamplerate must stay
-                    ' below 2,147,483,647; 48000*44100 = 2,116,800,000 still fits.
-                    Dim inputsamplerate2 As Integer = CInt((forceSR * inputsamplerate) / irs1)
+                    ' The product is computed in Long, so forceSR * inputsamplerate may exceed
+                    ' 2,147,483,647, as 96000*48000 does.
+                    Dim inputsamplerate2 As Integer = CInt((CLng(forceSR) * inputsamplerate) / irs1)
                     Dim isString As Boolean = False
                     ' The ratio tested is the input rate divided by the GCD. In VB, / binds
                     ' tighter than Mod. SSRC is chosen when that ratio is 1 or divisible by 2 or
@@ -1262,7 +1263,7 @@ Partial Public Class Wizard
                     Select Case editVid.audioformat
                         Case "AC-3" : cmd = "A_AC3, """ & editVid.Video & """"
                         Case "DTS" : cmd = "A_DTS, """ & editVid.Video & """"
-                        Case "AAC" : cmd = "A_DTS, """ & editVid.Video & """"
+                        Case "AAC" : cmd = "A_AAC, """ & editVid.Video & """"
                         Case "MPEG Audio" : cmd = "A_MP3, """ & editVid.Video & """"
                         Case "LPCM" : cmd = "A_LPCM, """ & editVid.Video & """"
                     End Select
@@ -1283,7 +1284,7 @@ Partial Public Class Wizard
                             Select Case editVid.tracks(intchan).format
                                 Case "AC-3" : cmd = "A_AC3, """ & editVid.tracks(intchan).path & """"
                                 Case "DTS" : cmd = "A_DTS, """ & editVid.tracks(intchan).path & """"
-                                Case "AAC" : cmd = "A_DTS, """ & editVid.tracks(intchan).path & """"
+                                Case "AAC" : cmd = "A_AAC, """ & editVid.tracks(intchan).path & """"
                                 Case "MPEG Audio" : cmd = "A_MP3, """ & editVid.tracks(intchan).path & """"
                                 Case "LPCM" : cmd = "A_LPCM, """ & editVid.tracks(intchan).path & """"
                             End Select
@@ -1352,7 +1353,7 @@ Partial Public Class Wizard
             strin6 = Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) & ":" & editVid.outputWidth
             If Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) = editVid.outputWidth Then strin6 = "1:1"
         ElseIf editVid.UseOAspect = True Then
-            strin6 = Int(editVid.outputWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
+            strin6 = Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
         Else
             strin6 = "1:1"
         End If
@@ -1581,6 +1582,7 @@ Partial Public Class Wizard
         lWrite.WriteLine()
         'starts the first pass
         'starts the first pass
+        If strcmdGo = "Start Encoding" Then GoTo SkipAll
         If editVid.remuxvideo = False Then
             ' x264 reports progress on stderr, so stderr is redirected and read line by line into
             ' x264_Data.
@@ -1689,7 +1691,10 @@ Partial Public Class Wizard
             straudiotime = "FINISHED"
             ' The audio bar's full scale is 100, not the 1000 used for the video bars.
             sngaudiobar = 100
-            If strcmdGo = "Start Encoding" Then GoTo SkipAll
+            If strcmdGo = "Start Encoding" Then
+                audioReader.Close()
+                GoTo SkipAll
+            End If
             Dim runmuxing As New Process
 
             runmuxing.StartInfo.FileName = "cmd.exe"
