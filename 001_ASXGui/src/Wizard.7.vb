@@ -460,7 +460,7 @@ Partial Public Class Wizard
                 End If
                 ' With a profile enforced, p4x4 is added at levels below 3.0, or at 3.0 when there
                 ' are no B-frames or the profile is Baseline. And binds tighter than Or here.
-                If p4x4 = True And ((editVid.x264level = 3.0 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile = True))) Or (editVid.x264level < 3.0)) And editVid.EnforceProfile = True Or editVid.x264level = 0.0 Then
+                If p4x4 = True And (((editVid.x264level = 3.0 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile = True))) Or (editVid.x264level < 3.0)) And editVid.EnforceProfile = True Or editVid.x264level = 0.0) Then
                     strPartitions = (strPartitions + ",p4x4")
                 End If
                 ' i8x8 is always listed in this branch, so p8x8 with i4x4 gives "p8x8,i4x4,i8x8".
@@ -486,7 +486,7 @@ Partial Public Class Wizard
             If i4x4 = True Then
                 strPartitions = (strPartitions + "i4x4")
             End If
-            If p4x4 = True And ((editVid.x264level = 3.0 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile = True))) Or (editVid.x264level < 3.0)) And editVid.EnforceProfile = True Or editVid.x264level = 0.0 Then
+            If p4x4 = True And (((editVid.x264level = 3.0 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile = True))) Or (editVid.x264level < 3.0)) And editVid.EnforceProfile = True Or editVid.x264level = 0.0) Then
                 strPartitions = (strPartitions + ",p4x4")
             End If
 
