@@ -175,7 +175,11 @@ Partial Public Class Wizard
             lblAudioTime.Text = straudiotime
             barAudio.Value = sngaudiobar
             lblFinalTime.Text = strmuxtime
-            barFinal.Value = sngmuxbar
+            If sngmuxbar < muxmax Then
+                barFinal.Value = sngmuxbar
+            Else
+                barFinal.Value = muxmax
+            End If
             lblOutFile.Text = editVid.outfile
 
             ' GetProcessesByName returns every process with that name on the machine, so instances
