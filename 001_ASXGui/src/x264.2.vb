@@ -164,7 +164,7 @@ Partial Public Class x264
             End If
         End If
         ' Recomputed once everything is loaded, because earlier handlers used the placeholder
-        ' partition text. P4x4 is allowed only with "Custom" partitions and one of these: no
+        ' partition text. P4x4 is allowed only with P8x8 checked, "Custom" partitions and one of these: no
         ' enforcement, level 0, an enforced level below 3, or an enforced level exactly 3 with no
         ' B-frames or with Baseline. Example: enforced, level 3, 2 B-frames, Main gives disabled.
         chkP4x4.Enabled = _
@@ -173,7 +173,7 @@ Partial Public Class x264
              ((editVid.bframes = 0) Or _
                 (intProfile = 0))) Or _
             ((Not editVid.EnforceProfile) Or (editVid.x264level = 0))) _
-            And (cboPartitions.Text = "Custom")
+            And (cboPartitions.Text = "Custom") And chkP8x8.Checked
     End Sub
 
     Public Sub ChkDeblockingCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDeblocking.CheckedChanged
@@ -298,7 +298,13 @@ Partial Public Class x264
     Public Sub ChkP8x8CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkP8x8.CheckedChanged
         ' P4x4 depends on P8x8. Unchecking P8x8 also clears P4x4 so that no disabled P4x4 value is
         ' saved.
-        chkP4x4.Enabled = chkP8x8.Checked And (cboPartitions.Text = "Custom")
+        chkP4x4.Enabled = _
+            ((editVid.EnforceProfile And (editVid.x264level < 3)) Or _
+            (editVid.EnforceProfile And (editVid.x264level = 3) And _
+             ((numBFrames.Value = 0) Or _
+                (intProfile = 0))) Or _
+            ((Not editVid.EnforceProfile) Or (editVid.x264level = 0))) _
+            And (cboPartitions.Text = "Custom") And chkP8x8.Checked
         If chkP8x8.Checked = False Then chkP4x4.Checked = False
     End Sub
 
@@ -317,7 +323,7 @@ Partial Public Class x264
              ((numBFrames.Value = 0) Or _
                 (intProfile = 0))) Or _
             ((Not editVid.EnforceProfile) Or (editVid.x264level = 0))) _
-            And (cboPartitions.Text = "Custom")
+            And (cboPartitions.Text = "Custom") And chkP8x8.Checked
         lblAdaptive.Enabled = numBFrames.Value > 0
         cboAdaptive.Enabled = numBFrames.Value > 0
         ' B-pyramid needs at least two B-frames. The other B-frame options need at least one.
