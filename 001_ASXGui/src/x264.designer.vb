@@ -1186,7 +1186,7 @@ Partial Class x264
         'numIntra
         '
         Me.numIntra.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.numIntra.Increment = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.numIntra.Increment = New Decimal(New Integer() {1, 0, 0, 0})
         Me.numIntra.Location = New System.Drawing.Point(222, 71)
         Me.numIntra.Name = "numIntra"
         Me.numIntra.Size = New System.Drawing.Size(47, 20)
