@@ -638,6 +638,7 @@ Partial Public Class Edit
     End Sub
 
     Sub Chk1PassCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk1Pass.CheckedChanged, chkCQ.CheckedChanged
+        If Not (chk1Pass.Checked) Then chkCQ.Checked = False
         chkCQ.Visible = chk1Pass.Checked
         numCQ.Visible = chk1Pass.Checked And chkCQ.Checked
         optAutoBitrate.Enabled = Not (chkCQ.Checked)

@@ -236,6 +236,7 @@ Partial Public Class MainForm
     ''' Constant quality is offered with one pass only, and turns off every bitrate control.
     ''' </summary>
     Private Sub chk1Pass_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk1Pass.CheckedChanged, chkCQ.CheckedChanged
+        If Not (chk1Pass.Checked) Then chkCQ.Checked = False
         chkCQ.Visible = chk1Pass.Checked
         numCQ.Visible = chk1Pass.Checked And chkCQ.Checked
         optAutoBitrate.Enabled = Not (chkCQ.Checked)
