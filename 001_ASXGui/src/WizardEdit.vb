@@ -311,6 +311,7 @@ Partial Public Class Wizard
         End Select
         ' This is the inverse of the size formula: (1,427.6 + 128) x 125 x 3,600 is about
         ' 700,000,000 bytes.
+        editVid.TotalABitrate = editVid.OutputABitrate
         editVid.outputfilesize = ((editVid.OutputVBitrate + editVid.TotalABitrate) * 125 * editVid.length)
         'transfer codecs and settings here.
         appendadvanced = editVid
