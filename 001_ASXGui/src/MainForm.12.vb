@@ -14,10 +14,11 @@ Partial Public Class MainForm
         Dim ttt As track
         ttt = edittracklist.Item(currenttrack)
         ' The refresh timer stays off for the whole load. If Profiles.ini is missing, the method
-        ' exits below with the timer still disabled.
+        ' exits below and turns it back on as the end of the load does.
         tmrOutput.Enabled = False
 
         If File.Exists(appdir & "\Profiles.ini") = False Then
+            If File.Exists(editVid.videoinfo) = True Then tmrOutput.Enabled = True
             Exit Sub
         End If
 
