@@ -194,8 +194,10 @@ abort:
 		txtSubtitles.Text = editVid.subtitle
 		chkFastPass1.Checked = editVid.fastpass1
 		chkRemuxVideo.Checked = editVid.remuxvideo
-		chkSample.Checked = editVid.forcesample
-		cboSample.Text = editVid.samplerate
+		If editVid.separatefile = False Then
+			chkSample.Checked = editVid.forcesample
+			cboSample.Text = editVid.samplerate
+		End If
 
 		numCQ.Value = editVid.Quality
 		loaded = True
@@ -302,6 +304,7 @@ abort:
 		End If
 		' After removing the final item, the index moves back onto the new last track.
 		If currenttrack >= edittracklist.Count Then currenttrack = edittracklist.Count - 1
+		lblTrack.Text = currenttrack + 1 & " / " & edittracklist.Count
 		txtAudio.Text = edittracklist.Item(currenttrack).path
 		' With one track left, the job goes back to non-separate audio.
 		If edittracklist.Count = 1 Then editVid.separatefile = False
