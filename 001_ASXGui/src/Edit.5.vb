@@ -216,7 +216,7 @@ Partial Public Class Edit
         If editVid.inputAspect * editVid.inputHeight > editVid.inputWidth Then
             editVid.scaledWidth = editVid.inputAspect * editVid.inputHeight
             editVid.scaledHeight = editVid.inputHeight
-        Else
+        ElseIf editVid.inputAspect > 0 Then
             editVid.scaledHeight = editVid.inputWidth / editVid.inputAspect
             editVid.scaledWidth = editVid.inputWidth
         End If

@@ -161,6 +161,7 @@ Partial Public Class Edit
     Sub OptSeparateCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles optSeparate.CheckedChanged
         txtAudio.Enabled = True
         enterdrop = True
+        If currenttrack < 0 Then currenttrack = 0
         ' Load_Settings leaves the list empty for a job whose audio came from the video.
         If txtAudio.Items.Count = 0 Then txtAudio.Items.Add(edittracklist(currenttrack).path)
         txtAudio.Text = txtAudio.Items.Item(currenttrack)
@@ -211,9 +212,9 @@ Partial Public Class Edit
         Else
             txtAudio.Text = strATrack
             Dim curtrack As track = edittracklist(currenttrack)
-            If editVid.mpgaudio.Length > 6 Then
-                For i = 1 To Len(editVid.mpgaudio) - 6
-                    If Mid(editVid.mpgaudio, i, 6) = "DELAY " Then curtrack.delay = Val(Mid(strATrack, i + 6, Len(strATrack) - i + 5)) / 1000
+            If Len(strATrack) > 6 Then
+                For i = 1 To Len(strATrack) - 6
+                    If Mid(strATrack, i, 6) = "DELAY " Then curtrack.delay = Val(Mid(strATrack, i + 6, Len(strATrack) - i + 5)) / 1000
                 Next
             End If
             edittracklist(currenttrack) = curtrack
@@ -778,9 +779,11 @@ cont:
             End If
             If filetype = 1 Then
                 MainForm.AVSAudio()
-                Dim currenttrack2 As track = edittracklist(track)
-                currenttrack2.avsaudio = (editVid.avsaudio = 1)
-                edittracklist(track) = currenttrack2
+                If track > -1 Then
+                    Dim currenttrack2 As track = edittracklist(track)
+                    currenttrack2.avsaudio = (editVid.avsaudio = 1)
+                    edittracklist(track) = currenttrack2
+                End If
             Else
 
                 Shell("cmd /c mediainfo """ & media & """ ""--Language=file://" & toolDir & "\ASXGui.csv"" > """ & tempDir & "\" & editVid.key & ".audioinfo""", vbHide, True)     'Get media info for audio

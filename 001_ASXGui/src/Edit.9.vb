@@ -917,6 +917,7 @@ skip:
         File.Delete(tempDir & "\crop.avs")
         File.Delete(tempDir & "\crop.avi")
 
+        Try
         sr = File.OpenText(tempDir & "\" & editVid.key & ".cropinfo")
         While (sr.Peek() > -1)
             Application.DoEvents()
@@ -956,9 +957,13 @@ skip:
         sr.Close()
         File.Delete(tempDir & "\" & editVid.key & ".cropinfo")
         editVid.autocropped = True
-        tmrOutput.Enabled = True
-        Enabled = True
-        cropform.Close()
+        Finally
+            If sr IsNot Nothing Then sr.Close()
+            If editVid.autocropped = False Then chkAutoCrop.Checked = False
+            tmrOutput.Enabled = True
+            Enabled = True
+            cropform.Close()
+        End Try
     End Sub
 
 End Class
