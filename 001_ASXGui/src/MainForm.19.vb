@@ -1112,7 +1112,7 @@ Partial Public Class MainForm
 
                     'If completely different sample rates, use largest possible divisor as the new sample rate
                     If count2 = 0 Then count2 = 1
-                    newsampleadj = audiosamplerate * audiosamplerateog / count2
+                    newsampleadj = CLng(audiosamplerate) * audiosamplerateog / count2
 
                     'The forced sample rate is usually not the same as the final sample rate, if large difference.
                     'This will correct it.
@@ -1737,6 +1737,9 @@ Partial Public Class MainForm
         '--------------------------------------------------------------------------------------------------------------------------------------
         'Video Encoding - Pass 1
         '--------------------------------------------------------------------------------------------------------------------------------------
+        If strcmdGo = "Start Encoding" Then
+            GoTo cancelencode
+        End If
         If editVid.remuxvideo = False Then
 
             'Do Video Encoding 

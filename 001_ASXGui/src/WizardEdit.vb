@@ -556,7 +556,7 @@ Partial Public Class Wizard
                         End Select
                     End If
                 Case 3
-                    If Not ((iWidth <= 352 And iHeight <= 480 And fps <= 61.4) Or (iWidth <= 352 And iHeight <= 576 And fps <= 5.1) Or (iWidth <= 720 And iHeight <= 480 And fps <= 30) Or (iWidth <= 720 And iHeight <= 576 And fps <= 25)) Then
+                    If Not ((iWidth <= 352 And iHeight <= 480 And fps <= 61.4) Or (iWidth <= 352 And iHeight <= 576 And fps <= 51.1) Or (iWidth <= 720 And iHeight <= 480 And fps <= 30) Or (iWidth <= 720 And iHeight <= 576 And fps <= 25)) Then
                         Select Case fps
                             Case Is > 61.4
                                 editVid.changefps = True
@@ -1350,7 +1350,7 @@ skipChangeFPSVideo:
                     If intGreatest = 0 Then intGreatest = 1
                     ' intOutputS x intInputS is Integer arithmetic, so the product must fit in an
                     ' Integer. 44100 x 48000 = 2,116,800,000 just fits below 2,147,483,647.
-                    intWs = (intOutputS * intInputS) / intGreatest
+                    intWs = (CLng(intOutputS) * intInputS) / intGreatest
 
                     dblIRatio = intWs / intOutputS
                     boolnoresample = dblIRatio = 1 Or dblIRatio Mod 2 = 0 Or dblIRatio Mod 3 = 0
@@ -1563,7 +1563,7 @@ skipChangeFPSVideo:
                             Case "DTS"
                                 strMuxerLine = "A_DTS, " & Chr(34) & editVid.Video & Chr(34)
                             Case "AAC" 'mpeg2 container
-                                strMuxerLine = "A_DTS, " & Chr(34) & editVid.Video & Chr(34)
+                                strMuxerLine = "A_AAC, " & Chr(34) & editVid.Video & Chr(34)
                             Case "MPEG Audio"
                                 strMuxerLine = "A_MP3, " & Chr(34) & editVid.Video & Chr(34)
                             Case "LPCM"
@@ -1596,7 +1596,7 @@ skipChangeFPSVideo:
                                 Case "DTS"
                                     strMuxerLine = "A_DTS, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
                                 Case "AAC" 'mpeg2 container
-                                    strMuxerLine = "A_DTS, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
+                                    strMuxerLine = "A_AAC, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
                                 Case "MPEG Audio"
                                     strMuxerLine = "A_MP3, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
                                 Case "LPCM"
@@ -1669,7 +1669,7 @@ skipChangeFPSVideo:
         Dim struAR As String
         If editVid.blackbars = True And editVid.MaxSize = True Then
             If editVid.UseOAspect = True Then
-                struAR = " --sar " & Int(editVid.outputWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
+                struAR = " --sar " & Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
             Else
                 struAR = " --sar " & "1:1"
             End If
@@ -1796,7 +1796,7 @@ skipChangeFPSVideo:
         lWrite.WriteLine()
         lWrite.WriteLine()
 
-
+        If strcmdGo = "Start Encoding" Then GoTo Finish
         Dim x264Console As New Process
 
         'define stuff.

@@ -110,9 +110,10 @@ Public Class OpenVideoTests
         CType(Find(form, "cmdAddJob"), Button).PerformClick()
         Dim go As Button = Find(form, "cmdStart")
         go.PerformClick()
-        ' After the error the encode thread still runs pass 1 on the script before it stops.
+        ' After the error the encode thread stops before x264's first pass.
         Dim pass1 As FieldInfo = GetType(MainForm).GetField("strpass1time", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Assert.True(Pump(Function() go.Enabled And CStr(pass1.GetValue(form)) = "FINISHED", 120))
+        Assert.True(Pump(Function() go.Enabled, 120))
+        Assert.Equal("", CStr(pass1.GetValue(form)))
         Assert.Contains(boxes, Function(b) b.StartsWith("An error has been detected in Avisynth.avs:") And b.Contains("syntax error") And b.Contains("broken.avs"))
         form.Dispose()
     End Sub
