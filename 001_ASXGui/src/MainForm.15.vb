@@ -479,7 +479,11 @@ Partial Public Class MainForm
             lblAudioTime.Text = straudiotime
             barAudio.Value = sngaudiobar
             lblFinalTime.Text = strmuxtime
-            barFinal.Value = sngmuxbar
+            If sngmuxbar < muxmax Then
+                barFinal.Value = sngmuxbar
+            Else
+                barFinal.Value = muxmax
+            End If
             lblOutFile.Text = editVid.outfile
             Dim procAbort As New Process
             For Each procAbort In Process.GetProcessesByName("x264")

@@ -307,10 +307,9 @@ Partial Public Class MainForm
                 If i4x4 Then
                     strPartitions = strPartitions + "i4x4"
                 End If
-                ' And binds tighter than Or, so x264level = 0 alone appends p4x4. Otherwise p4x4
-                ' needs an enforced profile and either level below 3, or level 3 with no B-frames
-                ' or enforced Baseline.
-                If p4x4 And (((editVid.x264level = 3 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile))) Or editVid.x264level < 3) And editVid.EnforceProfile) Or editVid.x264level = 0 Then
+                ' p4x4 is appended when checked and either x264level is 0, or the profile is
+                ' enforced with a level below 3, or level 3 with no B-frames or enforced Baseline.
+                If p4x4 And ((((editVid.x264level = 3 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile))) Or editVid.x264level < 3) And editVid.EnforceProfile) Or editVid.x264level = 0) Then
                     strPartitions = strPartitions + ",p4x4"
                 End If
                 If p8x8 Or b8x8 Or i4x4 Or p4x4 Then
@@ -335,7 +334,7 @@ Partial Public Class MainForm
             If i4x4 Then
                 strPartitions = strPartitions + "i4x4"
             End If
-            If p4x4 And (((editVid.x264level = 3 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile))) Or editVid.x264level < 3) And editVid.EnforceProfile) Or editVid.x264level = 0 Then
+            If p4x4 And ((((editVid.x264level = 3 And (bframes = 0 Or (editVid.X264Profile = "Baseline" And editVid.EnforceProfile))) Or editVid.x264level < 3) And editVid.EnforceProfile) Or editVid.x264level = 0) Then
                 strPartitions = strPartitions + ",p4x4"
             End If
             strPartitions = strPartitions + " --no-8x8dct"

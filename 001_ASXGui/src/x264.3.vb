@@ -35,7 +35,7 @@ Partial Public Class x264
         chkADCT.Enabled = CustomPartitions And NumProfile > 1
         chkI8x8.Enabled = CustomPartitions And NumProfile > 1
         chkI4x4.Enabled = CustomPartitions
-        chkP4x4.Enabled = CustomPartitions
+        chkP4x4.Enabled = CustomPartitions And chkP8x8.Checked
         chkP8x8.Enabled = CustomPartitions
         chkB8x8.Enabled = CustomPartitions
     End Sub
