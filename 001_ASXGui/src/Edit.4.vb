@@ -156,10 +156,12 @@ Partial Public Class Edit
         "END" & vbCrLf
         'Check to make sure setting does not alraedy exist
         'SAVE
+        cmdSave.Enabled = False : cboSettings.Enabled = False
+        If File.Exists(appdir & "\Profiles.tmp") Then File.Delete(appdir & "\Profiles.tmp")
         If File.Exists(appdir & "\Profiles.ini") Then File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
         ' The old file has already been renamed to Profiles.tmp, so CreateText starts an empty
-        ' Profiles.ini while the old contents are still readable. File.Move throws if Profiles.tmp
-        ' is already present.
+        ' Profiles.ini while the old contents are still readable. A leftover Profiles.tmp is
+        ' removed first, since File.Move throws if it is already present.
         Dim ws As System.IO.StreamWriter
         ws = File.CreateText(appdir & "\Profiles.ini")
 
@@ -230,6 +232,7 @@ Partial Public Class Edit
             ' than in file order.
             cboSettings.Sorted = True
         End If
+        cmdSave.Enabled = True : cboSettings.Enabled = True
     End Sub
 
     ' MainForm's CmdDelClick on Edit's profile box.
@@ -251,6 +254,7 @@ Partial Public Class Edit
         s = ""
 
         If (IO.File.Exists(appdir & "\Profiles.ini")) Then
+            If IO.File.Exists(appdir & "\Profiles.tmp") Then IO.File.Delete(appdir & "\Profiles.tmp")
             IO.File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
         End If
         outputstream = IO.File.CreateText(appdir & "\Profiles.ini")

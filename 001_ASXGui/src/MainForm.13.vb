@@ -26,7 +26,8 @@ Partial Public Class MainForm
         ' Read and write all data out to temp file except current profile.
         If (IO.File.Exists(appdir & "\Profiles.ini")) Then
             ' The old file is renamed so that a fresh Profiles.ini can be written while the .tmp
-            ' copy is read as the source.
+            ' copy is read as the source. A leftover Profiles.tmp is removed first.
+            If IO.File.Exists(appdir & "\Profiles.tmp") Then IO.File.Delete(appdir & "\Profiles.tmp")
             IO.File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
         End If
         outputstream = IO.File.CreateText(appdir & "\Profiles.ini")

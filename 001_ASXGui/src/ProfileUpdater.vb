@@ -1371,7 +1371,7 @@ Public Class ProfileUpdater
     ''' <summary>
     ''' Replaces the block for prof.Profile in Profiles.ini with a freshly written one. Profiles.ini
     ''' is moved to Profiles.tmp, copied back line by line without the old block, and the new block
-    ''' is appended at the end. Profiles.tmp must not exist beforehand, because File.Move throws
+    ''' is appended at the end. A leftover Profiles.tmp is removed first, because File.Move throws
     ''' when the destination is present. The whole file is rewritten once for each saved profile.
     ''' </summary>
     Sub Profile_save(ByVal prof As video)
@@ -1379,6 +1379,7 @@ Public Class ProfileUpdater
         Dim remove As Integer = 0
 
         If File.Exists(appdir & "\Profiles.ini") Then
+            If File.Exists(appdir & "\Profiles.tmp") Then File.Delete(appdir & "\Profiles.tmp")
             File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
         End If
 

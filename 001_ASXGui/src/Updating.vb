@@ -604,9 +604,10 @@ Public Class Updating
         "END" & vbNewLine
 
         ' The old file is renamed to Profiles.tmp and copied back without this profile's block,
-        ' and the new block is appended last. File.Move throws an IOException if Profiles.tmp
-        ' already exists.
+        ' and the new block is appended last. A leftover Profiles.tmp is removed first, since
+        ' File.Move throws an IOException if it already exists.
         If System.IO.File.Exists(appdir & "\Profiles.ini") Then
+            If System.IO.File.Exists(appdir & "\Profiles.tmp") Then System.IO.File.Delete(appdir & "\Profiles.tmp")
             System.IO.File.Move(appdir & "\Profiles.ini", appdir & "\Profiles.tmp")
         End If
         file = System.IO.File.CreateText(appdir & "\Profiles.ini")
