@@ -248,6 +248,7 @@ Partial Public Class Edit
         If rtn = MsgBoxResult.No Then
             Exit Sub
         End If
+        cmdDel.Enabled = False
 
         t = ""
         z = 0
@@ -289,6 +290,7 @@ Partial Public Class Edit
 
         cboSettings.Items.Clear()
         If (Not IO.File.Exists(appdir & "\Profiles.ini")) Then
+            cmdDel.Enabled = True
             Exit Sub
         End If
         inputstream = IO.File.OpenText(appdir & "\Profiles.ini")
@@ -303,6 +305,7 @@ Partial Public Class Edit
             End If
         Loop
         inputstream.Close()
+        cmdDel.Enabled = True
 
         cboSettings.Sorted = True
         cboSettings.Text = ""
