@@ -110,6 +110,7 @@ Partial Public Class Edit
             decimal1 = Len(editVid.outfile)
             While decimal1 > 1 And dotfound = False
                 decimal1 = decimal1 - 1
+                If Mid(editVid.outfile, decimal1, 1) = "\" Or Mid(editVid.outfile, decimal1, 1) = "/" Then Exit While
                 If Mid(editVid.outfile, decimal1, 1) = "." Then
                     dotfound = True
                 End If
@@ -483,6 +484,7 @@ Partial Public Class Edit
         pos = Len(editVid.outfile)
         While pos > 1 And found = False
             pos -= 1
+            If (Mid(editVid.outfile, pos, 1) = "\" Or Mid(editVid.outfile, pos, 1) = "/") Then Exit While
             If (Mid(editVid.outfile, pos, 1) = ".") Then found = True
         End While
         If found = True Then editVid.outfile = Mid(editVid.outfile, 1, pos - 1)

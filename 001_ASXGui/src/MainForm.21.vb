@@ -623,6 +623,7 @@ Partial Public Class MainForm
             intIndex = Len(editVid.outfile)
             Do Until (intIndex <= 1) Or boolIndex
                 intIndex = intIndex - 1
+                If Mid(editVid.outfile, intIndex, 1) = "\" Or Mid(editVid.outfile, intIndex, 1) = "/" Then Exit Do
                 If Mid(editVid.outfile, intIndex, 1) = "." Then boolIndex = True
             Loop
             If Not boolIndex Then
