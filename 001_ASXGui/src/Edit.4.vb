@@ -35,10 +35,10 @@ Partial Public Class Edit
         IIf(editVid.remuxaudio = True, "Recompressed=  " & CStr(editVid.remuxaudio) & vbCrLf, "") & _
         IIf(editVid.onepass = True, "1Pass=         " & CStr(editVid.onepass) & vbCrLf, "") & _
         IIf(editVid.CQ And editVid.onepass, "CQ=            " & CStr(editVid.CQ) & vbCrLf, "") & _
-        IIf(editVid.Quality > 0 And editVid.CQ And editVid.onepass, "Quality=         " & CStr(editVid.Quality) & vbCrLf, "") & _
+        IIf(editVid.Quality > 0 And editVid.CQ And editVid.onepass, "Quality=         " & editVid.Quality.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.CustomSize = True, "AutoSize=      " & CStr(editVid.CustomSize = False) & vbCrLf, "") & _
         IIf(editVid.UseAspect = True, "Aspect=        " & CStr(editVid.UseAspect) & vbCrLf, "") & _
-        IIf(editVid.AspectRatio <> 1.7777777777777777 And editVid.UseAspect, "Ratio=         " & CStr(editVid.AspectRatio) & vbCrLf, "") & _
+        IIf(editVid.AspectRatio <> 1.7777777777777777 And editVid.UseAspect, "Ratio=         " & editVid.AspectRatio.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.CustomX > 0 And editVid.CustomSize, "CustomX=       " & CStr(editVid.CustomX) & vbCrLf, "") & _
         IIf(editVid.CustomY > 0 And editVid.CustomSize, "CustomY=       " & CStr(editVid.CustomY) & vbCrLf, "") & _
         IIf(editVid.MaxSize = True, "MaxSize=       " & CStr(editVid.MaxSize) & vbCrLf, "") & _
@@ -126,12 +126,12 @@ Partial Public Class Edit
         IIf(editVid.usesubs = True, "UseSubs=       " & CStr(editVid.usesubs) & vbCrLf, "") & _
         IIf(editVid.fastpass1 = True, "FastPass1=     " & CStr(chkFastPass1.Checked) & vbCrLf, "") & _
         IIf(editVid.adaptive <> 1, "Adaptive=      " & CStr(editVid.adaptive) & vbCrLf, "") & _
-        IIf(editVid.psyrd <> 1, "PsyRD=         " & CStr(editVid.psyrd) & vbCrLf, "") & _
+        IIf(editVid.psyrd <> 1, "PsyRD=         " & editVid.psyrd.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.psytrellis > 0, "PsyTrellis=    " & CStr(editVid.psytrellis) & vbCrLf, "") & _
         IIf(editVid.inter <> 21, "Inter=         " & CStr(editVid.inter) & vbCrLf, "") & _
         IIf(editVid.intra <> 11, "Intra=         " & CStr(editVid.intra) & vbCrLf, "") & _
         IIf(editVid.aqmode <> 1, "AQMode=        " & CStr(editVid.aqmode) & vbCrLf, "") & _
-        IIf(editVid.aqstrength <> 1, "AQStrength=    " & CStr(editVid.aqstrength) & vbCrLf, "") & _
+        IIf(editVid.aqstrength <> 1, "AQStrength=    " & editVid.aqstrength.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.remuxvideo = True, "RemuxVideo=    " & CStr(editVid.remuxvideo) & vbCrLf, "") & _
         IIf(editVid.ADirectshow = True, "ADirectshow=   " & CStr(chkADirectshow.Checked) & vbCrLf, "") & _
         IIf(editVid.bluray = True, "Blu-ray=       " & CStr(editVid.bluray) & vbCrLf, "") & _

@@ -57,10 +57,10 @@ Partial Public Class MainForm
         IIf(editVid.remuxaudio = True, "Recompressed=  " & editVid.remuxaudio & vbCrLf, "") & _
         IIf(editVid.onepass = True, "1Pass=         " & editVid.onepass & vbCrLf, "") & _
         IIf(editVid.CQ = True And editVid.onepass = True, "CQ=            " & editVid.CQ & vbCrLf, "") & _
-        IIf(editVid.Quality > 0 And editVid.CQ = True And editVid.onepass = True, "Quality=         " & editVid.Quality & vbCrLf, "") & _
+        IIf(editVid.Quality > 0 And editVid.CQ = True And editVid.onepass = True, "Quality=         " & editVid.Quality.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.CustomSize = True, "AutoSize=      " & (Not editVid.CustomSize) & vbCrLf, "") & _
         IIf(editVid.UseAspect = True, "Aspect=        " & editVid.UseAspect & vbCrLf, "") & _
-        IIf(editVid.AspectRatio <> 16 / 9 And editVid.UseAspect = True, "Ratio=         " & editVid.AspectRatio & vbCrLf, "") & _
+        IIf(editVid.AspectRatio <> 16 / 9 And editVid.UseAspect = True, "Ratio=         " & editVid.AspectRatio.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.CustomX > 0 And editVid.CustomSize = True, "CustomX=       " & editVid.CustomX & vbCrLf, "") & _
         IIf(editVid.CustomY > 0 And editVid.CustomSize = True, "CustomY=       " & editVid.CustomY & vbCrLf, "") & _
         IIf(editVid.MaxSize = True, "MaxSize=       " & editVid.MaxSize & vbCrLf, "") & _
@@ -148,12 +148,12 @@ Partial Public Class MainForm
         IIf(editVid.usesubs = True, "UseSubs=       " & editVid.usesubs & vbCrLf, "") & _
         IIf(editVid.fastpass1 = True, "FastPass1=     " & chkFastPass1.Checked & vbCrLf, "") & _
         IIf(editVid.adaptive <> 1, "Adaptive=      " & editVid.adaptive & vbCrLf, "") & _
-        IIf(editVid.psyrd <> 1, "PsyRD=         " & editVid.psyrd & vbCrLf, "") & _
+        IIf(editVid.psyrd <> 1, "PsyRD=         " & editVid.psyrd.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.psytrellis > 0, "PsyTrellis=    " & editVid.psytrellis & vbCrLf, "") & _
         IIf(editVid.inter <> 21, "Inter=         " & editVid.inter & vbCrLf, "") & _
         IIf(editVid.intra <> 11, "Intra=         " & editVid.intra & vbCrLf, "") & _
         IIf(editVid.aqmode <> 1, "AQMode=        " & editVid.aqmode & vbCrLf, "") & _
-        IIf(editVid.aqstrength <> 1, "AQStrength=    " & editVid.aqstrength & vbCrLf, "") & _
+        IIf(editVid.aqstrength <> 1, "AQStrength=    " & editVid.aqstrength.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
         IIf(editVid.remuxvideo = True, "RemuxVideo=    " & editVid.remuxvideo & vbCrLf, "") & _
         IIf(editVid.ADirectshow = True, "ADirectshow=   " & chkADirectshow.Checked & vbCrLf, "") & _
         IIf(editVid.bluray = True, "Blu-ray=       " & editVid.bluray & vbCrLf, "") & _

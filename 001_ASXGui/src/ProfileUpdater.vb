@@ -1433,7 +1433,7 @@ IIf(prof.iPod And prof.MKV = False, "iPod=          " & CStr(prof.iPod) & vbCrLf
 IIf(prof.remuxaudio = True, "Recompressed=  " & CStr(prof.remuxaudio) & vbCrLf, "") & _
 IIf(prof.onepass = True, "1Pass=         " & CStr(prof.onepass) & vbCrLf, "") & _
 IIf(prof.CQ = True And prof.onepass = True, "CQ=            " & CStr(prof.CQ) & vbCrLf, "") & _
-IIf(prof.Quality > 0 And prof.CQ = True And prof.onepass = True, "Quality=         " & CStr(prof.Quality) & vbCrLf, "") & _
+IIf(prof.Quality > 0 And prof.CQ = True And prof.onepass = True, "Quality=         " & prof.Quality.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
 IIf(prof.CustomSize = True, "AutoSize=      " & CStr(Not prof.CustomSize) & vbCrLf, "") & _
 IIf(prof.UseAspect = True, "Aspect=        " & CStr(prof.UseAspect) & vbCrLf, "") & _
 IIf(prof.AspectRatio <> 16 / 9 And prof.UseAspect = True, "Ratio=         " & prof.AspectRatio.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
@@ -1524,12 +1524,12 @@ IIf(prof.NoAudio = True, "NoAudio=       " & CStr(prof.NoAudio) & vbCrLf, "") & 
 IIf(prof.usesubs = True, "UseSubs=       " & CStr(prof.usesubs) & vbCrLf, "") & _
 IIf(prof.fastpass1 = True, "FastPass1=     " & CStr(prof.fastpass1) & vbCrLf, "") & _
 IIf(prof.adaptive <> 1, "Adaptive=      " & CStr(prof.adaptive) & vbCrLf, "") & _
-IIf(prof.psyrd <> 1, "PsyRD=         " & CStr(prof.psyrd) & vbCrLf, "") & _
+IIf(prof.psyrd <> 1, "PsyRD=         " & prof.psyrd.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
 IIf(prof.psytrellis > 0, "PsyTrellis=    " & CStr(prof.psytrellis) & vbCrLf, "") & _
 IIf(prof.inter <> 21, "Inter=         " & CStr(prof.inter) & vbCrLf, "") & _
 IIf(prof.intra <> 11, "Intra=         " & CStr(prof.intra) & vbCrLf, "") & _
 IIf(prof.aqmode <> 1, "AQMode=        " & CStr(prof.aqmode) & vbCrLf, "") & _
-IIf(prof.aqstrength <> 1, "AQStrength=    " & CStr(prof.aqstrength) & vbCrLf, "") & _
+IIf(prof.aqstrength <> 1, "AQStrength=    " & prof.aqstrength.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbCrLf, "") & _
 IIf(prof.remuxvideo = True, "RemuxVideo=    " & CStr(prof.remuxvideo) & vbCrLf, "") & _
 IIf(prof.ADirectshow = True, "ADirectshow=   " & CStr(prof.ADirectshow) & vbCrLf, "") & _
 IIf(prof.bluray = True, "Blu-ray=       " & CStr(prof.bluray) & vbCrLf, "") & _

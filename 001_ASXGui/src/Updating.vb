@@ -483,10 +483,10 @@ Public Class Updating
         IIf(editVid.remuxaudio = True, "Recompressed=  " & editVid.remuxaudio & vbNewLine, "") & _
         IIf(editVid.onepass = True, "1Pass=         " & editVid.onepass & vbNewLine, "") & _
         IIf(((editVid.CQ = True) And (editVid.onepass = True)), "CQ=            " & editVid.CQ & vbNewLine, "") & _
-        IIf((editVid.Quality > 0) And (editVid.CQ = True) And (editVid.onepass = True), "Quality=         " & editVid.Quality & vbNewLine, "") & _
+        IIf((editVid.Quality > 0) And (editVid.CQ = True) And (editVid.onepass = True), "Quality=         " & editVid.Quality.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbNewLine, "") & _
         IIf(editVid.CustomSize = True, "AutoSize=      " & (editVid.CustomSize = False) & vbNewLine, "") & _
         IIf(editVid.UseAspect = True, "Aspect=        " & editVid.UseAspect & vbNewLine, "") & _
-        IIf((editVid.AspectRatio <> 16 / 9) And (editVid.UseAspect = True), "Ratio=         " & editVid.AspectRatio & vbNewLine, "") & _
+        IIf((editVid.AspectRatio <> 16 / 9) And (editVid.UseAspect = True), "Ratio=         " & editVid.AspectRatio.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbNewLine, "") & _
         IIf((editVid.CustomX > 0) And (editVid.CustomSize = True), "CustomX=       " & editVid.CustomX & vbNewLine, "") & _
         IIf((editVid.CustomY > 0) And (editVid.CustomSize = True), "CustomY=       " & editVid.CustomY & vbNewLine, "") & _
         IIf(editVid.MaxSize = True, "MaxSize=       " & editVid.MaxSize & vbNewLine, "") & _
@@ -574,12 +574,12 @@ Public Class Updating
         IIf(editVid.usesubs = True, "UseSubs=       " & editVid.usesubs & vbNewLine, "") & _
         IIf(editVid.fastpass1 = True, "FastPass1=     " & editVid.fastpass1 & vbNewLine, "") & _
         IIf(editVid.adaptive <> 1, "Adaptive=      " & editVid.adaptive & vbNewLine, "") & _
-        IIf(editVid.psyrd <> 1, "PsyRD=         " & editVid.psyrd & vbNewLine, "") & _
+        IIf(editVid.psyrd <> 1, "PsyRD=         " & editVid.psyrd.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbNewLine, "") & _
         IIf(editVid.psytrellis > 0, "PsyTrellis=    " & editVid.psytrellis & vbNewLine, "") & _
         IIf(editVid.inter <> 21, "Inter=         " & editVid.inter & vbNewLine, "") & _
         IIf(editVid.intra <> 11, "Intra=         " & editVid.intra & vbNewLine, "") & _
         IIf(editVid.aqmode <> 1, "AQMode=        " & editVid.aqmode & vbNewLine, "") & _
-        IIf(editVid.aqstrength <> 1, "AQStrength=    " & editVid.aqstrength & vbNewLine, "") & _
+        IIf(editVid.aqstrength <> 1, "AQStrength=    " & editVid.aqstrength.ToString(System.Globalization.CultureInfo.InvariantCulture) & vbNewLine, "") & _
         IIf(editVid.remuxvideo = True, "RemuxVideo=    " & editVid.remuxvideo & vbNewLine, "") & _
         IIf(editVid.ADirectshow = True, "ADirectshow=   " & editVid.ADirectshow & vbNewLine, "") & _
         IIf(editVid.bluray = True, "Blu-ray=       " & editVid.bluray & vbNewLine, "") & _
