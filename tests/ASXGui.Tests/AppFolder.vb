@@ -39,8 +39,9 @@ Public Module AppFolder
         Environment.SetEnvironmentVariable("PATH", Tools & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
-    ''' <summary>What a new process starts with: no windows, no open log, a new Wizard.</summary>
+    ''' <summary>What a new process starts with: no windows, no open log, the start window hidden until the start shows it, a new Wizard.</summary>
     Public Sub NewProcess()
+        visibility = False
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             f.Dispose()
         Next
