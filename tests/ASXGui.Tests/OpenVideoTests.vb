@@ -31,6 +31,10 @@ Public Class OpenVideoTests
     Public Sub DroppedClipFillsInputAndOutputInfo()
         AppFolder.Reset()
         Dim form As MainForm = Start()
+        ' A file with no picture has no aspect ratio to scale by; it still opens.
+        Dim tone As String = MakeClip("tone.mka", extra:="-vn -c:a ac3")
+        Drop(form, tone)
+        Assert.Equal("Matroska|" & tone, Info(form, "lblVFormat", "txtVideo"))
         Dim clip As String = MakeClip("clip.mkv", extra:="-c:a ac3 -ac 6")
         Drop(form, clip)
         Assert.Equal("Matroska / AVC|640  x 360|25.000 FPS|AC-3|6 channels|448 Kbps", Info(form, "lblVFormat", "lblResolution", "lblFPS", "lblAFormat", "lblChannels", "lblABitrate"))

@@ -110,11 +110,14 @@ Public Class ProfileToolsTests
         export.cboSettings.SetItemChecked(2, True)
         Dim target As String = Path.Combine(Work, "mine.ini")
         export.txtFile.Text = target
-        Dim boxes As List(Of String) = AnswerBoxes(DialogResult.OK)
+        Dim boxes As List(Of String) = AnswerBoxes(DialogResult.OK, 2)
         export.cmdExport.PerformClick()
         Assert.Equal("Profiles exported successfully:" & vbCrLf & vbCrLf & "Film" & vbCrLf & "Web" & vbCrLf & vbCrLf & target, boxes(0))
         Dim written As String() = File.ReadAllLines(target).Where(Function(l) l <> "").ToArray()
         Assert.Equal(Saved("Film").Concat(Saved("Web")), written)
+        ' The export empties the path box, so pressing Export again reports the missing path.
+        export.cmdExport.PerformClick()
+        Assert.Equal(2, boxes.Count)
 
         export.optText.Checked = True
         export.cmdExport.PerformClick()

@@ -5,7 +5,8 @@ Imports ASXGui
 Public Class WizardTests
 
     Private ReadOnly Profiles As String() = {"Profile=Default", "END", "Profile=MKV", "MP4=           False", "1Pass=         True", "END",
-        "Profile=Blu-ray", "MP4=           False", "Blu-ray=       True", "END", "Profile=Crop", "CustomCrop=    True", "CropL=         700", "END"}
+        "Profile=Blu-ray", "MP4=           False", "Blu-ray=       True", "END", "Profile=Crop", "CustomCrop=    True", "CropL=         700", "END",
+        "Profile=48k", "ForceSample=   True", "SampleRate=    48000", "END"}
 
     ''' <summary>Starts the program in the Wizard as a new process would, with the profiles above.</summary>
     Private Sub Start(Optional ByVal shutdown As String = "Do Nothing")
@@ -198,6 +199,14 @@ Public Class WizardTests
         Assert.InRange(Val(streams(2)), 1.9, 2.2)
         Dim m2ts As String = Directory.GetFiles(videoList(1).outfile, "*.m2ts", SearchOption.AllDirectories).Single()
         Assert.Equal(New String() {"h264,720,576", "ac3"}, Probe(m2ts).Take(2).ToArray())
+        ' 96 kHz sound brought down to a forced 48 kHz.
+        Click("cmdPage1")
+        Click("cmdClear")
+        profile.SelectedItem = "48k"
+        Drop(MakeClip("hi.avi", extra:="-c:a pcm_s16le -ar 96000"))
+        Encode()
+        Assert.Equal(New String() {"hi.avi|Done"}, Rows())
+        Assert.Equal("aac", Probe(videoList(0).outfile)(1).Split(","c)(0))
     End Sub
 
     <Fact>
