@@ -10,7 +10,7 @@ Partial Public Class Edit
     ''' </summary>
     Public Sub TmrOutputTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrOutput.Tick
         Dim decode As Boolean
-        Dim downloadsite As String
+        Dim total As String
         Dim tmptrack As track
         ' Multiplies only the video bitrate in the size formulas.
         Dim second As Long = 1
@@ -432,18 +432,18 @@ Partial Public Class Edit
                     lblOChannels.Text = CStr(editVid.outputChannels) & " channels"
                 End If
             End If
-            ' The total is added only when there are several tracks. downloadsite is assigned only
+            ' The total is added only when there are several tracks. total is assigned only
             ' in separate-file mode.
             If editVid.separatefile Then
                 If edittracklist.Count > 1 Then
-                    downloadsite = " (" & editVid.TotalABitrate & " kbps total)"
+                    total = " (" & editVid.TotalABitrate & " kbps total)"
                 Else
-                    downloadsite = ""
+                    total = ""
                 End If
             End If
             If lblAFormat.Text <> "" Then
                 If editVid.separatefile Then
-                    lblOABitrate.Text = edittracklist(currenttrack).outputbitrate & " kbps" & downloadsite
+                    lblOABitrate.Text = edittracklist(currenttrack).outputbitrate & " kbps" & total
                 Else
                     lblOABitrate.Text = editVid.OutputABitrate & " kbps"
                 End If
@@ -703,27 +703,27 @@ Partial Public Class Edit
                     Case Is >= 1000 * 1000
                         lblOVBitrate.Text = Math.Round(editVid.OutputVBitrate / 1000000, 2) & " Gbps"
                 End Select
-                Dim bpp As Double
-                Dim samethingverificationdumbassbullshitcheck As Integer
+                Dim baselineadjustment As Double
+                Dim onepassadjustment As Integer
                 Dim outsize As Single
                 ' Resolution is derived from the bitrate only when the size is automatic and the
                 ' box is not being filled by upscaling.
                 If Not editVid.CustomSize And Not editVid.NoResize And Not (editVid.MaxSize And editVid.upscale) Then
-                    bpp = 1
+                    baselineadjustment = 1
                     ' The baseline profile raises the bitrate needed for a given size by this
                     ' factor.
-                    If editVid.EnforceProfile And editVid.X264Profile.ToLower = "baseline" Then bpp = 1.215
+                    If editVid.EnforceProfile And editVid.X264Profile.ToLower = "baseline" Then baselineadjustment = 1.215
                     ' One-pass is counted as twice the pixels per second.
                     If editVid.onepass Then
-                        samethingverificationdumbassbullshitcheck = 2
+                        onepassadjustment = 2
                     Else
-                        samethingverificationdumbassbullshitcheck = 1
+                        onepassadjustment = 1
                     End If
 
-                    ' Height predicted from bitrate. With bpp 1 this inverts the bitrate formula,
+                    ' Height predicted from bitrate. With baseline factor 1 this inverts the bitrate formula,
                     ' since 21.5443 is 100^(2/3). Example: 3,325 kbps, 16:9, 25 fps, factor 1
                     ' gives about 720, so 1280 x 720.
-                    outsize = 21.5443 * Math.Sqrt(editVid.OutputVBitrate) * (editVid.OutputVBitrate * bpp) ^ (1 / 6) / (Math.Sqrt(editVid.outputAspect) * Math.Sqrt(editVid.outputfps) * Math.Sqrt(samethingverificationdumbassbullshitcheck) * Math.Sqrt(bpp))
+                    outsize = 21.5443 * Math.Sqrt(editVid.OutputVBitrate) * (editVid.OutputVBitrate * baselineadjustment) ^ (1 / 6) / (Math.Sqrt(editVid.outputAspect) * Math.Sqrt(editVid.outputfps) * Math.Sqrt(onepassadjustment) * Math.Sqrt(baselineadjustment))
 
                     editVid.outputWidth = editVid.outputAspect * outsize
                     editVid.outputHeight = outsize
@@ -740,22 +740,22 @@ Partial Public Class Edit
                     editVid.outputHeight = Math.Round(editVid.outputHeight / 16 + 0.001, 0) * 16
                 End If
             Else
-                Dim bpp As Double
-                Dim samethingverificationdumbassbullshitcheck As Integer
-                bpp = 1
-                If editVid.EnforceProfile And editVid.X264Profile.ToLower = "baseline" Then bpp = 1.215
+                Dim baselineadjustment As Double
+                Dim onepassadjustment As Integer
+                baselineadjustment = 1
+                If editVid.EnforceProfile And editVid.X264Profile.ToLower = "baseline" Then baselineadjustment = 1.215
                 If editVid.onepass Then
-                    samethingverificationdumbassbullshitcheck = 2
+                    onepassadjustment = 2
                 Else
-                    samethingverificationdumbassbullshitcheck = 1
+                    onepassadjustment = 1
                 End If
                 If Not (editVid.MaxSize And editVid.blackbars) Then
                     ' Bitrate grows with the 3/4 power of pixels per second. Example: 1280 x 720
-                    ' at 25 fps, factor 1, bpp 1 gives about 3,325 kbps. A factor of 2 for
+                    ' at 25 fps, factor 1, baseline factor 1 gives about 3,325 kbps. A factor of 2 for
                     ' one-pass multiplies the result by about 1.68.
-                    editVid.OutputVBitrate = ((editVid.outputWidth * editVid.outputHeight * editVid.outputfps * samethingverificationdumbassbullshitcheck) ^ (3 / 4)) * 0.01 * bpp
+                    editVid.OutputVBitrate = ((editVid.outputWidth * editVid.outputHeight * editVid.outputfps * onepassadjustment) ^ (3 / 4)) * 0.01 * baselineadjustment
                 Else
-                    editVid.OutputVBitrate = ((editVid.MaxWidth * editVid.MaxHeight * editVid.outputfps * samethingverificationdumbassbullshitcheck) ^ (3 / 4)) * 0.01 * bpp
+                    editVid.OutputVBitrate = ((editVid.MaxWidth * editVid.MaxHeight * editVid.outputfps * onepassadjustment) ^ (3 / 4)) * 0.01 * baselineadjustment
                 End If
                 If editVid.usemaxrate And editVid.maxbitrate < editVid.OutputVBitrate Then editVid.OutputVBitrate = editVid.maxbitrate
 
@@ -814,18 +814,18 @@ Partial Public Class Edit
                 Case Is >= (1024 * 1024 * 1024) : lblOSize.Text = Math.Round(editVid.outputfilesize / (1024 * 1024 * 1024), 2) & " GiB"
             End Select
             If Not editVid.CustomSize And Not editVid.NoResize And Not (editVid.MaxSize And editVid.upscale) Then
-                Dim bpp As Double
-                Dim samethingverificationdumbassbullshitcheck As Integer
+                Dim baselineadjustment As Double
+                Dim onepassadjustment As Integer
                 Dim outsize As Single
-                bpp = 1
-                If editVid.EnforceProfile And editVid.X264Profile.ToLower = "baseline" Then bpp = 1.215
+                baselineadjustment = 1
+                If editVid.EnforceProfile And editVid.X264Profile.ToLower = "baseline" Then baselineadjustment = 1.215
                 If editVid.onepass Then
-                    samethingverificationdumbassbullshitcheck = 2
+                    onepassadjustment = 2
                 Else
-                    samethingverificationdumbassbullshitcheck = 1
+                    onepassadjustment = 1
                 End If
 
-                outsize = 21.5443 * Math.Sqrt(editVid.OutputVBitrate) * (editVid.OutputVBitrate * bpp) ^ (1 / 6) / (Math.Sqrt(editVid.outputAspect) * Math.Sqrt(editVid.outputfps) * Math.Sqrt(samethingverificationdumbassbullshitcheck) * Math.Sqrt(bpp))
+                outsize = 21.5443 * Math.Sqrt(editVid.OutputVBitrate) * (editVid.OutputVBitrate * baselineadjustment) ^ (1 / 6) / (Math.Sqrt(editVid.outputAspect) * Math.Sqrt(editVid.outputfps) * Math.Sqrt(onepassadjustment) * Math.Sqrt(baselineadjustment))
 
                 editVid.outputWidth = editVid.outputAspect * outsize
                 editVid.outputHeight = outsize
