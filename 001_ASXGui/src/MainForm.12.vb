@@ -9,7 +9,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Sub CboSettingsSelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSettings.SelectedIndexChanged
         Dim tempcount, xcount, position As Integer
-        Dim a, current, varrr As String
+        Dim a, current, value As String
         Dim sr As StreamReader
         Dim ttt As track
         ttt = edittracklist.Item(currenttrack)
@@ -62,59 +62,59 @@ Partial Public Class MainForm
             ' earlier value.
             If tempcount = 1 And Len(a) > 15 Then
 
-                varrr = Microsoft.VisualBasic.Mid(a, 16, Len(a) - 15)
+                value = Microsoft.VisualBasic.Mid(a, 16, Len(a) - 15)
 
                 Select Case Microsoft.VisualBasic.Mid(a, 1, 15)
                     ' This flag is inverted: MP4=True means MKV is False.
                     Case "MP4=           "
-                        If varrr = "True" Then
+                        If value = "True" Then
                             editVid.MKV = False
                         Else
                             editVid.MKV = True
                         End If
 
                     Case "iPod=          "
-                        editVid.iPod = varrr
+                        editVid.iPod = value
 
                     Case "Recompressed=  "
-                        editVid.remuxaudio = varrr
+                        editVid.remuxaudio = value
                         ' With separate audio files, audio keys are also written to the current
                         ' track. The loop after reading sets the same fields on every track again
                         ' from editVid.
                         If editVid.separatefile = True Then
-                            ttt.remux = varrr
+                            ttt.remux = value
                             edittracklist.Item(currenttrack) = ttt
                         End If
 
                     Case "1Pass=         "
-                        editVid.onepass = varrr
+                        editVid.onepass = value
 
                     Case "CQ=            "
-                        editVid.CQ = varrr
+                        editVid.CQ = value
 
                     ' Quant and Quality both set Quality, so whichever comes later in the section
                     ' wins.
                     Case "Quant=         "
                         ' Val reads only the leading number and gives 0 for non-numeric text.
-                        editVid.Quality = Val(varrr)
+                        editVid.Quality = Val(value)
 
                     Case "Quality=       "
-                        editVid.Quality = Val(varrr)
+                        editVid.Quality = Val(value)
 
                     Case "AutoSize=      "
-                        If varrr = "True" Then
+                        If value = "True" Then
                             editVid.CustomSize = False
                         Else
                             editVid.CustomSize = True
                         End If
 
                     Case "Aspect=        "
-                        editVid.UseAspect = varrr
+                        editVid.UseAspect = value
 
                     ' Both ":" and "/" spellings of 16:9 and 4:3 are accepted. Any other text goes
                     ' through Val, so "1.85" gives 1.85 and "2.35:1" gives 2.35.
                     Case "Ratio=         "
-                        Select Case varrr
+                        Select Case value
                             Case "16:9"
                                 editVid.AspectRatio = 16 / 9
                             Case "16/9"
@@ -124,41 +124,41 @@ Partial Public Class MainForm
                             Case "4/3"
                                 editVid.AspectRatio = 4 / 3
                             Case Else
-                                editVid.AspectRatio = Val(varrr)
+                                editVid.AspectRatio = Val(value)
                         End Select
 
                     Case "CustomX=       "
-                        editVid.CustomX = varrr
+                        editVid.CustomX = value
 
                     Case "CustomY=       "
-                        editVid.CustomY = varrr
+                        editVid.CustomY = value
 
                     Case "MaxSize=       "
-                        editVid.MaxSize = varrr
+                        editVid.MaxSize = value
 
                     Case "MaxX=          "
-                        editVid.MaxX = varrr
+                        editVid.MaxX = value
 
                     Case "MaxY=          "
-                        editVid.MaxY = varrr
+                        editVid.MaxY = value
 
                     Case "AutoCrop=      "
-                        editVid.autocrop = varrr
+                        editVid.autocrop = value
 
                     Case "CustomCrop=    "
-                        editVid.CustomCrop = varrr
+                        editVid.CustomCrop = value
 
                     Case "CropL=         "
-                        editVid.CropL = varrr
+                        editVid.CropL = value
 
                     Case "CropT=         "
-                        editVid.CropT = varrr
+                        editVid.CropT = value
 
                     Case "CropR=         "
-                        editVid.CropR = varrr
+                        editVid.CropR = value
 
                     Case "CropB=         "
-                        editVid.CropB = varrr
+                        editVid.CropB = value
 
                     ' An existing Deinterlace=True is kept when the video is marked interlaced.
                     ' Lines are applied in file order, so this test sees the profile's Interlaced
@@ -170,61 +170,61 @@ Partial Public Class MainForm
 
                         End If
 
-                        editVid.Deinterlace = varrr
+                        editVid.Deinterlace = value
 
                     Case "Double=        "
-                        editVid.DoubleFPS = varrr
+                        editVid.DoubleFPS = value
 
                     Case "FieldOrder=    "
-                        editVid.fieldorder = varrr
+                        editVid.fieldorder = value
 
                     Case "AutoBitrate=   "
-                        If varrr = "True" Then
+                        If value = "True" Then
                             editVid.CustomBitrate = False
                         Else
                             editVid.CustomBitrate = True
                         End If
 
                     Case "CustomABitrate="
-                        editVid.CustomABitrate = varrr
+                        editVid.CustomABitrate = value
                         If editVid.separatefile = True Then
-                            ttt.custombitrate = varrr
+                            ttt.custombitrate = value
                             edittracklist.Item(currenttrack) = ttt
                         End If
 
                     Case "ABitrate=      "
-                        editVid.ABitrate = varrr
+                        editVid.ABitrate = value
                         If editVid.separatefile = True Then
-                            ttt.bitrate = varrr
+                            ttt.bitrate = value
                             edittracklist.Item(currenttrack) = ttt
                         End If
 
                     Case "VBitrate=      "
-                        editVid.VBitrate = varrr
+                        editVid.VBitrate = value
 
                     Case "Downmix=       "
-                        editVid.Downmix = varrr
+                        editVid.Downmix = value
 
                     Case "EnforceProfile="
-                        editVid.EnforceProfile = varrr
+                        editVid.EnforceProfile = value
 
                     Case "X264Profile=   "
-                        editVid.X264Profile = varrr
+                        editVid.X264Profile = value
 
                     Case "Level=         "
-                        editVid.x264level = varrr
+                        editVid.x264level = value
 
                     Case "UseMaxRate=    "
-                        editVid.usemaxrate = varrr
+                        editVid.usemaxrate = value
 
                     Case "MaxRate=       "
-                        editVid.maxbitrate = varrr
+                        editVid.maxbitrate = value
 
                     Case "TargetSize=    "
-                        editVid.usetargetsize = varrr
+                        editVid.usetargetsize = value
 
                     Case "FileSize=      "
-                        editVid.filesize = varrr
+                        editVid.filesize = value
 
                     ' An existing changefps=True is kept when film is set. The FPS value on the
                     ' next key is still applied.
@@ -234,187 +234,187 @@ Partial Public Class MainForm
 
                         End If
 
-                        editVid.changefps = varrr
+                        editVid.changefps = value
 
                     Case "FPS=           "
-                        editVid.customfps = varrr
+                        editVid.customfps = value
 
                     Case "Bytes=         "
-                        editVid.filesizebytes = varrr
+                        editVid.filesizebytes = value
 
                     Case "Deblocking=    "
-                        editVid.deblocking = varrr
+                        editVid.deblocking = value
 
                     Case "Strength=      "
-                        editVid.strength = varrr
+                        editVid.strength = value
 
                     Case "Thresh=        "
-                        editVid.thresh = varrr
+                        editVid.thresh = value
 
                     Case "Buffer=        "
-                        editVid.buffer = varrr
+                        editVid.buffer = value
 
                     Case "IBuffer=       "
-                        editVid.ibuffer = varrr
+                        editVid.ibuffer = value
 
                     Case "Variance=      "
-                        editVid.variance = varrr
+                        editVid.variance = value
 
                     Case "QC=            "
-                        editVid.QC = varrr
+                        editVid.QC = value
 
                     Case "Blur=          "
-                        editVid.blur = varrr
+                        editVid.blur = value
 
                     Case "BlurQ=         "
-                        editVid.blurq = varrr
+                        editVid.blurq = value
 
                     Case "Chroma=        "
-                        editVid.chroma = varrr
+                        editVid.chroma = value
 
                     Case "Range=         "
-                        editVid.range = varrr
+                        editVid.range = value
 
                     Case "Scene=         "
-                        editVid.scene = varrr
+                        editVid.scene = value
 
                     Case "Algorithm=     "
-                        editVid.algorithm = varrr
+                        editVid.algorithm = value
 
                     Case "Subpixel=      "
-                        editVid.subpixel = varrr
+                        editVid.subpixel = value
 
                     Case "Stats=         "
-                        editVid.stats = varrr
+                        editVid.stats = value
 
                     Case "MinQ=          "
-                        editVid.minQ = varrr
+                        editVid.minQ = value
 
                     Case "MaxQ=          "
-                        editVid.maxQ = varrr
+                        editVid.maxQ = value
 
                     Case "MaxQD=         "
-                        editVid.MaxQD = varrr
+                        editVid.MaxQD = value
 
                     Case "IandP=         "
-                        editVid.iandp = varrr
+                        editVid.iandp = value
 
                     Case "PandB=         "
-                        editVid.pandb = varrr
+                        editVid.pandb = value
 
                     Case "ChromaQP=      "
-                        editVid.chromaQP = varrr
+                        editVid.chromaQP = value
 
                     Case "BFrames=       "
-                        editVid.bframes = varrr
+                        editVid.bframes = value
 
                     ' Both boolean and numeric values are accepted. True maps to 2, False to 0,
                     ' and anything else is parsed with Val.
                     Case "Pyramid=       "
-                        Select Case varrr
+                        Select Case value
                             Case "True"
                                 editVid.pyramid = 2
                             Case "False"
                                 editVid.pyramid = 0
                             Case Else
-                                editVid.pyramid = Val(varrr)
+                                editVid.pyramid = Val(value)
                         End Select
 
                     Case "RDO=           "
-                        editVid.rdo = varrr
+                        editVid.rdo = value
 
                     Case "Weighted=      "
-                        editVid.weighted = varrr
+                        editVid.weighted = value
 
                     Case "Bidirectional= "
-                        editVid.bidirectional = varrr
+                        editVid.bidirectional = value
 
                     Case "BMode=         "
-                        editVid.bmode = varrr
+                        editVid.bmode = value
 
                     Case "Bias=          "
-                        editVid.bias = varrr
+                        editVid.bias = value
 
                     Case "ADCT=          "
-                        editVid.adct = varrr
+                        editVid.adct = value
 
                     Case "i4x4=          "
-                        editVid.i4x4 = varrr
+                        editVid.i4x4 = value
 
                     Case "p4x4=          "
-                        editVid.p4x4 = varrr
+                        editVid.p4x4 = value
 
                     Case "i8x8=          "
-                        editVid.i8x8 = varrr
+                        editVid.i8x8 = value
 
                     Case "p8x8=          "
-                        editVid.p8x8 = varrr
+                        editVid.p8x8 = value
 
                     Case "b8x8=          "
-                        editVid.b8x8 = varrr
+                        editVid.b8x8 = value
 
                     Case "PNSR=          "
-                        editVid.pnsr = varrr
+                        editVid.pnsr = value
 
                     Case "SSIM=          "
-                        editVid.ssim = varrr
+                        editVid.ssim = value
 
                     Case "Interlaced=    "
-                        editVid.interlaced = varrr
+                        editVid.interlaced = value
 
                     Case "Keyframe=      "
-                        editVid.keyframe = varrr
+                        editVid.keyframe = value
 
                     Case "GOP=           "
-                        editVid.gop = varrr
+                        editVid.gop = value
 
                     Case "Noise=         "
-                        editVid.noise = varrr
+                        editVid.noise = value
 
                     Case "Threads=       "
-                        editVid.threads = varrr
+                        editVid.threads = value
 
                     Case "Trellis=       "
-                        editVid.trellis = varrr
+                        editVid.trellis = value
 
                     Case "RefFrames=     "
-                        editVid.refframes = varrr
+                        editVid.refframes = value
 
                     Case "Mixed=         "
-                        editVid.mixed = varrr
+                        editVid.mixed = value
 
                     Case "CABAC=         "
-                        editVid.cabac = varrr
+                        editVid.cabac = value
 
                     Case "DCT=           "
-                        editVid.dct = varrr
+                        editVid.dct = value
 
                     Case "PSkip=         "
-                        editVid.pskip = varrr
+                        editVid.pskip = value
 
                     Case "Directshow=    "
-                        editVid.directshow = varrr
+                        editVid.directshow = value
 
                     Case "Upscale=       "
-                        editVid.upscale = varrr
+                        editVid.upscale = value
 
                     Case "AAC=           "
-                        editVid.AAC = varrr
+                        editVid.AAC = value
                         If editVid.separatefile = True Then
-                            ttt.AAC = varrr
+                            ttt.AAC = value
                             edittracklist.Item(currenttrack) = ttt
                         End If
 
                     Case "BlackBars=     "
-                        editVid.blackbars = varrr
+                        editVid.blackbars = value
 
                     Case "UseOAspect=    "
-                        editVid.UseOAspect = varrr
+                        editVid.UseOAspect = value
 
                     ' This uses the same parsing as Ratio: named 16:9 and 4:3 in either spelling,
                     ' otherwise Val.
                     Case "OAspect=       "
-                        Select Case varrr
+                        Select Case value
                             Case "16:9"
                                 editVid.OAspect = 16 / 9
                             Case "16/9"
@@ -424,116 +424,116 @@ Partial Public Class MainForm
                             Case "4/3"
                                 editVid.OAspect = 4 / 3
                             Case Else
-                                editVid.OAspect = Val(varrr)
+                                editVid.OAspect = Val(value)
                         End Select
 
                     Case "NoResize=      "
-                        editVid.NoResize = varrr
+                        editVid.NoResize = value
 
                     Case "NoAudio=       "
-                        editVid.NoAudio = varrr
+                        editVid.NoAudio = value
 
                     Case "UseSubs=       "
-                        editVid.usesubs = varrr
+                        editVid.usesubs = value
 
                     Case "FastPass1=     "
-                        editVid.fastpass1 = varrr
+                        editVid.fastpass1 = value
 
                     Case "Adaptive=      "
                         ' True maps to 1, False to 0, and anything else is parsed with Val.
-                        Select Case varrr
+                        Select Case value
                             Case "True"
                                 editVid.adaptive = 1
                             Case "False"
                                 editVid.adaptive = 0
                             Case Else
-                                editVid.adaptive = Val(varrr)
+                                editVid.adaptive = Val(value)
                         End Select
 
                     Case "PsyRD=         "
-                        editVid.psyrd = Val(varrr)
+                        editVid.psyrd = Val(value)
 
                     Case "PsyTrellis=    "
-                        editVid.psytrellis = Val(varrr)
+                        editVid.psytrellis = Val(value)
 
                     Case "Inter=         "
-                        editVid.inter = Val(varrr)
+                        editVid.inter = Val(value)
 
                     Case "Intra=         "
-                        editVid.intra = Val(varrr)
+                        editVid.intra = Val(value)
 
                     Case "AQMode=        "
-                        editVid.aqmode = Val(varrr)
+                        editVid.aqmode = Val(value)
 
                     Case "AQStrength=    "
-                        editVid.aqstrength = Val(varrr)
+                        editVid.aqstrength = Val(value)
 
                     Case "RemuxVideo=    "
-                        editVid.remuxvideo = varrr
+                        editVid.remuxvideo = value
 
                     Case "ADirectshow=   "
-                        editVid.ADirectshow = varrr
+                        editVid.ADirectshow = value
                         If editVid.separatefile = True Then
-                            ttt.directshow = varrr
+                            ttt.directshow = value
                             edittracklist.Item(currenttrack) = ttt
                         End If
 
                     Case "Blu-ray=       "
-                        editVid.bluray = varrr
+                        editVid.bluray = value
 
                     Case "AACMode=       "
-                        editVid.AACMode = Val(varrr)
+                        editVid.AACMode = Val(value)
 
                     Case "FullRange=     "
-                        editVid.fullrange = varrr
+                        editVid.fullrange = value
 
                     Case "ForceSample=   "
-                        editVid.forcesample = varrr
+                        editVid.forcesample = value
 
                     Case "SampleRate=    "
-                        editVid.samplerate = Val(varrr)
+                        editVid.samplerate = Val(value)
 
                     Case "Partitions=    "
-                        editVid.partitions = varrr
+                        editVid.partitions = value
 
                     Case "Lookahead=     "
-                        editVid.lookahead = Val(varrr)
+                        editVid.lookahead = Val(value)
 
                     Case "MBTree=        "
-                        editVid.mbtree = varrr
+                        editVid.mbtree = value
 
                     Case "NoPsycho=      "
-                        editVid.psychovisual = varrr
+                        editVid.psychovisual = value
 
                     Case "Preset=        "
-                        editVid.preset = Val(varrr)
+                        editVid.preset = Val(value)
 
                     Case "Tuning=        "
-                        editVid.tuning = varrr
+                        editVid.tuning = value
 
                     Case "CustomCMD=     "
-                        editVid.custom = varrr
+                        editVid.custom = value
 
                     Case "Slices=        "
-                        editVid.slices = Val(varrr)
+                        editVid.slices = Val(value)
 
                     Case "MaxSlices=     "
-                        editVid.maxslice = Val(varrr)
+                        editVid.maxslice = Val(value)
 
                     Case "MaxSliceMbs=   "
-                        editVid.maxslicembs = Val(varrr)
+                        editVid.maxslicembs = Val(value)
 
                     Case "WeightP=       "
-                        editVid.weightp = Val(varrr)
+                        editVid.weightp = Val(value)
 
                     Case "SceneCut=      "
-                        editVid.scenecut = varrr
+                        editVid.scenecut = value
 
                     Case "AUD=           "
-                        editVid.aud = varrr
+                        editVid.aud = value
 
                     Case "NAL-HRD=       "
-                        editVid.nalhrd = varrr
+                        editVid.nalhrd = value
 
                 End Select
 

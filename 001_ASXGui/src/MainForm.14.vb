@@ -21,7 +21,7 @@ Partial Public Class MainForm
         Dim isprofile As Integer = 0
         Dim strNextLine As String
         Dim profilename As String
-        Dim profilearr As String
+        Dim value As String
         Dim LTVer As Integer = 140
         'Load from Default Profile
         Do While objIniFile.Peek() > -1
@@ -61,7 +61,7 @@ Partial Public Class MainForm
             ' keeps its current value.
             If isdefault = 1 And Len(strNextLine) > 15 Then
                 ' Example: "Quality=       20" gives the key "Quality=       " and the value "20".
-                profilearr = Mid(strNextLine, 16, Len(strNextLine) - 15)
+                value = Mid(strNextLine, 16, Len(strNextLine) - 15)
 
                 ' With Option Strict Off, the string value is converted implicitly to the type of
                 ' the target property. "True" and "False" become Booleans, and a non-numeric
@@ -71,56 +71,56 @@ Partial Public Class MainForm
                     Case "MP4=           "
                         ' MP4=True means not MKV. Only the exact text "True" counts. Any other
                         ' value, including "true", selects MKV.
-                        If profilearr = "True" Then
+                        If value = "True" Then
                             editVid.MKV = False
                         Else
                             editVid.MKV = True
                         End If
                         Exit Select
                     Case "iPod=          "
-                        editVid.iPod = profilearr
+                        editVid.iPod = value
                         Exit Select
                     Case "Recompressed=  "
                         ' Recompressed is an audio setting, so it also goes into the current track
                         ' when audio is kept as a separate file.
-                        editVid.remuxaudio = profilearr
+                        editVid.remuxaudio = value
                         If editVid.separatefile = True Then
-                            td.remux = profilearr
+                            td.remux = value
                             edittracklist(currenttrack) = td
                         End If
                         Exit Select
                     Case "1Pass=         "
-                        editVid.onepass = profilearr
+                        editVid.onepass = value
                         Exit Select
                     Case "CQ=            "
-                        editVid.CQ = profilearr
+                        editVid.CQ = value
                         Exit Select
                     ' Quant and Quality both set editVid.Quality. Whichever line comes later in
                     ' the section wins.
                     Case "Quant=         "
-                        editVid.Quality = Val(profilearr)
+                        editVid.Quality = Val(value)
                         Exit Select
                     Case "Quality=       "
-                        editVid.Quality = Val(profilearr)
+                        editVid.Quality = Val(value)
                         Exit Select
                     Case "AutoSize=      "
                         ' The stored flag is inverted. AutoSize=True turns CustomSize off, and any
                         ' value other than the exact "True" turns it on.
-                        If profilearr = "True" Then
+                        If value = "True" Then
                             editVid.CustomSize = False
                         Else
                             editVid.CustomSize = True
                         End If
                         Exit Select
                     Case "Aspect=        "
-                        editVid.UseAspect = profilearr
+                        editVid.UseAspect = value
                         Exit Select
                     Case "Ratio=         "
                         ' The two common ratios are accepted in either the ":" or "/" form.
                         ' Anything else goes through Val, which reads the leading number with a
                         ' period as the decimal separator in every culture. So "1.85" gives 1.85,
                         ' "2.35:1" gives 2.35, and a value with no leading number gives 0.
-                        Select Case profilearr
+                        Select Case value
                             Case "16:9"
                                 editVid.AspectRatio = 16 / 9
                                 Exit Select
@@ -134,44 +134,44 @@ Partial Public Class MainForm
                                 editVid.AspectRatio = 4 / 3
                                 Exit Select
                             Case Else
-                                editVid.AspectRatio = Val(profilearr)
+                                editVid.AspectRatio = Val(value)
                                 Exit Select
                         End Select
 
 
                         Exit Select
                     Case "CustomX=       "
-                        editVid.CustomX = profilearr
+                        editVid.CustomX = value
                         Exit Select
                     Case "CustomY=       "
-                        editVid.CustomY = profilearr
+                        editVid.CustomY = value
                         Exit Select
                     Case "MaxSize=       "
-                        editVid.MaxSize = profilearr
+                        editVid.MaxSize = value
                         Exit Select
                     Case "MaxX=          "
-                        editVid.MaxX = profilearr
+                        editVid.MaxX = value
                         Exit Select
                     Case "MaxY=          "
-                        editVid.MaxY = profilearr
+                        editVid.MaxY = value
                         Exit Select
                     Case "AutoCrop=      "
-                        editVid.autocrop = profilearr
+                        editVid.autocrop = value
                         Exit Select
                     Case "CustomCrop=    "
-                        editVid.CustomCrop = profilearr
+                        editVid.CustomCrop = value
                         Exit Select
                     Case "CropL=         "
-                        editVid.CropL = profilearr
+                        editVid.CropL = value
                         Exit Select
                     Case "CropT=         "
-                        editVid.CropT = profilearr
+                        editVid.CropT = value
                         Exit Select
                     Case "CropR=         "
-                        editVid.CropR = profilearr
+                        editVid.CropR = value
                         Exit Select
                     Case "CropB=         "
-                        editVid.CropB = profilearr
+                        editVid.CropB = value
                         Exit Select
                     Case "Deinterlace=   "
                         ' The profile value is not applied when the job is already interlaced and
@@ -179,18 +179,18 @@ Partial Public Class MainForm
                         ' is read at this moment, so an Interlaced= line placed earlier in the
                         ' section changes the outcome.
                         If Not (editVid.interlaced And editVid.Deinterlace) Then
-                            editVid.Deinterlace = profilearr
+                            editVid.Deinterlace = value
                         End If
                         Exit Select
                     Case "Double=        "
-                        editVid.DoubleFPS = profilearr
+                        editVid.DoubleFPS = value
                         Exit Select
                     Case "FieldOrder=    "
-                        editVid.fieldorder = profilearr
+                        editVid.fieldorder = value
                         Exit Select
                     Case "AutoBitrate=   "
                         ' Inverted like AutoSize. Only the exact "True" turns CustomBitrate off.
-                        If profilearr = "True" Then
+                        If value = "True" Then
                             editVid.CustomBitrate = False
                         Else
                             editVid.CustomBitrate = True
@@ -199,48 +199,48 @@ Partial Public Class MainForm
                     Case "CustomABitrate="
                         ' The audio bitrate settings apply both to the job and to the current
                         ' track when audio is kept as a separate file.
-                        editVid.CustomABitrate = profilearr
+                        editVid.CustomABitrate = value
 
 
                         If editVid.separatefile = True Then
-                            td.custombitrate = profilearr
+                            td.custombitrate = value
                             edittracklist(currenttrack) = td
                         End If
                         Exit Select
 
                     Case "ABitrate=      "
-                        editVid.ABitrate = profilearr
+                        editVid.ABitrate = value
                         If editVid.separatefile = True Then
-                            td.bitrate = profilearr
+                            td.bitrate = value
                             edittracklist(currenttrack) = td
                         End If
                         Exit Select
                     Case "VBitrate=      "
-                        editVid.VBitrate = profilearr
+                        editVid.VBitrate = value
                         Exit Select
                     Case "Downmix=       "
-                        editVid.Downmix = profilearr
+                        editVid.Downmix = value
                         Exit Select
                     Case "EnforceProfile="
-                        editVid.EnforceProfile = profilearr
+                        editVid.EnforceProfile = value
                         Exit Select
                     Case "X264Profile=   "
-                        editVid.X264Profile = profilearr
+                        editVid.X264Profile = value
                         Exit Select
                     Case "Level=         "
-                        editVid.x264level = profilearr
+                        editVid.x264level = value
                         Exit Select
                     Case "UseMaxRate=    "
-                        editVid.usemaxrate = profilearr
+                        editVid.usemaxrate = value
                         Exit Select
                     Case "MaxRate=       "
-                        editVid.maxbitrate = profilearr
+                        editVid.maxbitrate = value
                         Exit Select
                     Case "TargetSize=    "
-                        editVid.usetargetsize = profilearr
+                        editVid.usetargetsize = value
                         Exit Select
                     Case "FileSize=      "
-                        editVid.filesize = profilearr
+                        editVid.filesize = value
                         Exit Select
                     Case "ChangeFPS=     "
                         ' The profile value is not applied when the job is marked film and
@@ -248,85 +248,85 @@ Partial Public Class MainForm
                         ' Deinterlace, the result depends on the current editVid state when this
                         ' line is read.
                         If Not (editVid.film And editVid.changefps) Then
-                            editVid.changefps = profilearr
+                            editVid.changefps = value
                         End If
                         Exit Select
                     Case "FPS=           "
-                        editVid.customfps = profilearr
+                        editVid.customfps = value
                         Exit Select
                     Case "Bytes=         "
-                        editVid.filesizebytes = profilearr
+                        editVid.filesizebytes = value
                         Exit Select
                     Case "Deblocking=    "
-                        editVid.deblocking = profilearr
+                        editVid.deblocking = value
                         Exit Select
                     Case "Strength=      "
-                        editVid.strength = profilearr
+                        editVid.strength = value
                         Exit Select
                     Case "Thresh=        "
-                        editVid.thresh = profilearr
+                        editVid.thresh = value
                         Exit Select
                     Case "Buffer=        "
-                        editVid.buffer = profilearr
+                        editVid.buffer = value
                         Exit Select
                     Case "IBuffer=       "
-                        editVid.ibuffer = profilearr
+                        editVid.ibuffer = value
                         Exit Select
                     Case "Variance=      "
-                        editVid.variance = profilearr
+                        editVid.variance = value
                         Exit Select
                     Case "QC=            "
-                        editVid.QC = profilearr
+                        editVid.QC = value
                         Exit Select
                     Case "Blur=          "
-                        editVid.blur = profilearr
+                        editVid.blur = value
                         Exit Select
                     Case "BlurQ=         "
-                        editVid.blurq = profilearr
+                        editVid.blurq = value
                         Exit Select
                     Case "Chroma=        "
-                        editVid.chroma = profilearr
+                        editVid.chroma = value
                         Exit Select
                     Case "Range=         "
-                        editVid.range = profilearr
+                        editVid.range = value
                         Exit Select
                     Case "Scene=         "
-                        editVid.scene = profilearr
+                        editVid.scene = value
                         Exit Select
                     Case "Algorithm=     "
-                        editVid.algorithm = profilearr
+                        editVid.algorithm = value
                         Exit Select
                     Case "Subpixel=      "
-                        editVid.subpixel = profilearr
+                        editVid.subpixel = value
                         Exit Select
                     Case "Stats=         "
-                        editVid.stats = profilearr
+                        editVid.stats = value
                         Exit Select
                     Case "MinQ=          "
-                        editVid.minQ = profilearr
+                        editVid.minQ = value
                         Exit Select
                     Case "MaxQ=          "
-                        editVid.maxQ = profilearr
+                        editVid.maxQ = value
                         Exit Select
                     Case "MaxQD=         "
-                        editVid.MaxQD = profilearr
+                        editVid.MaxQD = value
                         Exit Select
                     Case "IandP=         "
-                        editVid.iandp = profilearr
+                        editVid.iandp = value
                         Exit Select
                     Case "PandB=         "
-                        editVid.pandb = profilearr
+                        editVid.pandb = value
                         Exit Select
                     Case "ChromaQP=      "
-                        editVid.chromaQP = profilearr
+                        editVid.chromaQP = value
                         Exit Select
                     Case "BFrames=       "
-                        editVid.bframes = profilearr
+                        editVid.bframes = value
                         Exit Select
                     Case "Pyramid=       "
                         ' Accepts either a Boolean or a number. True maps to 2, False maps to 0,
                         ' and anything else goes through Val, for example "1" gives 1.
-                        Select Case profilearr
+                        Select Case value
                             Case "True"
                                 editVid.pyramid = 2
                                 Exit Select
@@ -334,105 +334,105 @@ Partial Public Class MainForm
                                 editVid.pyramid = 0
                                 Exit Select
                             Case Else
-                                editVid.pyramid = Val(profilearr)
+                                editVid.pyramid = Val(value)
                                 Exit Select
                         End Select
 
                         Exit Select
                     Case "RDO=           "
-                        editVid.rdo = profilearr
+                        editVid.rdo = value
                         Exit Select
                     Case "Weighted=      "
-                        editVid.weighted = profilearr
+                        editVid.weighted = value
                         Exit Select
                     Case "Bidirectional= "
-                        editVid.bidirectional = profilearr
+                        editVid.bidirectional = value
                         Exit Select
                     Case "BMode=         "
-                        editVid.bmode = profilearr
+                        editVid.bmode = value
                         Exit Select
                     Case "Bias=          "
-                        editVid.bias = profilearr
+                        editVid.bias = value
                         Exit Select
                     Case "ADCT=          "
-                        editVid.adct = profilearr
+                        editVid.adct = value
                         Exit Select
                     Case "i4x4=          "
-                        editVid.i4x4 = profilearr
+                        editVid.i4x4 = value
                         Exit Select
                     Case "p4x4=          "
-                        editVid.p4x4 = profilearr
+                        editVid.p4x4 = value
                         Exit Select
                     Case "i8x8=          "
-                        editVid.i8x8 = profilearr
+                        editVid.i8x8 = value
                         Exit Select
                     Case "p8x8=          "
-                        editVid.p8x8 = profilearr
+                        editVid.p8x8 = value
                         Exit Select
                     Case "b8x8=          "
-                        editVid.b8x8 = profilearr
+                        editVid.b8x8 = value
                         Exit Select
                     Case "PNSR=          "
-                        editVid.pnsr = profilearr
+                        editVid.pnsr = value
                         Exit Select
                     Case "SSIM=          "
-                        editVid.ssim = profilearr
+                        editVid.ssim = value
                         Exit Select
                     Case "Interlaced=    "
-                        editVid.interlaced = profilearr
+                        editVid.interlaced = value
                         Exit Select
                     Case "Keyframe=      "
-                        editVid.keyframe = profilearr
+                        editVid.keyframe = value
                         Exit Select
                     Case "GOP=           "
-                        editVid.gop = profilearr
+                        editVid.gop = value
                         Exit Select
                     Case "Noise=         "
-                        editVid.noise = profilearr
+                        editVid.noise = value
                         Exit Select
                     Case "Threads=       "
-                        editVid.threads = profilearr
+                        editVid.threads = value
                         Exit Select
                     Case "Trellis=       "
-                        editVid.trellis = profilearr
+                        editVid.trellis = value
                         Exit Select
                     Case "RefFrames=     "
-                        editVid.refframes = profilearr
+                        editVid.refframes = value
                         Exit Select
                     Case "Mixed=         "
-                        editVid.mixed = profilearr
+                        editVid.mixed = value
                         Exit Select
                     Case "CABAC=         "
-                        editVid.cabac = profilearr
+                        editVid.cabac = value
                         Exit Select
                     Case "DCT=           "
-                        editVid.dct = profilearr
+                        editVid.dct = value
                         Exit Select
                     Case "PSkip=         "
-                        editVid.pskip = profilearr
+                        editVid.pskip = value
                         Exit Select
                     Case "Directshow=    "
-                        editVid.directshow = profilearr
+                        editVid.directshow = value
                         Exit Select
                     Case "Upscale=       "
-                        editVid.upscale = profilearr
+                        editVid.upscale = value
                         Exit Select
                     Case "AAC=           "
-                        editVid.AAC = profilearr
+                        editVid.AAC = value
                         ' Mirrored into the current track, as with the other audio settings.
                         If editVid.separatefile = True Then
-                            td.AAC = profilearr
+                            td.AAC = value
                             edittracklist(currenttrack) = td
                         End If
                         Exit Select
                     Case "BlackBars=     "
-                        editVid.blackbars = profilearr
+                        editVid.blackbars = value
                         Exit Select
                     Case "UseOAspect=    "
-                        editVid.UseOAspect = profilearr
+                        editVid.UseOAspect = value
                         Exit Select
                     Case "OAspect=       "
-                        Select Case profilearr
+                        Select Case value
                             Case "16:9"
                                 editVid.OAspect = 16 / 9
                                 Exit Select
@@ -446,27 +446,27 @@ Partial Public Class MainForm
                                 editVid.OAspect = 4 / 3
                                 Exit Select
                             Case Else
-                                editVid.OAspect = Val(profilearr)
+                                editVid.OAspect = Val(value)
                                 Exit Select
                         End Select
 
                         Exit Select
                     Case "NoResize=      "
-                        editVid.NoResize = profilearr
+                        editVid.NoResize = value
                         Exit Select
                     Case "NoAudio=       "
-                        editVid.NoAudio = profilearr
+                        editVid.NoAudio = value
                         Exit Select
                     Case "UseSubs=       "
-                        editVid.usesubs = profilearr
+                        editVid.usesubs = value
                         Exit Select
                     Case "FastPass1=     "
-                        editVid.fastpass1 = profilearr
+                        editVid.fastpass1 = value
                         Exit Select
                     Case "Adaptive=      "
                         ' Accepts either a Boolean or a number. True maps to 1, False maps to 0,
                         ' and anything else goes through Val.
-                        Select Case profilearr
+                        Select Case value
                             Case "True"
                                 editVid.adaptive = 1
                                 Exit Select
@@ -474,97 +474,97 @@ Partial Public Class MainForm
                                 editVid.adaptive = 0
                                 Exit Select
                             Case Else
-                                editVid.adaptive = Val(profilearr)
+                                editVid.adaptive = Val(value)
                                 Exit Select
                         End Select
 
                         Exit Select
                     Case "PsyRD=         "
-                        editVid.psyrd = Val(profilearr)
+                        editVid.psyrd = Val(value)
                         Exit Select
                     Case "PsyTrellis=    "
-                        editVid.psytrellis = Val(profilearr)
+                        editVid.psytrellis = Val(value)
                         Exit Select
                     Case "Inter=         "
-                        editVid.inter = Val(profilearr)
+                        editVid.inter = Val(value)
                         Exit Select
                     Case "Intra=         "
-                        editVid.intra = Val(profilearr)
+                        editVid.intra = Val(value)
                         Exit Select
                     Case "AQMode=        "
-                        editVid.aqmode = Val(profilearr)
+                        editVid.aqmode = Val(value)
                         Exit Select
                     Case "AQStrength=    "
-                        editVid.aqstrength = Val(profilearr)
+                        editVid.aqstrength = Val(value)
                         Exit Select
                     Case "RemuxVideo=    "
-                        editVid.remuxvideo = profilearr
+                        editVid.remuxvideo = value
                         Exit Select
                     Case "ADirectshow=   "
-                        editVid.ADirectshow = profilearr
+                        editVid.ADirectshow = value
                         ' The profile's audio Directshow setting goes to the job, and into the
                         ' current track's own directshow field.
                         If editVid.separatefile = True Then
-                            td.directshow = profilearr
+                            td.directshow = value
                             edittracklist(currenttrack) = td
                         End If
                         Exit Select
                     Case "Blu-ray=       "
-                        editVid.bluray = profilearr
+                        editVid.bluray = value
                         Exit Select
                     Case "AACMode=       "
-                        editVid.AACMode = Val(profilearr)
+                        editVid.AACMode = Val(value)
                         Exit Select
                     Case "FullRange=     "
-                        editVid.fullrange = profilearr
+                        editVid.fullrange = value
                         Exit Select
                     Case "ForceSample=   "
-                        editVid.forcesample = profilearr
+                        editVid.forcesample = value
                         Exit Select
                     Case "SampleRate=    "
-                        editVid.samplerate = Val(profilearr)
+                        editVid.samplerate = Val(value)
                         Exit Select
                     Case "Partitions=    "
-                        editVid.partitions = profilearr
+                        editVid.partitions = value
                         Exit Select
                     Case "Lookahead=     "
-                        editVid.lookahead = Val(profilearr)
+                        editVid.lookahead = Val(value)
                         Exit Select
                     Case "MBTree=        "
-                        editVid.mbtree = profilearr
+                        editVid.mbtree = value
                         Exit Select
                     Case "NoPsycho=      "
-                        editVid.psychovisual = profilearr
+                        editVid.psychovisual = value
                         Exit Select
                     Case "Preset=        "
-                        editVid.preset = Val(profilearr)
+                        editVid.preset = Val(value)
                         Exit Select
                     Case "Tuning=        "
-                        editVid.tuning = profilearr
+                        editVid.tuning = value
                         Exit Select
                     Case "CustomCMD=     "
-                        editVid.custom = profilearr
+                        editVid.custom = value
                         Exit Select
                     Case "Slices=        "
-                        editVid.slices = Val(profilearr)
+                        editVid.slices = Val(value)
                         Exit Select
                     Case "MaxSlices=     "
-                        editVid.maxslice = Val(profilearr)
+                        editVid.maxslice = Val(value)
                         Exit Select
                     Case "MaxSliceMbs=   "
-                        editVid.maxslicembs = Val(profilearr)
+                        editVid.maxslicembs = Val(value)
                         Exit Select
                     Case "WeightP=       "
-                        editVid.weightp = Val(profilearr)
+                        editVid.weightp = Val(value)
                         Exit Select
                     Case "SceneCut=      "
-                        editVid.scenecut = profilearr
+                        editVid.scenecut = value
                         Exit Select
                     Case "AUD=           "
-                        editVid.aud = profilearr
+                        editVid.aud = value
                         Exit Select
                     Case "NAL-HRD=       "
-                        editVid.nalhrd = profilearr
+                        editVid.nalhrd = value
                         Exit Select
                 End Select
             End If

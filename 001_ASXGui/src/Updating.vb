@@ -65,7 +65,7 @@ Public Class Updating
         sr = System.IO.File.OpenText(appdir & "\Profiles.ini")
         Dim strLine As String
         Dim thisprofile As String
-        Dim match As String
+        Dim value As String
         Dim n As Integer = 0
         Dim t As Integer = 0
         Dim leftPart As String
@@ -86,14 +86,14 @@ Public Class Updating
             ' padding matches no case and is ignored, as are Version= and the Profile= line. Lines
             ' of 15 characters or fewer carry no value and are skipped.
             If t = 1 And Len(strLine) > 15 Then
-                match = Mid(strLine, 16, Len(strLine) - 15)
+                value = Mid(strLine, 16, Len(strLine) - 15)
                 leftPart = Mid(strLine, 1, 15)
                 Select Case leftPart
                     ' MP4, AutoSize and AutoBitrate are stored as the opposite of MKV, CustomSize
                     ' and CustomBitrate. Any text other than exactly True, for example "true",
                     ' sets the flag.
                     Case "MP4=           "
-                        If match = "True" Then
+                        If value = "True" Then
                             editVid.MKV = False
                         Else
                             editVid.MKV = True
@@ -102,34 +102,34 @@ Public Class Updating
                         ' Keys assigned straight from match rely on implicit conversion from text
                         ' to the field's type. Text that won't convert throws InvalidCastException
                         ' and ends the update.
-                        editVid.iPod = match
+                        editVid.iPod = value
                     Case "Recompressed=  " 'Recompressed
-                        editVid.remuxaudio = match
+                        editVid.remuxaudio = value
                     Case "1Pass=         "
-                        editVid.onepass = match
+                        editVid.onepass = value
                     Case "CQ=            "
-                        editVid.CQ = match
+                        editVid.CQ = value
                     Case "Quant=         "
-                        editVid.Quality = Val(match)
+                        editVid.Quality = Val(value)
                     ' Quant= and Quality= both set Quality, but Profile_save writes only Quality=.
                     ' Val skips leading spaces, so a value written with more padding than 15
                     ' columns, as the saved Quality line is, still parses.
                     Case "Quality=       "
-                        editVid.Quality = Val(match)
+                        editVid.Quality = Val(value)
                     Case "AutoSize=      "
-                        If match = "True" Then
+                        If value = "True" Then
                             editVid.CustomSize = False
                         Else
                             editVid.CustomSize = True
                         End If
                     Case "Aspect=        "
-                        editVid.UseAspect = match
+                        editVid.UseAspect = value
                     Case "Ratio=         "
                         ' Val stops at the first character it can't read, so "16:9" would give 16;
                         ' that is why the four ratio spellings are matched first. Other text goes
                         ' through Val, so "1.85" gives 1.85. Profile_save writes the ratio back as
                         ' a plain number, so 4:3 returns as 1.33333333333333.
-                        Select Case match
+                        Select Case value
                             Case "16:9"
                                 editVid.AspectRatio = 16 / 9
                             Case "16/9"
@@ -139,236 +139,236 @@ Public Class Updating
                             Case "4/3"
                                 editVid.AspectRatio = 4 / 3
                             Case Else
-                                editVid.AspectRatio = Val(match)
+                                editVid.AspectRatio = Val(value)
                         End Select
                     Case "CustomX=       "
-                        editVid.CustomX = match
+                        editVid.CustomX = value
                     Case "CustomY=       "
-                        editVid.CustomY = match
+                        editVid.CustomY = value
                     Case "MaxSize=       "
-                        editVid.MaxSize = match
+                        editVid.MaxSize = value
                     Case "MaxX=          "
-                        editVid.MaxX = match
+                        editVid.MaxX = value
                     Case "MaxY=          "
-                        editVid.MaxY = match
+                        editVid.MaxY = value
                     Case "AutoCrop=      "
-                        editVid.autocrop = match
+                        editVid.autocrop = value
                     Case "CustomCrop=    "
-                        editVid.CustomCrop = match
+                        editVid.CustomCrop = value
                     Case "CropL=         "
-                        editVid.CropL = match
+                        editVid.CropL = value
                     Case "CropT=         "
-                        editVid.CropT = match
+                        editVid.CropT = value
                     Case "CropR=         "
-                        editVid.CropR = match
+                        editVid.CropR = value
                     Case "CropB=         "
-                        editVid.CropB = match
+                        editVid.CropB = value
                     Case "Deinterlace=   "
-                        editVid.Deinterlace = match
+                        editVid.Deinterlace = value
                     Case "Double=        "
-                        editVid.DoubleFPS = match
+                        editVid.DoubleFPS = value
                     Case "FieldOrder=    "
-                        editVid.fieldorder = match
+                        editVid.fieldorder = value
                     Case "AutoBitrate=   "
-                        If match = "True" Then
+                        If value = "True" Then
                             editVid.CustomBitrate = False
                         Else
                             editVid.CustomBitrate = True
                         End If
                     Case "CustomABitrate="
-                        editVid.CustomABitrate = match
+                        editVid.CustomABitrate = value
                     Case "ABitrate=      "
-                        editVid.ABitrate = match
+                        editVid.ABitrate = value
                     Case "VBitrate=      "
-                        editVid.VBitrate = match
+                        editVid.VBitrate = value
                     Case "Downmix=       "
-                        editVid.Downmix = match
+                        editVid.Downmix = value
                     Case "EnforceProfile="
-                        editVid.EnforceProfile = match
+                        editVid.EnforceProfile = value
                     Case "X264Profile=   "
-                        editVid.X264Profile = match
+                        editVid.X264Profile = value
                     Case "Level=         "
-                        editVid.x264level = match
+                        editVid.x264level = value
                     Case "UseMaxRate=    "
-                        editVid.usemaxrate = match
+                        editVid.usemaxrate = value
                     Case "MaxRate=       "
-                        editVid.maxbitrate = match
+                        editVid.maxbitrate = value
                     Case "TargetSize=    "
-                        editVid.usetargetsize = match
+                        editVid.usetargetsize = value
                     Case "FileSize=      "
-                        editVid.filesize = match
+                        editVid.filesize = value
                     Case "ChangeFPS=     "
-                        editVid.changefps = match
+                        editVid.changefps = value
                     Case "FPS=           "
-                        editVid.customfps = match
+                        editVid.customfps = value
                     Case "Bytes=         "
-                        editVid.filesizebytes = match
+                        editVid.filesizebytes = value
                     ' From here on, most encoder keys also set a same-named variable outside
                     ' editVid. Set_defaults does not reset those variables, so after the update
                     ' loop each holds the value from the last profile that contained its key.
                     Case "Deblocking=    "
-                        editVid.deblocking = match
-                        deblocking = match
+                        editVid.deblocking = value
+                        deblocking = value
                     Case "Strength=      "
-                        editVid.strength = match
-                        strength = Val(match)
+                        editVid.strength = value
+                        strength = Val(value)
                     Case "Thresh=        "
-                        editVid.thresh = match
-                        thresh = Val(match)
+                        editVid.thresh = value
+                        thresh = Val(value)
                     Case "Buffer=        "
-                        editVid.buffer = match
-                        buffer = match
+                        editVid.buffer = value
+                        buffer = value
                     Case "IBuffer=       "
-                        editVid.ibuffer = match
-                        ibuffer = Val(match)
+                        editVid.ibuffer = value
+                        ibuffer = Val(value)
                     Case "Variance=      "
-                        editVid.variance = match
-                        variance = Val(match)
+                        editVid.variance = value
+                        variance = Val(value)
                     Case "QC=            "
-                        editVid.QC = match
-                        QC = Val(match)
+                        editVid.QC = value
+                        QC = Val(value)
                     Case "Blur=          "
-                        editVid.blur = match
-                        blur = Val(match)
+                        editVid.blur = value
+                        blur = Val(value)
                     Case "BlurQ=         "
-                        editVid.blurq = match
-                        blurq = Val(match)
+                        editVid.blurq = value
+                        blurq = Val(value)
                     Case "Chroma=        "
-                        editVid.chroma = match
-                        chroma = match
+                        editVid.chroma = value
+                        chroma = value
                     Case "Range=         "
-                        editVid.range = match
-                        range = Val(match)
+                        editVid.range = value
+                        range = Val(value)
                     Case "Scene=         "
-                        editVid.scene = match
-                        scene = Val(match)
+                        editVid.scene = value
+                        scene = Val(value)
                     Case "Algorithm=     "
-                        editVid.algorithm = match
-                        algorithm = Val(match)
+                        editVid.algorithm = value
+                        algorithm = Val(value)
                     Case "Subpixel=      "
-                        editVid.subpixel = match
-                        subpixel = Val(match)
+                        editVid.subpixel = value
+                        subpixel = Val(value)
                     Case "Stats=         "
-                        editVid.stats = match
-                        stats = match
+                        editVid.stats = value
+                        stats = value
                     Case "MinQ=          "
-                        editVid.minQ = match
-                        minQ = Val(match)
+                        editVid.minQ = value
+                        minQ = Val(value)
                     Case "MaxQ=          "
-                        editVid.maxQ = match
-                        maxQ = Val(match)
+                        editVid.maxQ = value
+                        maxQ = Val(value)
                     Case "MaxQD=         "
-                        editVid.MaxQD = match
-                        MaxQD = Val(match)
+                        editVid.MaxQD = value
+                        MaxQD = Val(value)
                     Case "IandP=         "
-                        editVid.iandp = match
-                        iandp = Val(match)
+                        editVid.iandp = value
+                        iandp = Val(value)
                     Case "PandB=         "
-                        editVid.pandb = match
-                        pandb = Val(match)
+                        editVid.pandb = value
+                        pandb = Val(value)
                     Case "ChromaQP=      "
-                        editVid.chromaQP = match
-                        chromaQP = Val(match)
+                        editVid.chromaQP = value
+                        chromaQP = Val(value)
                     Case "BFrames=       "
-                        editVid.bframes = match
-                        bframes = Val(match)
+                        editVid.bframes = value
+                        bframes = Val(value)
                     Case "Pyramid=       "
                         ' The words True and False are also accepted here and map to 2 and 0. The
                         ' outside variable is copied after conversion, so it gets the number too.
                         ' Adaptive below does the same with 1 and 0.
-                        Select Case match
+                        Select Case value
                             Case "True"
                                 editVid.pyramid = 2
                             Case "False"
                                 editVid.pyramid = 0
                             Case Else
-                                editVid.pyramid = Val(match)
+                                editVid.pyramid = Val(value)
                         End Select
                         pyramid = editVid.pyramid
                     Case "RDO=           "
-                        editVid.rdo = match
-                        rdo = match
+                        editVid.rdo = value
+                        rdo = value
                     Case "Weighted=      "
-                        editVid.weighted = match
-                        weighted = match
+                        editVid.weighted = value
+                        weighted = value
                     Case "Bidirectional= "
-                        editVid.bidirectional = match
-                        bidirectional = match
+                        editVid.bidirectional = value
+                        bidirectional = value
                     Case "BMode=         "
-                        editVid.bmode = match
-                        bmode = Val(match)
+                        editVid.bmode = value
+                        bmode = Val(value)
                     Case "Bias=          "
-                        editVid.bias = match
-                        bias = Val(match)
+                        editVid.bias = value
+                        bias = Val(value)
                     Case "ADCT=          "
-                        editVid.adct = match
-                        adct = match
+                        editVid.adct = value
+                        adct = value
                     Case "i4x4=          "
-                        editVid.i4x4 = match
-                        i4x4 = match
+                        editVid.i4x4 = value
+                        i4x4 = value
                     Case "p4x4=          "
-                        editVid.p4x4 = match
-                        p4x4 = match
+                        editVid.p4x4 = value
+                        p4x4 = value
                     Case "i8x8=          "
-                        editVid.i8x8 = match
-                        i8x8 = match
+                        editVid.i8x8 = value
+                        i8x8 = value
                     Case "p8x8=          "
-                        editVid.p8x8 = match
-                        p8x8 = match
+                        editVid.p8x8 = value
+                        p8x8 = value
                     Case "b8x8=          "
-                        editVid.b8x8 = match
-                        b8x8 = match
+                        editVid.b8x8 = value
+                        b8x8 = value
                     Case "PNSR=          "
-                        editVid.pnsr = match
-                        pnsr = match
+                        editVid.pnsr = value
+                        pnsr = value
                     Case "SSIM=          "
-                        editVid.ssim = match
-                        ssim = match
+                        editVid.ssim = value
+                        ssim = value
                     Case "Interlaced=    "
-                        editVid.interlaced = match
-                        interlaced = match
+                        editVid.interlaced = value
+                        interlaced = value
                     Case "Keyframe=      "
-                        editVid.keyframe = match
-                        keyframe = match
+                        editVid.keyframe = value
+                        keyframe = value
                     Case "GOP=           "
-                        editVid.gop = match
-                        gop = match
+                        editVid.gop = value
+                        gop = value
                     Case "Noise=         "
-                        editVid.noise = match
-                        noise = match
+                        editVid.noise = value
+                        noise = value
                     Case "Threads=       "
-                        editVid.threads = match
-                        threads = Val(match)
+                        editVid.threads = value
+                        threads = Val(value)
                     Case "Trellis=       "
-                        editVid.trellis = match
-                        trellis = Val(match)
+                        editVid.trellis = value
+                        trellis = Val(value)
                     Case "RefFrames=     "
-                        editVid.refframes = match
-                        refframes = Val(match)
+                        editVid.refframes = value
+                        refframes = Val(value)
                     Case "Mixed=         "
-                        editVid.mixed = match
-                        mixed = match
+                        editVid.mixed = value
+                        mixed = value
                     Case "CABAC=         "
-                        editVid.cabac = match
-                        cabac = match
+                        editVid.cabac = value
+                        cabac = value
                     Case "DCT=           "
-                        editVid.dct = match
-                        dct = match
+                        editVid.dct = value
+                        dct = value
                     Case "PSkip=         "
-                        editVid.pskip = match
-                        pskip = match
+                        editVid.pskip = value
+                        pskip = value
                     Case "Directshow=    "
-                        editVid.directshow = match
+                        editVid.directshow = value
                     Case "Upscale=       "
-                        editVid.upscale = match
+                        editVid.upscale = value
                     Case "AAC=           "
-                        editVid.AAC = match
+                        editVid.AAC = value
                     Case "BlackBars=     "
-                        editVid.blackbars = match
+                        editVid.blackbars = value
                     Case "UseOAspect=    "
-                        editVid.UseOAspect = match
+                        editVid.UseOAspect = value
                     Case "OAspect=       "
-                        Select Case match
+                        Select Case value
                             Case "16:9"
                                 editVid.OAspect = 16 / 9
                             Case "16/9"
@@ -378,79 +378,79 @@ Public Class Updating
                             Case "4/3"
                                 editVid.OAspect = 4 / 3
                             Case Else
-                                editVid.OAspect = Val(match)
+                                editVid.OAspect = Val(value)
                         End Select
                     Case "NoResize=      "
-                        editVid.NoResize = match
+                        editVid.NoResize = value
                     Case "NoAudio=       "
-                        editVid.NoAudio = match
+                        editVid.NoAudio = value
                     Case "UseSubs=       "
-                        editVid.usesubs = match
+                        editVid.usesubs = value
                     Case "FastPass1=     "
-                        editVid.fastpass1 = match
+                        editVid.fastpass1 = value
                     Case "Adaptive=      "
-                        Select Case match
+                        Select Case value
                             Case "True"
                                 editVid.adaptive = 1
                             Case "False"
                                 editVid.adaptive = 0
                             Case Else
-                                editVid.adaptive = Val(match)
+                                editVid.adaptive = Val(value)
                         End Select
                     Case "PsyRD=         "
-                        editVid.psyrd = Val(match)
+                        editVid.psyrd = Val(value)
                     Case "PsyTrellis=    "
-                        editVid.psytrellis = Val(match)
+                        editVid.psytrellis = Val(value)
                     Case "Inter=         "
-                        editVid.inter = Val(match)
+                        editVid.inter = Val(value)
                     Case "Intra=         "
-                        editVid.intra = Val(match)
+                        editVid.intra = Val(value)
                     Case "AQMode=        "
-                        editVid.aqmode = Val(match)
+                        editVid.aqmode = Val(value)
                     Case "AQStrength=    "
-                        editVid.aqstrength = Val(match)
+                        editVid.aqstrength = Val(value)
                     Case "RemuxVideo=    "
-                        editVid.remuxvideo = match
+                        editVid.remuxvideo = value
                     Case "ADirectshow=   "
-                        editVid.ADirectshow = match
+                        editVid.ADirectshow = value
                     Case "Blu-ray=       "
-                        editVid.bluray = match
+                        editVid.bluray = value
                     Case "AACMode=       "
-                        editVid.AACMode = Val(match)
+                        editVid.AACMode = Val(value)
                     Case "FullRange=     "
-                        editVid.fullrange = match
+                        editVid.fullrange = value
                     Case "ForceSample=   "
-                        editVid.forcesample = match
+                        editVid.forcesample = value
                     Case "SampleRate=    "
-                        editVid.samplerate = Val(match)
+                        editVid.samplerate = Val(value)
                     Case "Partitions=    "
-                        editVid.partitions = match
+                        editVid.partitions = value
                     Case "Lookahead=     "
-                        editVid.lookahead = Val(match)
+                        editVid.lookahead = Val(value)
                     Case "MBTree=        "
-                        editVid.mbtree = match
+                        editVid.mbtree = value
                     Case "NoPsycho=      "
-                        editVid.psychovisual = match
+                        editVid.psychovisual = value
                     Case "Preset=        "
-                        editVid.preset = Val(match)
+                        editVid.preset = Val(value)
                     Case "Tuning=        "
-                        editVid.tuning = match
+                        editVid.tuning = value
                     Case "CustomCMD=     "
-                        editVid.custom = match
+                        editVid.custom = value
                     Case "Slices=        "
-                        editVid.slices = Val(match)
+                        editVid.slices = Val(value)
                     Case "MaxSlices=     "
-                        editVid.maxslice = Val(match)
+                        editVid.maxslice = Val(value)
                     Case "MaxSliceMbs=   "
-                        editVid.maxslicembs = Val(match)
+                        editVid.maxslicembs = Val(value)
                     Case "WeightP=       "
-                        editVid.weightp = Val(match)
+                        editVid.weightp = Val(value)
                     Case "SceneCut=      "
-                        editVid.scenecut = match
+                        editVid.scenecut = value
                     Case "AUD=           "
-                        editVid.aud = match
+                        editVid.aud = value
                     Case "NAL-HRD=       "
-                        editVid.nalhrd = match
+                        editVid.nalhrd = value
                 End Select
             End If
             ' This test runs after the key match, so the END line is never read as a key. Any line

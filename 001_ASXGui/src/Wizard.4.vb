@@ -22,7 +22,7 @@ Partial Public Class Wizard
         Dim prof As Integer
         Dim item As String
         Dim entry As String
-        Dim key As String
+        Dim value As String
         '---------Read through and load information for current profile-----------
         While str.Peek > -1
             ' Lets the form process messages between lines, so event handlers can run while the
@@ -38,45 +38,45 @@ Partial Public Class Wizard
             editVid.Profile = cboSettings.Text
             ' Each key sits in a fixed 15-character column, padded with spaces and including the
             ' "=", and the value starts at character 16. For example, "CQ=            20" gives
-            ' key "20". A line of 15 characters or fewer, such as a key with an empty value, is
+            ' value "20". A line of 15 characters or fewer, such as a key with an empty value, is
             ' skipped.
             If prof = 1 And Len(item) > 15 Then
-                key = Mid(item, 16, Len(item) - 15)
+                value = Mid(item, 16, Len(item) - 15)
                 Select Case Mid(item, 1, 15)
                     ' The stored flag is inverted: only the exact text "True" selects MP4. Any
                     ' other value, including a misspelling, selects MKV.
                     Case "MP4=           "
-                        If key = "True" Then
+                        If value = "True" Then
                             editVid.MKV = False
                         Else
                             editVid.MKV = True
                         End If
                     Case "iPod=          "
-                        editVid.iPod = key
+                        editVid.iPod = value
                     Case "Recompressed=  "
-                        editVid.remuxaudio = key
+                        editVid.remuxaudio = value
                     Case "1Pass=         "
-                        editVid.onepass = key
+                        editVid.onepass = value
                     Case "CQ=            "
-                        editVid.CQ = key
+                        editVid.CQ = value
                     Case "Quant=         "
                         ' Quant and Quality both set Quality, so whichever line comes later in the
                         ' section wins. Val gives 0 for text that does not start with a number.
-                        editVid.Quality = Val(key)
+                        editVid.Quality = Val(value)
                     Case "Quality=       "
-                        editVid.Quality = Val(key)
+                        editVid.Quality = Val(value)
                     Case "AutoSize=      "
                         ' Inverted like MP4: only "True" means automatic sizing.
-                        If key = "True" Then
+                        If value = "True" Then
                             editVid.CustomSize = False
                         Else
                             editVid.CustomSize = True
                         End If
                     Case "Aspect=        "
-                        editVid.UseAspect = key
+                        editVid.UseAspect = value
                     Case "Ratio=         "
                         Dim Res As String
-                        Res = key
+                        Res = value
                         ' Both ":" and "/" forms are accepted for the common ratios (16/9 is about
                         ' 1.778). Any other text goes through Val, which stops at the first
                         ' non-numeric character, so "2.35:1" gives 2.35 and "1.85" gives 1.85.
@@ -90,41 +90,41 @@ Partial Public Class Wizard
                             Case "4/3"
                                 editVid.AspectRatio = 4 / 3
                             Case Else
-                                editVid.AspectRatio = Val(key)
+                                editVid.AspectRatio = Val(value)
                         End Select
                     Case "CustomX=       "
                         ' CInt throws on empty or non-numeric text, unlike Val, which returns 0.
                         ' It also rounds halves to even, so "2.5" becomes 2.
-                        editVid.CustomX = CInt(key)
+                        editVid.CustomX = CInt(value)
                     Case "CustomY=       "
-                        editVid.CustomY = CInt(key)
+                        editVid.CustomY = CInt(value)
                     Case "MaxSize=       "
-                        editVid.MaxSize = (key)
+                        editVid.MaxSize = (value)
                     Case "MaxX=          "
-                        editVid.MaxX = CInt(key)
+                        editVid.MaxX = CInt(value)
                     Case "MaxY=          "
-                        editVid.MaxY = CInt(key)
+                        editVid.MaxY = CInt(value)
                     Case "AutoCrop=      "
-                        editVid.autocrop = key
+                        editVid.autocrop = value
                     Case "CustomCrop=    "
-                        editVid.CustomCrop = key
+                        editVid.CustomCrop = value
                     Case "CropL=         "
-                        editVid.CropL = CInt(key)
+                        editVid.CropL = CInt(value)
                     Case "CropT=         "
-                        editVid.CropT = CInt(key)
+                        editVid.CropT = CInt(value)
                     Case "CropR=         "
-                        editVid.CropR = CInt(key)
+                        editVid.CropR = CInt(value)
                     Case "CropB=         "
-                        editVid.CropB = CInt(key)
+                        editVid.CropB = CInt(value)
                     Case "Deinterlace=   "
-                        editVid.Deinterlace = key
+                        editVid.Deinterlace = value
                     Case "Double=        "
-                        editVid.DoubleFPS = key
+                        editVid.DoubleFPS = value
                     Case "FieldOrder=    "
-                        editVid.fieldorder = key
+                        editVid.fieldorder = value
                     Case "AutoBitrate=   "
                         ' Inverted: only "True" means automatic bitrate.
-                        If key = "True" Then
+                        If value = "True" Then
                             editVid.CustomBitrate = False
                         Else
                             editVid.CustomBitrate = True
@@ -132,151 +132,151 @@ Partial Public Class Wizard
                     ' "CustomABitrate=" and "EnforceProfile=" fill all 15 characters, so they have
                     ' no padding.
                     Case "CustomABitrate="
-                        editVid.CustomABitrate = key
+                        editVid.CustomABitrate = value
                     Case "ABitrate=      "
-                        editVid.ABitrate = key
+                        editVid.ABitrate = value
                     Case "VBitrate=      "
-                        editVid.VBitrate = key
+                        editVid.VBitrate = value
                     Case "Downmix=       "
-                        editVid.Downmix = key
+                        editVid.Downmix = value
                     Case "EnforceProfile="
-                        editVid.EnforceProfile = key
+                        editVid.EnforceProfile = value
                     Case "X264Profile=   "
-                        editVid.X264Profile = key
+                        editVid.X264Profile = value
                     Case "Level=         "
                         ' CSng parses using the current culture's decimal separator, while Val
                         ' always expects "." regardless of culture.
-                        editVid.x264level = CSng(key)
+                        editVid.x264level = CSng(value)
                     Case "UseMaxRate=    "
-                        editVid.usemaxrate = key
+                        editVid.usemaxrate = value
                     Case "MaxRate=       "
-                        editVid.maxbitrate = CInt(key)
+                        editVid.maxbitrate = CInt(value)
                     Case "TargetSize=    "
-                        editVid.usetargetsize = key
+                        editVid.usetargetsize = value
                     Case "FileSize=      "
-                        editVid.filesize = CSng(key)
+                        editVid.filesize = CSng(value)
                     Case "ChangeFPS=     "
-                        editVid.changefps = key
+                        editVid.changefps = value
                     Case "FPS=           "
-                        editVid.customfps = CSng(key)
+                        editVid.customfps = CSng(value)
                     Case "Bytes=         "
-                        editVid.filesizebytes = key
+                        editVid.filesizebytes = value
                     Case "Deblocking=    "
-                        editVid.deblocking = key
+                        editVid.deblocking = value
                     Case "Strength=      "
-                        editVid.strength = key
+                        editVid.strength = value
                     Case "Thresh=        "
-                        editVid.thresh = key
+                        editVid.thresh = value
                     Case "Buffer=        "
-                        editVid.buffer = key
+                        editVid.buffer = value
                     Case "IBuffer=       "
-                        editVid.ibuffer = key
+                        editVid.ibuffer = value
                     Case "Variance=      "
-                        editVid.variance = key
+                        editVid.variance = value
                     Case "QC=            "
-                        editVid.QC = key
+                        editVid.QC = value
                     Case "Blur=          "
-                        editVid.blur = key
+                        editVid.blur = value
                     Case "BlurQ=         "
-                        editVid.blurq = key
+                        editVid.blurq = value
                     Case "Chroma=        "
-                        editVid.chroma = key
+                        editVid.chroma = value
                     Case "Range=         "
-                        editVid.range = key
+                        editVid.range = value
                     Case "Scene=         "
-                        editVid.scene = key
+                        editVid.scene = value
                     Case "Algorithm=     "
-                        editVid.algorithm = key
+                        editVid.algorithm = value
                     Case "Subpixel=      "
-                        editVid.subpixel = key
+                        editVid.subpixel = value
                     Case "Stats=         "
-                        editVid.stats = key
+                        editVid.stats = value
                     Case "MinQ=          "
-                        editVid.minQ = key
+                        editVid.minQ = value
                     Case "MaxQ=          "
-                        editVid.maxQ = key
+                        editVid.maxQ = value
                     Case "MaxQD=         "
-                        editVid.MaxQD = key
+                        editVid.MaxQD = value
                     Case "IandP=         "
-                        editVid.iandp = key
+                        editVid.iandp = value
                     Case "PandB=         "
-                        editVid.pandb = key
+                        editVid.pandb = value
                     Case "ChromaQP=      "
-                        editVid.chromaQP = key
+                        editVid.chromaQP = value
                     Case "BFrames=       "
-                        editVid.bframes = key
+                        editVid.bframes = value
                     Case "Pyramid=       "
                         ' Pyramid accepts either the words True/False, stored as 2 and 0, or a
                         ' number stored as given.
-                        Select Case key
+                        Select Case value
                             Case "True"
                                 editVid.pyramid = 2
                             Case "False"
                                 editVid.pyramid = 0
                             Case Else
-                                editVid.pyramid = CInt(Val(key))
+                                editVid.pyramid = CInt(Val(value))
                         End Select
                     Case "RDO=           "
-                        editVid.rdo = key
+                        editVid.rdo = value
                     Case "Weighted=      "
-                        editVid.weighted = key
+                        editVid.weighted = value
                     Case "Bidirectional= "
-                        editVid.bidirectional = key
+                        editVid.bidirectional = value
                     Case "BMode=         "
-                        editVid.bmode = key
+                        editVid.bmode = value
                     Case "Bias=          "
-                        editVid.bias = key
+                        editVid.bias = value
                     Case "ADCT=          "
-                        editVid.adct = key
+                        editVid.adct = value
                     Case "i4x4=          "
-                        editVid.i4x4 = key
+                        editVid.i4x4 = value
                     Case "p4x4=          "
-                        editVid.p4x4 = key
+                        editVid.p4x4 = value
                     Case "i8x8=          "
-                        editVid.i8x8 = key
+                        editVid.i8x8 = value
                     Case "p8x8=          "
-                        editVid.p8x8 = key
+                        editVid.p8x8 = value
                     Case "b8x8=          "
-                        editVid.b8x8 = key
+                        editVid.b8x8 = value
                     Case "PNSR=          "
-                        editVid.pnsr = key
+                        editVid.pnsr = value
                     Case "SSIM=          "
-                        editVid.ssim = key
+                        editVid.ssim = value
                     Case "Interlaced=    "
-                        editVid.interlaced = key
+                        editVid.interlaced = value
                     Case "Keyframe=      "
-                        editVid.keyframe = key
+                        editVid.keyframe = value
                     Case "GOP=           "
-                        editVid.gop = key
+                        editVid.gop = value
                     Case "Noise=         "
-                        editVid.noise = key
+                        editVid.noise = value
                     Case "Threads=       "
-                        editVid.threads = key
+                        editVid.threads = value
                     Case "Trellis=       "
-                        editVid.trellis = key
+                        editVid.trellis = value
                     Case "RefFrames=     "
-                        editVid.refframes = key
+                        editVid.refframes = value
                     Case "Mixed=         "
-                        editVid.mixed = key
+                        editVid.mixed = value
                     Case "CABAC=         "
-                        editVid.cabac = key
+                        editVid.cabac = value
                     Case "DCT=           "
-                        editVid.dct = key
+                        editVid.dct = value
                     Case "PSkip=         "
-                        editVid.pskip = key
+                        editVid.pskip = value
                     Case "Directshow=    "
-                        editVid.directshow = key
+                        editVid.directshow = value
                     Case "Upscale=       "
-                        editVid.upscale = key
+                        editVid.upscale = value
                     Case "AAC=           "
-                        editVid.AAC = key
+                        editVid.AAC = value
                     Case "BlackBars=     "
-                        editVid.blackbars = key
+                        editVid.blackbars = value
                     Case "UseOAspect=    "
-                        editVid.UseOAspect = key
+                        editVid.UseOAspect = value
                     Case "OAspect=       "
                         Dim Res As String
-                        Res = key
+                        Res = value
                         ' Same parsing as Ratio: "4:3" or "4/3" gives about 1.333, and anything
                         ' else goes through Val.
                         Select Case Res
@@ -289,83 +289,83 @@ Partial Public Class Wizard
                             Case "4/3"
                                 editVid.OAspect = 4 / 3
                             Case Else
-                                editVid.OAspect = Val(key)
+                                editVid.OAspect = Val(value)
                         End Select
                     Case "NoResize=      "
-                        editVid.NoResize = key
+                        editVid.NoResize = value
                     Case "NoAudio=       "
-                        editVid.NoAudio = key
+                        editVid.NoAudio = value
                     Case "UseSubs=       "
-                        editVid.usesubs = key
+                        editVid.usesubs = value
                     Case "FastPass1=     "
-                        editVid.fastpass1 = key
+                        editVid.fastpass1 = value
                     Case "Adaptive=      "
                         ' Adaptive accepts either True/False, stored as 1 and 0, or a number
                         ' stored as given.
-                        Select Case key
+                        Select Case value
                             Case "True"
                                 editVid.adaptive = 1
                             Case "False"
                                 editVid.adaptive = 0
                             Case Else
-                                editVid.adaptive = CInt(Val(key))
+                                editVid.adaptive = CInt(Val(value))
                         End Select
                     Case "PsyRD=         "
-                        editVid.psyrd = CSng(Val(key))
+                        editVid.psyrd = CSng(Val(value))
                     Case "PsyTrellis=    "
-                        editVid.psytrellis = CSng(Val(key))
+                        editVid.psytrellis = CSng(Val(value))
                     Case "Inter=         "
-                        editVid.inter = CInt(Val(key))
+                        editVid.inter = CInt(Val(value))
                     Case "Intra=         "
-                        editVid.intra = CInt(Val(key))
+                        editVid.intra = CInt(Val(value))
                     Case "AQMode=        "
-                        editVid.aqmode = CInt(Val(key))
+                        editVid.aqmode = CInt(Val(value))
                     Case "AQStrength=    "
-                        editVid.aqstrength = CSng(Val(key))
+                        editVid.aqstrength = CSng(Val(value))
                     Case "RemuxVideo=    "
-                        editVid.remuxvideo = key
+                        editVid.remuxvideo = value
                     Case "ADirectshow=   "
-                        editVid.ADirectshow = key
+                        editVid.ADirectshow = value
                     Case "Blu-ray=       "
-                        editVid.bluray = key
+                        editVid.bluray = value
                     Case "AACMode=       "
-                        editVid.AACMode = CInt(Val(key))
+                        editVid.AACMode = CInt(Val(value))
                     Case "FullRange=     "
-                        editVid.fullrange = key
+                        editVid.fullrange = value
                     Case "ForceSample=   "
-                        editVid.forcesample = key
+                        editVid.forcesample = value
                     Case "SampleRate=    "
-                        editVid.samplerate = CInt(Val(key))
+                        editVid.samplerate = CInt(Val(value))
                     Case "Partitions=    "
-                        editVid.partitions = key
+                        editVid.partitions = value
                     Case "Lookahead=     "
-                        editVid.lookahead = CInt(Val(key))
+                        editVid.lookahead = CInt(Val(value))
                     Case "MBTree=        "
-                        editVid.mbtree = key
+                        editVid.mbtree = value
                     Case "NoPsycho=      "
-                        editVid.psychovisual = key
+                        editVid.psychovisual = value
                     Case "Preset=        "
-                        editVid.preset = CInt(Val(key))
+                        editVid.preset = CInt(Val(value))
                     Case "Tuning=        "
-                        editVid.tuning = key
+                        editVid.tuning = value
                     Case "CustomCMD=     "
-                        editVid.custom = key
+                        editVid.custom = value
                     Case "Slices=        "
-                        editVid.slices = CInt(Val(key))
+                        editVid.slices = CInt(Val(value))
                     Case "MaxSlices=     "
-                        editVid.maxslice = CInt(Val(key))
+                        editVid.maxslice = CInt(Val(value))
                     Case "MaxSliceMbs=   "
-                        editVid.maxslicembs = CInt(Val(key))
+                        editVid.maxslicembs = CInt(Val(value))
                     Case "WeightP=       "
-                        editVid.weightp = CInt(Val(key))
+                        editVid.weightp = CInt(Val(value))
                     Case "SceneCut=      "
                         ' CBool accepts "True"/"False" in any case and numeric text (0 is False).
                         ' Any other text throws.
-                        editVid.scenecut = CBool(key)
+                        editVid.scenecut = CBool(value)
                     Case "AUD=           "
-                        editVid.aud = CBool(key)
+                        editVid.aud = CBool(value)
                     Case "NAL-HRD=       "
-                        editVid.nalhrd = CBool(key)
+                        editVid.nalhrd = CBool(value)
                 End Select
             End If
             ' A section runs from a matching Profile= line to the next line starting with END.
