@@ -696,52 +696,52 @@ repair:
             Case 88200
             Case 96000
             Case Else
-                Dim sampleweasel As Single
+                Dim inputrate As Single
                 Dim closestsample As Integer
                 Dim samplediff As Single
                 Dim closest As MsgBoxResult
-                sampleweasel = currenttrack2.inputsample
+                inputrate = currenttrack2.inputsample
                 closestsample = 8000
-                samplediff = Math.Abs(sampleweasel - CSng(8000))
-                If Math.Abs(sampleweasel - CSng(11025)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(11025))
+                samplediff = Math.Abs(inputrate - CSng(8000))
+                If Math.Abs(inputrate - CSng(11025)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(11025))
                     closestsample = 11025
                 End If
-                If Math.Abs(sampleweasel - CSng(16000)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(16000))
+                If Math.Abs(inputrate - CSng(16000)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(16000))
                     closestsample = 16000
                 End If
-                If Math.Abs(sampleweasel - CSng(22050)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(22050))
+                If Math.Abs(inputrate - CSng(22050)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(22050))
                     closestsample = 22050
                 End If
-                If Math.Abs(sampleweasel - CSng(24000)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(24000))
+                If Math.Abs(inputrate - CSng(24000)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(24000))
                     closestsample = 24000
                 End If
-                If Math.Abs(sampleweasel - CSng(32000)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(32000))
+                If Math.Abs(inputrate - CSng(32000)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(32000))
                     closestsample = 32000
                 End If
-                If Math.Abs(sampleweasel - CSng(44100)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(44100))
+                If Math.Abs(inputrate - CSng(44100)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(44100))
                     closestsample = 44100
                 End If
-                If Math.Abs(sampleweasel - CSng(48000)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(48000))
+                If Math.Abs(inputrate - CSng(48000)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(48000))
                     closestsample = 48000
                 End If
-                If Math.Abs(sampleweasel - CSng(88200)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(88200))
+                If Math.Abs(inputrate - CSng(88200)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(88200))
                     closestsample = 88200
                 End If
-                If Math.Abs(sampleweasel - CSng(96000)) < samplediff Then
-                    samplediff = Math.Abs(sampleweasel - CSng(96000))
+                If Math.Abs(inputrate - CSng(96000)) < samplediff Then
+                    samplediff = Math.Abs(inputrate - CSng(96000))
                     closestsample = 96000
                 End If
                 Select Case strSample
                     Case "Always Ask"
-                        closest = MsgBox("The audio sample rate is not a common value (" & sampleweasel & " Hz), would you like to force it to the nearest compatible sample rate? (" & closestsample & " Hz)", MsgBoxStyle.YesNo, "Chance Sample Rate?")
+                        closest = MsgBox("The audio sample rate is not a common value (" & inputrate & " Hz), would you like to force it to the nearest compatible sample rate? (" & closestsample & " Hz)", MsgBoxStyle.YesNo, "Chance Sample Rate?")
                     Case Else
                         closest = IIf(strSample = "Always Convert", MsgBoxResult.Yes, MsgBoxResult.No)
                 End Select

@@ -331,25 +331,25 @@ Partial Public Class MainForm
                 Case Else
                     ' Linear search for the nearest common rate. Ties keep the lower rate because
                     ' the comparison is strict. For example, 47952 Hz gives 48000.
-                    Dim fiy As Single = CSng(editVid.inputsample) : Dim fiz As Single : Dim i7 As Integer = 8000 : fiz = (Math.Abs(CSng(fiy - 8000)))
-                    If (Math.Abs(CSng(fiy - 11025))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 11025))) : i7 = (11025)
-                    If (Math.Abs(CSng(fiy - 16000))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 16000))) : i7 = (16000)
-                    If (Math.Abs(CSng(fiy - 22050))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 22050))) : i7 = (22050)
-                    If (Math.Abs(CSng(fiy - 24000))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 24000))) : i7 = (24000)
-                    If (Math.Abs(CSng(fiy - 32000))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 32000))) : i7 = (32000)
-                    If (Math.Abs(CSng(fiy - 44100))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 44100))) : i7 = (44100)
-                    If (Math.Abs(CSng(fiy - 48000))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 48000))) : i7 = (48000)
-                    If (Math.Abs(CSng(fiy - 88200))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 88200))) : i7 = (88200)
-                    If (Math.Abs(CSng(fiy - 96000))) < (fiz) Then fiz = (Math.Abs(CSng(fiy - 96000))) : i7 = (96000)
+                    Dim inputrate As Single = CSng(editVid.inputsample) : Dim samplediff As Single : Dim closestsample As Integer = 8000 : samplediff = (Math.Abs(CSng(inputrate - 8000)))
+                    If (Math.Abs(CSng(inputrate - 11025))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 11025))) : closestsample = (11025)
+                    If (Math.Abs(CSng(inputrate - 16000))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 16000))) : closestsample = (16000)
+                    If (Math.Abs(CSng(inputrate - 22050))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 22050))) : closestsample = (22050)
+                    If (Math.Abs(CSng(inputrate - 24000))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 24000))) : closestsample = (24000)
+                    If (Math.Abs(CSng(inputrate - 32000))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 32000))) : closestsample = (32000)
+                    If (Math.Abs(CSng(inputrate - 44100))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 44100))) : closestsample = (44100)
+                    If (Math.Abs(CSng(inputrate - 48000))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 48000))) : closestsample = (48000)
+                    If (Math.Abs(CSng(inputrate - 88200))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 88200))) : closestsample = (88200)
+                    If (Math.Abs(CSng(inputrate - 96000))) < (samplediff) Then samplediff = (Math.Abs(CSng(inputrate - 96000))) : closestsample = (96000)
 
                     Select Case strSample
                         Case "Always Ask"
-                            If MsgBox("The audio sample rate is not a common value (" & CStr(fiy) & " Hz), would you like to force it to the nearest compatible sample rate? (" & CStr(i7) & " Hz)", MsgBoxStyle.YesNo, "Chance Sample Rate?") = MsgBoxResult.Yes Then
-                                editVid.forcesample = True : editVid.samplerate = i7
+                            If MsgBox("The audio sample rate is not a common value (" & CStr(inputrate) & " Hz), would you like to force it to the nearest compatible sample rate? (" & CStr(closestsample) & " Hz)", MsgBoxStyle.YesNo, "Chance Sample Rate?") = MsgBoxResult.Yes Then
+                                editVid.forcesample = True : editVid.samplerate = closestsample
                             End If
                         Case Else
                             If strSample = "Always Convert" Then
-                                editVid.forcesample = True : editVid.samplerate = i7
+                                editVid.forcesample = True : editVid.samplerate = closestsample
                             End If
 
                     End Select

@@ -1423,15 +1423,15 @@ skipChangeFPSVideo:
         ' failed test and at Finish. Each stage checks it and jumps to the cleanup.
         If strcmdGo = "Start Encoding" Then GoTo Finish
 
-        Dim srStinkErrorTest As System.IO.StreamReader = IO.File.OpenText(tempDir & "\vtest.txt")
+        Dim srErrorTest As System.IO.StreamReader = IO.File.OpenText(tempDir & "\vtest.txt")
         Dim strAnError As String
         Dim boolerror2 As Boolean
         ' The test output is read until the first line that does not start with "Reading". A line
         ' shorter than 7 characters, including an empty one, also counts as an error, while an
         ' empty output file is taken as success. The failing line starts the message, and the rest
         ' of the file is appended to it below.
-        Do While srStinkErrorTest.Peek > -1 And Not boolerror2
-            strAnError = srStinkErrorTest.ReadLine
+        Do While srErrorTest.Peek > -1 And Not boolerror2
+            strAnError = srErrorTest.ReadLine
             If Len(strAnError) >= 0 Then
                 If Len(strAnError) >= 7 Then
                     If Not Mid(strAnError, 1, 7) = "Reading" Then
@@ -1447,8 +1447,8 @@ skipChangeFPSVideo:
         ' On failure both flags that stop the run are set. The audio test below still runs, and
         ' the check after it then jumps to Finish.
         If boolerror2 = True Then
-            Do While srStinkErrorTest.Peek > -1
-                strAnError &= vbCrLf & srStinkErrorTest.ReadLine
+            Do While srErrorTest.Peek > -1
+                strAnError &= vbCrLf & srErrorTest.ReadLine
             Loop
             lWrite.WriteLine("An error has been detected in AppendVideo.avs:" & vbCrLf & strAnError)
             MsgBox("An error has been detected in AppendVideo.avs:" & vbCrLf & vbCrLf & strAnError & vbCrLf & vbCrLf & "Encoding will be canceled")
@@ -1456,7 +1456,7 @@ skipChangeFPSVideo:
             strcmdGo = "Start Encoding"
             strPass1Frame = ""
         End If
-        srStinkErrorTest.Close()
+        srErrorTest.Close()
         IO.File.Delete(tempDir & "\vtest.avs")
         IO.File.Delete(tempDir & "\vtest.txt")
 
@@ -1474,11 +1474,11 @@ skipChangeFPSVideo:
 
         If strcmdGo = "Start Encoding" Then GoTo Finish
 
-        srStinkErrorTest = IO.File.OpenText(tempDir & "\atest.txt")
+        srErrorTest = IO.File.OpenText(tempDir & "\atest.txt")
         strAnError = ""
         boolerror2 = False
-        Do While srStinkErrorTest.Peek > -1 And Not boolerror2
-            strAnError = srStinkErrorTest.ReadLine
+        Do While srErrorTest.Peek > -1 And Not boolerror2
+            strAnError = srErrorTest.ReadLine
             If Len(strAnError) >= 0 Then
                 If Len(strAnError) >= 7 Then
                     If Not Mid(strAnError, 1, 7) = "Reading" Then
@@ -1492,8 +1492,8 @@ skipChangeFPSVideo:
             End If
         Loop
         If boolerror2 = True Then
-            Do While srStinkErrorTest.Peek > -1
-                strAnError &= vbCrLf & srStinkErrorTest.ReadLine
+            Do While srErrorTest.Peek > -1
+                strAnError &= vbCrLf & srErrorTest.ReadLine
             Loop
             lWrite.WriteLine("An error has been detected in AppendAudio.avs:" & vbCrLf & strAnError)
             lWrite.WriteLine()
@@ -1503,7 +1503,7 @@ skipChangeFPSVideo:
             strPass1Frame = ""
 
         End If
-        srStinkErrorTest.Close()
+        srErrorTest.Close()
         IO.File.Delete(tempDir & "\atest.avs")
         IO.File.Delete(tempDir & "\atest.txt")
 
