@@ -40,17 +40,13 @@ Partial Public Class Wizard
                 'use the largest
                 currentvid = videoList(0)
                 Dim intWidthTemp As Integer = currentvid.outputWidth
-                currentvid = videoList(0)
                 Dim intHeightTemp As Integer = currentvid.outputHeight
                 For x = 0 To videoList.Count - 1
                     currentvid = videoList(x)
                     If currentvid.outputWidth > intWidthTemp Then
-                        currentvid = videoList(x)
                         intWidthTemp = currentvid.outputWidth
                     End If
-                    currentvid = videoList(x)
                     If currentvid.outputHeight > intHeightTemp Then
-                        currentvid = videoList(x)
                         intHeightTemp = currentvid.outputHeight
                     End If
                 Next
@@ -98,7 +94,6 @@ Partial Public Class Wizard
                 For x = 0 To videoList.Count - 1
                     currentvid = videoList(x)
                     If currentvid.outputAspect > sngAspectTemp Then
-                        currentvid = videoList(x)
                         sngAspectTemp = currentvid.outputAspect
                     End If
                 Next
@@ -133,7 +128,6 @@ Partial Public Class Wizard
                 For x = 0 To videoList.Count - 1
                     currentvid = videoList(x)
                     If currentvid.outputfps > sngfpsTemp Then
-                        currentvid = videoList(x)
                         sngfpsTemp = currentvid.outputfps
                     End If
                 Next
@@ -279,17 +273,13 @@ Partial Public Class Wizard
                 'LARGEST, non video dependent
                 currentvid = videoList(0)
                 Dim intMainV As Integer = currentvid.OutputVBitrate
-                currentvid = videoList(0)
                 Dim intMainA As Integer = currentvid.OutputABitrate
                 For x = 0 To videoList.Count - 1
                     currentvid = videoList(x)
                     If currentvid.OutputVBitrate > intMainV Then
-                        currentvid = videoList(x)
                         intMainV = currentvid.OutputVBitrate
                     End If
-                    currentvid = videoList(x)
                     If currentvid.OutputABitrate > intMainA Then
-                        currentvid = videoList(x)
                         intMainA = currentvid.OutputABitrate
                     End If
                 Next

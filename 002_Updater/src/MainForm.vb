@@ -64,7 +64,7 @@ Public Partial Class MainForm
             outStream.Close()
 
 
-            RarExtract()
+            Extract7z()
 
         Catch
             MsgBox(Err.Description)
@@ -77,7 +77,7 @@ Public Partial Class MainForm
 		Shell("cmd /c ASXGui.exe", AppWinStyle.MinimizedFocus)
 	End Sub
 	
-	Public Sub RarExtract()
+	Public Sub Extract7z()
 		lblProgress.text = "Extracting Update"
         System.IO.Directory.SetCurrentDirectory(appdir)
 
