@@ -715,7 +715,7 @@ Partial Public Class MainForm
 						onepassadjustment = 1
 					End If
 					
-					' With baselineadjustment 1 this is the formula at 699 solved for height:
+					' With baselineadjustment 1 this is the bitrate formula below solved for height:
 					' 21.5443 is 100^(2/3), and √b·b^(1/6) is b^(2/3). At 1427.6 kbps, 16:9, 25
 					' fps and two passes, the height is about 409.7 and the width about 728.4.
 					' These round to 416 x 736 before the caps.

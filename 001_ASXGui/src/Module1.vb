@@ -125,8 +125,8 @@ Public Module Module1
     Public appendadvanced As New video
     Public tmpadvanced As New video
     ''' <summary>
-    ''' These records are saved as XML keyed by member name, so renaming or retyping a field stops
-    ''' older saved files from reading back.
+    ''' These records are saved with BinaryFormatter (jobs.bin, append.bin), keyed by member name, so
+    ''' renaming or retyping a field stops older saved files from reading back.
     ''' </summary>
     <Serializable()> _
     Public Structure Append

@@ -1337,7 +1337,7 @@ Partial Public Class Wizard
             strin4 = """" & editVid.outfile & """ "
         End If
 
-        ' Blu-ray always encodes a raw .264 stream, which Bluray.meta names at 1130.
+        ' Blu-ray always encodes a raw .264 stream, which Bluray.meta names above.
         If editVid.bluray = True Then strin4 = """" & tempDir & "\video.264"" "
 
         strin5 = ""
@@ -1400,7 +1400,7 @@ Partial Public Class Wizard
         encoderWriter = File.CreateText(tempDir & "\audio.bat")
         ' deletem has tracktotal+1 slots and is filled per line written to audio.bat, not per
         ' source track. True means that line is an AAC (neroaacenc) encode and False means AC-3
-        ' (ffmpeg). At 1478 it picks the progress parser for the same line, so the two must stay
+        ' (ffmpeg). The audio run below picks the progress parser by it, so the two must stay
         ' in step.
         If editVid.separatefile = False Then tracktotal = 0 Else tracktotal = editVid.tracks.Count
         Dim deletem(tracktotal) As Boolean
