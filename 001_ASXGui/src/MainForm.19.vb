@@ -1408,13 +1408,13 @@ Partial Public Class MainForm
         strpass1frame = "Loading Video"
 
         'Strings
-        Dim nalhrdstr As String = ""
+        Dim levelstr As String = ""
         Dim maxrstr As String = ""
         ' The quoted input script path is passed to x264 as a positional argument.
-        Dim qualitypresets As String = """" & tempDir & "\Avisynth.avs"" "
+        Dim inputstr As String = """" & tempDir & "\Avisynth.avs"" "
         Dim ipodcommand As String = ""
         Dim muxoutput As String
-        Dim widthcorrection2 As String
+        Dim profilestr As String
 
         If editVid.iPod = True And editVid.MKV = False Then
             ipodcommand = " -ipod"
@@ -1422,7 +1422,7 @@ Partial Public Class MainForm
         ' OLevel is already 0 when the profile is not enforced, so --level is sent only for an
         ' enforced, nonzero level.
         If editVid.EnforceProfile = True And OLevel > 0 Then
-            nalhrdstr = " --level " & editVid.x264level
+            levelstr = " --level " & editVid.x264level
         End If
         If editVid.usemaxrate = True Then
             maxrstr = " --vbv-maxrate " & editVid.maxbitrate
@@ -1438,32 +1438,32 @@ Partial Public Class MainForm
 
         Dim pass1qualstr As String
         Dim pass2qualstr As String
-        Dim pass1qualres As String
-        widthcorrection2 = ""
+        Dim sarstr As String
+        profilestr = ""
         pass1qualstr = ""
         pass2qualstr = ""
         If editVid.EnforceProfile = True Then
-            widthcorrection2 = " --profile " & editVid.X264Profile.ToLower
+            profilestr = " --profile " & editVid.X264Profile.ToLower
         End If
         If editVid.blackbars = False Or editVid.MaxSize = False Then
             ' SAR = Int(width × display aspect ÷ (width ÷ height)) : width. Example: 720x480 shown
             ' at 16:9 gives 720 × 1.7778 ÷ 1.5 = 853, so "--sar 853:720". If the first term equals
             ' the width, the pixels are square and 1:1 is used.
-            pass1qualres = Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) & ":" & editVid.outputWidth
+            sarstr = Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) & ":" & editVid.outputWidth
             If Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) = editVid.outputWidth Then
-                pass1qualres = 1 & ":" & 1
+                sarstr = 1 & ":" & 1
             End If
         Else
             ' With black bars padding up to the maximum size, the ratio is taken from the padded
             ' frame. It uses MaxWidth/MaxHeight and OAspect when UseOAspect is set, and falls back
             ' to 1:1 otherwise.
             If editVid.UseOAspect = True Then
-                pass1qualres = Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
+                sarstr = Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
             Else
-                pass1qualres = 1 & ":" & 1
+                sarstr = 1 & ":" & 1
             End If
         End If
-        pass1qualres = " --sar " & pass1qualres
+        sarstr = " --sar " & sarstr
 
         ' In two-pass mode pass 1 writes its video to NUL, the Windows null device, because only
         ' the stats file is needed from it. One-pass writes straight to the final target.
@@ -1483,7 +1483,7 @@ Partial Public Class MainForm
         strtemp2 = strAlgorithm
 
         ' -- strfirstpass is an additional argument provided by Pass 2 onepass
-        pass1qualstr = widthcorrection2 & nalhrdstr & strPreset & strTuning _
+        pass1qualstr = profilestr & levelstr & strPreset & strTuning _
              & " --pass 1" & " --bitrate " & editVid.OutputVBitrate & " --stats " _
              & """" & editVid.stats & """" & strfirstpass & strinter & strintra & strKeyframe & strGOP _
              & strrefframes & strlookahead & strMBTree & strMixed & strPsycho _
@@ -1498,17 +1498,17 @@ Partial Public Class MainForm
              & strVariance & strQC & strBlur & strBlurq _
              & strScene & strbias & strAlgorithm & strRange _
              & strThreads & " --thread-input" & strSlices & strMaxSlices _
-             & strMaxSlicesMbs & straqmode & straqstrength & pass1qualres _
+             & strMaxSlicesMbs & straqmode & straqstrength & sarstr _
              & strdct & strpnsr & strssim _
              & strInterlaced & strnoise & strweightp _
-             & editVid.custom & " --output " & pass1qualstr & " " & qualitypresets & strfullrange
+             & editVid.custom & " --output " & pass1qualstr & " " & inputstr & strfullrange
 
 #Region "Quality 1-Pass CQ"
 
         ' CQ mode replaces the pass-1 command with a --crf encode that has no --pass, --bitrate or
         ' --stats.
         If editVid.onepass = True And editVid.CQ = True Then
-            pass1qualstr = widthcorrection2 & nalhrdstr & strPreset & strTuning _
+            pass1qualstr = profilestr & levelstr & strPreset & strTuning _
              & " --crf " & editVid.Quality & strinter & strintra & strKeyframe & strGOP _
              & strrefframes & strlookahead & strMBTree & strMixed & strPsycho _
              & strpskip & strBFrames & strAdaptive & strPyramid _
@@ -1522,17 +1522,17 @@ Partial Public Class MainForm
              & strVariance & strQC & strBlur & strBlurq _
              & strScene & strbias & strAlgorithm & strRange _
              & strThreads & " --thread-input" & strSlices & strMaxSlices _
-             & strMaxSlicesMbs & straqmode & straqstrength & pass1qualres _
+             & strMaxSlicesMbs & straqmode & straqstrength & sarstr _
              & strdct & strpnsr & strssim _
              & strInterlaced & strnoise & strweightp _
-             & editVid.custom & " --output " & muxoutput & " " & qualitypresets & strfullrange
+             & editVid.custom & " --output " & muxoutput & " " & inputstr & strfullrange
         End If
 #End Region
 
 #Region "Quality Pass 2"
 
         strAlgorithm = strtemp2
-        pass2qualstr = widthcorrection2 & nalhrdstr & strPreset & strTuning _
+        pass2qualstr = profilestr & levelstr & strPreset & strTuning _
              & " --pass 2 --bitrate " & editVid.OutputVBitrate & " --stats " _
              & """" & editVid.stats & """" & strinter & strintra & strKeyframe & strGOP _
              & strrefframes & strlookahead & strMBTree & strMixed & strPsycho _
@@ -1547,10 +1547,10 @@ Partial Public Class MainForm
              & strVariance & strQC & strBlur & strBlurq _
              & strScene & strbias & strAlgorithm & strRange _
              & strThreads & " --thread-input" & strSlices & strMaxSlices _
-             & strMaxSlicesMbs & straqmode & straqstrength & pass1qualres _
+             & strMaxSlicesMbs & straqmode & straqstrength & sarstr _
              & strdct & strpnsr & strssim _
              & strInterlaced & strnoise & strweightp _
-             & editVid.custom & " --output " & muxoutput & " " & qualitypresets & strfullrange
+             & editVid.custom & " --output " & muxoutput & " " & inputstr & strfullrange
 #End Region
 
         ' An empty pass-2 string means nothing is logged for it, and pass 2 is skipped because

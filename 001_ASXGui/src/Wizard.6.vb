@@ -1112,7 +1112,7 @@ Partial Public Class Wizard
         End If
 
         ' This condition decides whether there is an audio stage. The same test appears at the
-        ' script writer, the Blu-ray meta, strin4, audio.bat, the mux line and the audio run, and
+        ' script writer, the Blu-ray meta, x264output, audio.bat, the mux line and the audio run, and
         ' all of them must stay the same.
         If (editVid.audioformat <> "" Or editVid.separatefile = True) And editVid.NoAudio = False Then
 
@@ -1248,7 +1248,7 @@ Partial Public Class Wizard
                     If cmd <> "" Then bwriter.WriteLine(cmd)
                 End If
             Else
-                ' Must name the same file that strin4 gives x264 for Blu-ray.
+                ' Must name the same file that x264output gives x264 for Blu-ray.
                 bwriter.WriteLine("V_MPEG4/ISO/AVC, """ & tempDir & "\video.264""")
             End If
 
@@ -1307,64 +1307,62 @@ Partial Public Class Wizard
         End If
 
         'declares variables for first pass
-        Dim strin1 As String
-        Dim strin2 As String
+        Dim levelstr As String
+        Dim maxrstr As String
         Dim input As String
-        Dim strin3 As String
-        Dim strin4 As String
+        Dim ipodstr As String
+        Dim x264output As String
         Dim output As String
-        Dim strin5 As String
-        Dim strin6 As String
-        Dim strin7 As String
+        Dim profilestr As String
+        Dim sarstr As String
 
         strPass1Frame = "Loading Video"
 
-        strin1 = ""
-        strin2 = ""
+        levelstr = ""
+        maxrstr = ""
         ' The trailing space separates the quoted input from strfullrange.
         input = """" & tempDir & "\Avisynth.avs"" "
-        strin3 = ""
+        ipodstr = ""
         ' MP4Box -ipod is added only for MP4 output.
-        If editVid.iPod = True And editVid.MKV = False Then strin3 = " -ipod"
+        If editVid.iPod = True And editVid.MKV = False Then ipodstr = " -ipod"
         ' The level switch is added only when the level was enforced and is not 0.
-        If editVid.EnforceProfile = True And vidlevel > 0 Then strin1 = " --level " & editVid.x264level
-        If editVid.usemaxrate = True Then strin2 = " --vbv-maxrate " & editVid.maxbitrate
+        If editVid.EnforceProfile = True And vidlevel > 0 Then levelstr = " --level " & editVid.x264level
+        If editVid.usemaxrate = True Then maxrstr = " --vbv-maxrate " & editVid.maxbitrate
         ' With audio, x264 writes video.mp4 in tempDir for the muxer. Without audio, it writes the
         ' final file directly and no mux runs, except for Blu-ray.
         If (editVid.audioformat <> "" Or editVid.separatefile = True) And editVid.NoAudio = False Then
-            strin4 = """" & tempDir & "\video.mp4"" "
+            x264output = """" & tempDir & "\video.mp4"" "
         Else
-            strin4 = """" & editVid.outfile & """ "
+            x264output = """" & editVid.outfile & """ "
         End If
 
         ' Blu-ray always encodes a raw .264 stream, which Bluray.meta names above.
-        If editVid.bluray = True Then strin4 = """" & tempDir & "\video.264"" "
+        If editVid.bluray = True Then x264output = """" & tempDir & "\video.264"" "
 
-        strin5 = ""
-        strin6 = ""
-        strin7 = ""
-        If editVid.EnforceProfile = True Then strin5 = " --profile " & editVid.X264Profile.ToLower
+        profilestr = ""
+        sarstr = ""
+        If editVid.EnforceProfile = True Then profilestr = " --profile " & editVid.X264Profile.ToLower
         ' The plain SAR is used unless both blackbars and MaxSize are set. With both set, the
         ' padded frame size MaxWidth x MaxHeight sets the storage aspect instead.
         If editVid.blackbars = False Or editVid.MaxSize = False Then
             ' The SAR is written as numerator:width, where the numerator is width * display aspect
             ' / storage aspect, truncated by Int. Example 720x480 at aspect 1.7778: 720*1.7778/1.5
             ' = 853.3, giving "853:720".
-            strin6 = Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) & ":" & editVid.outputWidth
-            If Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) = editVid.outputWidth Then strin6 = "1:1"
+            sarstr = Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) & ":" & editVid.outputWidth
+            If Int(editVid.outputWidth * editVid.outputAspect / (editVid.outputWidth / editVid.outputHeight)) = editVid.outputWidth Then sarstr = "1:1"
         ElseIf editVid.UseOAspect = True Then
-            strin6 = Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
+            sarstr = Int(editVid.MaxWidth * editVid.OAspect / (editVid.MaxWidth / editVid.MaxHeight)) & ":" & editVid.MaxWidth
         Else
-            strin6 = "1:1"
+            sarstr = "1:1"
         End If
 
         ' The SAR is always passed, even as 1:1.
-        strin6 = " --sar " & strin6
+        sarstr = " --sar " & sarstr
 
         ' For two passes, pass 1 writes only the stats file and its video goes to NUL. For one
         ' pass, pass 1 writes the real output.
         If editVid.onepass = True Then
-            output = strin4
+            output = x264output
             int1Pass = 1
         Else
             output = "NUL"
@@ -1376,11 +1374,11 @@ Partial Public Class Wizard
         BuildXArgs()
         Dim Filetrick As String = strAlgorithm
         'builds up the command
-        strpass1cli = strin5 & strin1 & strPreset & strTuning & " --pass 1 --bitrate " & editVid.OutputVBitrate & " --stats """ & editVid.stats & """" & strfirstpass & strinter & strintra & strKeyframe & strGOP & strrefframes & strlookahead & strMBTree & strMixed & strPsycho & strpskip & strBFrames & strAdaptive & strPyramid & strRDO & strbidirectional & strWeighted & strbmode & strDeblocking & strFilter & strCABAC & strSubpixel & straud & strnalhrd & strchroma & strtrellis & strpsyrd & strPartitions & strMinQ & strMaxQ & strmaxqd & striandp & strpandb & strchromaqp & strBuffer & strin2 & stribuffer & strVariance & strQC & strBlur & strBlurq & strScene & strbias & strAlgorithm & strRange & strThreads & " --thread-input" & strSlices & strMaxSlices & strMaxSlicesMbs & straqmode & straqstrength & strin6 & strdct & strpnsr & strssim & strInterlaced & strnoise & strweightp & editVid.custom & " --output " & output & " " & input & strfullrange
-        ' CRF mode has no --pass, --bitrate or --stats and writes straight to strin4.
-        If editVid.onepass = True And editVid.CQ = True Then strpass1cli = strin5 & strin1 & strPreset & strTuning & " --crf " & editVid.Quality & strinter & strintra & strKeyframe & strGOP & strrefframes & strlookahead & strMBTree & strMixed & strPsycho & strpskip & strBFrames & strAdaptive & strPyramid & strRDO & strbidirectional & strWeighted & strbmode & strDeblocking & strFilter & strCABAC & strSubpixel & straud & strnalhrd & strchroma & strtrellis & strpsyrd & strPartitions & strMinQ & strMaxQ & strmaxqd & striandp & strpandb & strchromaqp & strBuffer & strin2 & stribuffer & strVariance & strQC & strBlur & strBlurq & strScene & strbias & strAlgorithm & strRange & strThreads & " --thread-input" & strSlices & strMaxSlices & strMaxSlicesMbs & straqmode & straqstrength & strin6 & strdct & strpnsr & strssim & strInterlaced & strnoise & strweightp & editVid.custom & " --output " & strin4 & " " & input & strfullrange
+        strpass1cli = profilestr & levelstr & strPreset & strTuning & " --pass 1 --bitrate " & editVid.OutputVBitrate & " --stats """ & editVid.stats & """" & strfirstpass & strinter & strintra & strKeyframe & strGOP & strrefframes & strlookahead & strMBTree & strMixed & strPsycho & strpskip & strBFrames & strAdaptive & strPyramid & strRDO & strbidirectional & strWeighted & strbmode & strDeblocking & strFilter & strCABAC & strSubpixel & straud & strnalhrd & strchroma & strtrellis & strpsyrd & strPartitions & strMinQ & strMaxQ & strmaxqd & striandp & strpandb & strchromaqp & strBuffer & maxrstr & stribuffer & strVariance & strQC & strBlur & strBlurq & strScene & strbias & strAlgorithm & strRange & strThreads & " --thread-input" & strSlices & strMaxSlices & strMaxSlicesMbs & straqmode & straqstrength & sarstr & strdct & strpnsr & strssim & strInterlaced & strnoise & strweightp & editVid.custom & " --output " & output & " " & input & strfullrange
+        ' CRF mode has no --pass, --bitrate or --stats and writes straight to x264output.
+        If editVid.onepass = True And editVid.CQ = True Then strpass1cli = profilestr & levelstr & strPreset & strTuning & " --crf " & editVid.Quality & strinter & strintra & strKeyframe & strGOP & strrefframes & strlookahead & strMBTree & strMixed & strPsycho & strpskip & strBFrames & strAdaptive & strPyramid & strRDO & strbidirectional & strWeighted & strbmode & strDeblocking & strFilter & strCABAC & strSubpixel & straud & strnalhrd & strchroma & strtrellis & strpsyrd & strPartitions & strMinQ & strMaxQ & strmaxqd & striandp & strpandb & strchromaqp & strBuffer & maxrstr & stribuffer & strVariance & strQC & strBlur & strBlurq & strScene & strbias & strAlgorithm & strRange & strThreads & " --thread-input" & strSlices & strMaxSlices & strMaxSlicesMbs & straqmode & straqstrength & sarstr & strdct & strpnsr & strssim & strInterlaced & strnoise & strweightp & editVid.custom & " --output " & x264output & " " & input & strfullrange
         strAlgorithm = Filetrick
-        strpass2cli = strin5 & strin1 & strPreset & strTuning & " --pass 2 --bitrate " & editVid.OutputVBitrate & " --stats """ & editVid.stats & """" & strinter & strintra & strKeyframe & strGOP & strrefframes & strlookahead & strMBTree & strMixed & strPsycho & strpskip & strBFrames & strAdaptive & strPyramid & strRDO & strbidirectional & strWeighted & strbmode & strDeblocking & strFilter & strCABAC & strSubpixel & straud & strnalhrd & strchroma & strtrellis & strpsyrd & strPartitions & strMinQ & strMaxQ & strmaxqd & striandp & strpandb & strchromaqp & strBuffer & strin2 & stribuffer & strVariance & strQC & strBlur & strBlurq & strScene & strbias & strAlgorithm & strRange & strThreads & " --thread-input" & strSlices & strMaxSlices & strMaxSlicesMbs & straqmode & straqstrength & strin6 & strdct & strpnsr & strssim & strInterlaced & strnoise & strweightp & editVid.custom & " --output " & strin4 & " " & input & strfullrange
+        strpass2cli = profilestr & levelstr & strPreset & strTuning & " --pass 2 --bitrate " & editVid.OutputVBitrate & " --stats """ & editVid.stats & """" & strinter & strintra & strKeyframe & strGOP & strrefframes & strlookahead & strMBTree & strMixed & strPsycho & strpskip & strBFrames & strAdaptive & strPyramid & strRDO & strbidirectional & strWeighted & strbmode & strDeblocking & strFilter & strCABAC & strSubpixel & straud & strnalhrd & strchroma & strtrellis & strpsyrd & strPartitions & strMinQ & strMaxQ & strmaxqd & striandp & strpandb & strchromaqp & strBuffer & maxrstr & stribuffer & strVariance & strQC & strBlur & strBlurq & strScene & strbias & strAlgorithm & strRange & strThreads & " --thread-input" & strSlices & strMaxSlices & strMaxSlicesMbs & straqmode & straqstrength & sarstr & strdct & strpnsr & strssim & strInterlaced & strnoise & strweightp & editVid.custom & " --output " & x264output & " " & input & strfullrange
         ' An empty pass 2 line is neither logged nor run.
         If editVid.onepass = True Then strpass2cli = ""
 
@@ -1529,7 +1527,7 @@ Partial Public Class Wizard
                         If editVid.usesubs = True And File.Exists(editVid.subtitle) = True Then str &= ",2:0"
                     End If
                 Else
-                    str = "mp4box" & strin3 & " -add """ & vidin & """ -add """ & tempDir & "\audio.mp4" & """"
+                    str = "mp4box" & ipodstr & " -add """ & vidin & """ -add """ & tempDir & "\audio.mp4" & """"
                     If editVid.usesubs = True And File.Exists(editVid.subtitle) = True Then str &= " -add """ & editVid.subtitle & """"
                     str &= " -new """ & editVid.outfile & """"
                 End If
@@ -1559,7 +1557,7 @@ Partial Public Class Wizard
                     If editVid.usesubs = True And File.Exists(editVid.subtitle) = True Then trackorder = trackorder & "," & editVid.tracks.Count + 1 & ":0"
                     str &= trackorder
                 Else
-                    str = "mp4box" & strin3 & " -add """ & vidin & """"
+                    str = "mp4box" & ipodstr & " -add """ & vidin & """"
                     Dim ic As Integer
                     For ic = 0 To editVid.tracks.Count - 1
                         str &= " -add """ & tempDir & "\audio" & ic & ".mp4"""
