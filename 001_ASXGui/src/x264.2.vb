@@ -167,14 +167,19 @@ Partial Public Class x264
         ' partition text. P4x4 is allowed only with P8x8 checked, "Custom" partitions and one of these: no
         ' enforcement, level 0, an enforced level below 3, or an enforced level exactly 3 with no
         ' B-frames or with Baseline. Example: enforced, level 3, 2 B-frames, Main gives disabled.
-        chkP4x4.Enabled = _
+        chkP4x4.Enabled = P4x4Allowed(editVid.bframes)
+    End Sub
+
+    ''' <summary>The P4x4 rule above, for the given B-frame count.</summary>
+    Private Function P4x4Allowed(ByVal bframes As Decimal) As Boolean
+        Return _
             ((editVid.EnforceProfile And (editVid.x264level < 3)) Or _
             (editVid.EnforceProfile And (editVid.x264level = 3) And _
-             ((editVid.bframes = 0) Or _
+             ((bframes = 0) Or _
                 (intProfile = 0))) Or _
             ((Not editVid.EnforceProfile) Or (editVid.x264level = 0))) _
             And (cboPartitions.Text = "Custom") And chkP8x8.Checked
-    End Sub
+    End Function
 
     Public Sub ChkDeblockingCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDeblocking.CheckedChanged
         lblStrength.Enabled = chkDeblocking.Checked
@@ -298,13 +303,7 @@ Partial Public Class x264
     Public Sub ChkP8x8CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkP8x8.CheckedChanged
         ' P4x4 depends on P8x8. Unchecking P8x8 also clears P4x4 so that no disabled P4x4 value is
         ' saved.
-        chkP4x4.Enabled = _
-            ((editVid.EnforceProfile And (editVid.x264level < 3)) Or _
-            (editVid.EnforceProfile And (editVid.x264level = 3) And _
-             ((numBFrames.Value = 0) Or _
-                (intProfile = 0))) Or _
-            ((Not editVid.EnforceProfile) Or (editVid.x264level = 0))) _
-            And (cboPartitions.Text = "Custom") And chkP8x8.Checked
+        chkP4x4.Enabled = P4x4Allowed(numBFrames.Value)
         If chkP8x8.Checked = False Then chkP4x4.Checked = False
     End Sub
 
@@ -317,13 +316,7 @@ Partial Public Class x264
 
     Public Sub NumBFramesValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numBFrames.ValueChanged
         ' Same rule as at load, but it reads the live B-frame count instead of the stored one.
-        chkP4x4.Enabled = _
-            ((editVid.EnforceProfile And (editVid.x264level < 3)) Or _
-            (editVid.EnforceProfile And (editVid.x264level = 3) And _
-             ((numBFrames.Value = 0) Or _
-                (intProfile = 0))) Or _
-            ((Not editVid.EnforceProfile) Or (editVid.x264level = 0))) _
-            And (cboPartitions.Text = "Custom") And chkP8x8.Checked
+        chkP4x4.Enabled = P4x4Allowed(numBFrames.Value)
         lblAdaptive.Enabled = numBFrames.Value > 0
         cboAdaptive.Enabled = numBFrames.Value > 0
         ' B-pyramid needs at least two B-frames. The other B-frame options need at least one.
