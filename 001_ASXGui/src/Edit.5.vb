@@ -296,6 +296,8 @@ Partial Public Class Edit
             End If
         End If
 
+        ' A queued job keeps its MPEG-2 index: code -1 reads its length, tracks and film flag back.
+        If blnSourceMPG = 1 And File.Exists(editVid.mpeginfo) Then blnSourceMPG = -1
         If blnSourceMPG > 0 Then
             If blnSourceMPG = 1 Then
                 ' An existing info file is reused. It is only generated when the path is empty
@@ -315,10 +317,10 @@ Partial Public Class Edit
                 hr = Int(editVid.length / 3600)
                 mn = Int((editVid.length - hr * 3600) / 60)
                 s = Int(editVid.length - hr * 3600 - mn * 60)
-                lblOLength.Text = ""
+                lblLength.Text = ""
                 If hr > 0 Then lblLength.Text = hr & "hr "
-                If mn > 0 Then lblLength.Text = lblOLength.Text & mn & "mn "
-                If s > 0 Then lblLength.Text = lblOLength.Text & s & "s"
+                If mn > 0 Then lblLength.Text = lblLength.Text & mn & "mn "
+                If s > 0 Then lblLength.Text = lblLength.Text & s & "s"
                 If File.Exists(editVid.trackinfo) Then
                     Dim inputfile2 As StreamReader = File.OpenText(editVid.trackinfo)
                     Dim strTrack As String

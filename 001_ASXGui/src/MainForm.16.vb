@@ -229,6 +229,8 @@ Partial Public Class MainForm
                 If Mid(editVid.inputformat, Len(editVid.inputformat) - 2, 3) = "AVC" Or (Mid(editVid.inputformat, Len(editVid.inputformat) - 3, 4) = "VC-1" And Mid(editVid.Video, Len(editVid.Video) - 2, 3).ToLower = "evo") Then EVO = True
             End If
         End If
+        ' A queued job keeps its MPEG-2 index: count -1 reads its length, tracks and film flag back.
+        If count = 1 And IO.File.Exists(editVid.mpeginfo) Then count = -1
         If count > 0 Then
             If count = 1 Then
                 If editVid.mpeginfo = "" Or IO.File.Exists(editVid.mpeginfo) = False Then editVid.mpeginfo = MPEGInfo()

@@ -134,9 +134,12 @@ Public Class EditTests
     <Fact>
     Public Sub NewSourceGetsItsOwnKeyAndCancelRemovesItsFiles()
         AppFolder.Reset()
-        Start(MakeClip("one.mpg", extra:="-c:v mpeg2video -c:a mp2 -f vob"))
+        Start(MakeClip("one.mpg", extra:="-map 0 -map 1 -map 1 -c:v mpeg2video -c:a mp2 -f vob"))
         Dim other As String = MakeClip("two.mpg", "320x240", extra:="-c:v mpeg2video -c:a mp2 -f vob")
+        Finish(OpenEdit(0), "cmdOK")
         Dim edit As Edit = OpenEdit(0)
+        ' The job's index is read back on the next edit: both of its audio tracks can still be chosen.
+        Assert.Equal(3, CType(Ctl(edit, "cboATrack"), ComboBox).Items.Count)
         Dim index As String = editVid.mpeginfo
         Drop(Ctl(edit, "txtVideo"), New String() {other})
         Assert.True(Pump(Function() Ctl(edit, "lblResolution").Text.Replace(" ", "") = "320x240"))
