@@ -1130,7 +1130,7 @@ skipChangeFPSVideo:
             lWrite.WriteLine()
 
 
-            ' Audio{n}.avs is written only for clips that have audio and do not have NoAudio set.
+            ' Audio{n}.avs takes the sound of clips that have audio and do not have NoAudio set.
             If (editVid.audioformat <> "" Or (editVid.separatefile = True)) And editVid.NoAudio = False Then
                 Dim inttracktotal As Integer
                 ' Only the first track (inttrack = 0) is used below, so separate-file clips must
@@ -1359,13 +1359,21 @@ skipChangeFPSVideo:
 
                 lWrite.WriteLine()
                 lWrite.WriteLine()
+            Else
+                ' A clip without audio joins as silence of its own length, so the clips after it
+                ' keep their sound in place.
+                aWrite = New System.IO.StreamWriter(New System.IO.FileStream(tempDir & "\Audio" & currentjob & ".avs", IO.FileMode.Create), System.Text.Encoding.Default)
+                aWrite.WriteLine("video=Import(" & Chr(34) & tempDir & "\video" & currentjob & ".avs" & Chr(34) & ")")
+                aWrite.WriteLine("AudioDub(video,BlankClip(video,audio_rate=" & IIf(editVid.forcesample = True, editVid.samplerate, 48000) & ",channels=" & appendadvanced.outputChannels & "))")
+                aWrite.Close()
             End If
         Next
 
         'generate main audio script file
         aWrite = New System.IO.StreamWriter(New System.IO.FileStream(tempDir & "\AppendAudio.avs", IO.FileMode.Create), System.Text.Encoding.Default)
         ' Imports audio{n}.avs, while the files were created as Audio{n}.avs; Windows file names
-        ' ignore case, so they match. There is one Import per clip in videoList.
+        ' ignore case, so they match. There is one Import per clip in videoList, silent clips
+        ' included.
         strBuilding = "Import(" & Chr(34) & tempDir & "\audio0.avs" & Chr(34) & ")"
         If videoList.Count > 1 Then
             For x = 1 To videoList.Count - 1
@@ -1506,8 +1514,9 @@ skipChangeFPSVideo:
             sWrite8.WriteLine("MUXOPT --no-pcr-on-video-pid --new-audio-pes --blu-ray --vbr  --auto-chapters=5 --vbv-len=500")
             ' Remuxing writes the source stream itself, picked by the end of the format string
             ' (AVC, VC-1, MPEG Video); an unrecognised format writes no video line. Otherwise the
-            ' raw x264 stream video.264 is used, which is where x264 writes for Blu-ray.
-            If editVid.remuxvideo = True Then
+            ' raw x264 stream video.264 is used, which is where x264 writes for Blu-ray. The meta
+            ' describes the combined job, while editVid still holds the last clip here.
+            If appendadvanced.remuxvideo = True Then
                 'check the remuxing mode
                 If Len(editVid.inputformat) >= 3 Then
                     If Mid(editVid.inputformat, Len(editVid.inputformat) - 2, 3) = "AVC" Then
@@ -1541,9 +1550,10 @@ skipChangeFPSVideo:
             End If
 
 
-            If (editVid.audioformat <> "" Or editVid.separatefile = True) And editVid.NoAudio = False Then
-                If editVid.separatefile = False Then
-                    If editVid.remuxaudio = False Then
+            If (appendadvanced.audioformat <> "" Or appendadvanced.separatefile = True) And appendadvanced.NoAudio = False Then
+                ' The combined job's one track, AppendAudio.avs, is encoded to audio.ac3 below.
+                If appendadvanced.separatefile = True Then
+                    If appendadvanced.tracks(0).remux = False Then
                         sWrite8.WriteLine("A_AC3, " & Chr(34) & tempDir & "\audio.ac3" & Chr(34))
                     Else
                         strMuxerLine = ""

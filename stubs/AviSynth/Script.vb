@@ -558,6 +558,14 @@ Namespace AviSynth
                 Case "autocrop"
                     If CInt(Arg(args, names, 0, "mode", 0)) <> 0 Then Return c
                     Return c.AutoCrop()
+                Case "blankclip"
+                    ' Black frames and silence, as long as the template clip.
+                    Dim r As Clip = c.WithVideo("drawbox=t=fill:c=black")
+                    r.AIn = New List(Of Clip)
+                    r.HasAudio = True : r.Rate = CInt(Arg(args, names, 99, "audio_rate", 44100)) : r.Channels = CInt(Arg(args, names, 99, "channels", 1))
+                    r.Samples = CLng(Math.Round(CDbl(c.Frames) * r.Rate * c.FpsDen / c.FpsNum))
+                    r.AF = "anullsrc=r=" & r.Rate & ":cl=" & r.Channels & "c,atrim=end_sample=" & r.Samples
+                    Return r
                 Case "killaudio"
                     c = c.Derive()
                     c.HasAudio = False

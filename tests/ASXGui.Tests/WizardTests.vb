@@ -281,7 +281,8 @@ Public Class WizardTests
     Public Sub AppendToBluRayGivesAFolderAndCancelKeepsTheSettings()
         AppFolder.Reset()
         Start()
-        Drop(MakeClip("one.avi"), MakeClip("two.avi", "720x576"))
+        ' The last clip has no sound: it joins as silence, and the meta file still takes the joined sound.
+        Drop(MakeClip("one.avi", extra:="-c:a ac3 -ac 2"), MakeClip("two.avi", "720x576", extra:="-an"))
         AppendSettings("optBluray", "cmdCancel")
         Assert.False(appendadvanced.bluray)
         AppendSettings("optBluray", "cmdOK")
