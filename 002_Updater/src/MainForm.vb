@@ -84,7 +84,7 @@ Public Partial Class MainForm
         Dim myWriter As StreamWriter = File.CreateText("7z.bat")
         myWriter.WriteLine("7z x -y ASXGui.7z")
         myWriter.WriteLine("del asxgui.7z")
-        myWriter.WriteLine("ASXGui.exe")
+        myWriter.WriteLine("start ASXGui.exe")
         myWriter.Close()
 
         Dim updateProcess As New Process()

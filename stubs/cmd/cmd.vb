@@ -1,8 +1,9 @@
 ' Stand-in for the Windows command interpreter cmd.exe: runs the line after /c (already split into
 ' argv tokens, quotes removed) with what the program sends: "|" pipes, "&&", ">" (also glued to a
-' token), ECHO, del, dir /b, move, rd and shutdown (only says what it would do). Other programs are
-' looked up in the current folder first, then on PATH (with or without .exe, any case); *.exe runs
-' through mono. Backslashes in paths become slashes. Exit code: that of the last command.
+' token), ECHO, del, dir /b, move, rd, start (runs the program without waiting for it) and shutdown
+' (only says what it would do). Other programs are looked up in the current folder first, then on
+' PATH (with or without .exe, any case); *.exe runs through mono. Backslashes in paths become
+' slashes. Exit code: that of the last command.
 Module Cmd
 
     Function Main(ByVal args As String()) As Integer
@@ -64,6 +65,8 @@ Module Cmd
             lastProc = Nothing
             If stage.Count = 0 Then input = Nothing : Continue For
 
+            Dim detached As Boolean = stage(0).ToLower = "start"
+            If detached Then stage.RemoveAt(0)
             Dim output As New StringWriter
             Dim builtin As Boolean = True
             Select Case stage(0).ToLower
@@ -112,6 +115,7 @@ Module Cmd
             p.StartInfo.RedirectStandardInput = input IsNot Nothing
             p.StartInfo.RedirectStandardOutput = target IsNot Nothing Or Not last
             p.Start()
+            If detached Then Continue For
             procs.Add(p)
             lastProc = p
             If input IsNot Nothing Then pumps.Add(Pump(input, p.StandardInput.BaseStream))

@@ -80,10 +80,10 @@ Public Class UpdateTests
             Assert.Equal("2", File.ReadAllLines(VersionFile)(0))
             Assert.True(File.GetLastWriteTime(VersionFile) >= started.AddSeconds(-1))
             Assert.False(File.Exists(Path.Combine(Program, "ASXGui.7z")))
-            ' The Updater waits for its batch file, whose last line is the program: it closes when the program ends.
-            Assert.Equal(1, Running("Updater.exe").Count)
-            Running("ASXGui.exe")(0).Kill()
+            ' The batch file starts the program without waiting for it, so the Updater closes while the program runs.
             Assert.True(Pump(Function() Running("Updater.exe").Count = 0))
+            Assert.Equal(1, Running("ASXGui.exe").Count)
+            Running("ASXGui.exe")(0).Kill()
         Finally
             server.Kill()
             File.WriteAllLines(VersionFile, version)
