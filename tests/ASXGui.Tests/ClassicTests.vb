@@ -57,12 +57,14 @@ Public Class ClassicTests
         Dim warned As Integer = boxes.Count
         Assert.True(warned > 0, String.Join("/", boxes))
         Raise(Find(form, "lblVideo"), "OnClick", EventArgs.Empty)
-        AddJob(form, MakeClip("kept.mkv"))
+        AddJob(form, MakeClip("kept.mpg", extra:="-map 0 -map 1 -map 1 -c:v mpeg2video -c:a mp2 -f vob"))
         form.Close()
         Assert.Equal(New String() {"Open", "Closed", "Closed", "Closed", "True"}, File.ReadAllLines(Path.Combine(Program, "GUI.ini")))
 
         form = Start()
-        Assert.Equal(New String() {"kept.mkv|Waiting..."}, Rows(form))
+        Assert.Equal(New String() {"kept.mpg|Waiting..."}, Rows(form))
+        ' The job's MPEG-2 index is read back: both of its audio tracks can still be chosen.
+        Assert.True(Pump(Function() CType(Find(form, "cboATrack"), ComboBox).Items.Count = 3))
         Assert.True(Find(form, "VideoFrame").Height > 14)
         Assert.Equal(14, Find(form, "codecFrame").Height)
         Assert.Equal(warned, boxes.Count)
