@@ -1551,63 +1551,8 @@ skipChangeFPSVideo:
 
 
             If (appendadvanced.audioformat <> "" Or appendadvanced.separatefile = True) And appendadvanced.NoAudio = False Then
-                ' The combined job's one track, AppendAudio.avs, is encoded to audio.ac3 below.
-                If appendadvanced.separatefile = True Then
-                    If appendadvanced.tracks(0).remux = False Then
-                        sWrite8.WriteLine("A_AC3, " & Chr(34) & tempDir & "\audio.ac3" & Chr(34))
-                    Else
-                        strMuxerLine = ""
-                        Select Case editVid.audioformat
-                            Case "AC-3"
-                                strMuxerLine = "A_AC3, " & Chr(34) & editVid.Video & Chr(34)
-                            Case "DTS"
-                                strMuxerLine = "A_DTS, " & Chr(34) & editVid.Video & Chr(34)
-                            Case "AAC" 'mpeg2 container
-                                strMuxerLine = "A_AAC, " & Chr(34) & editVid.Video & Chr(34)
-                            Case "MPEG Audio"
-                                strMuxerLine = "A_MP3, " & Chr(34) & editVid.Video & Chr(34)
-                            Case "LPCM"
-                                strMuxerLine = "A_LPCM, " & Chr(34) & editVid.Video & Chr(34)
-                        End Select
-                        If editVid.AudioID > -1 And strMuxerLine <> "" Then
-                            strMuxerLine &= ", track=" & editVid.AudioID
-                        End If
-
-                        If Len(editVid.inputformat) >= 8 Then
-                            If Mid(editVid.inputformat, 1, 8) = "Matroska" Then
-                                strMuxerLine &= ", track=2"
-                            End If
-                        End If
-
-                        If strMuxerLine <> "" Then
-                            sWrite8.WriteLine(strMuxerLine)
-                        End If
-                    End If
-                Else
-                    'multi-track
-                    For intTrackS = 0 To editVid.tracks.Count - 1
-                        If editVid.tracks(intTrackS).remux = False Then
-                            sWrite8.WriteLine("A_AC3, " & Chr(34) & tempDir & "\audio" & intTrackS & ".ac3" & Chr(34))
-                        Else
-                            strMuxerLine = ""
-                            Select Case editVid.tracks(intTrackS).format
-                                Case "AC-3"
-                                    strMuxerLine = "A_AC3, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
-                                Case "DTS"
-                                    strMuxerLine = "A_DTS, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
-                                Case "AAC" 'mpeg2 container
-                                    strMuxerLine = "A_AAC, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
-                                Case "MPEG Audio"
-                                    strMuxerLine = "A_MP3, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
-                                Case "LPCM"
-                                    strMuxerLine = "A_LPCM, " & Chr(34) & editVid.tracks(intTrackS).path & Chr(34)
-                            End Select
-                            If strMuxerLine <> "" Then
-                                sWrite8.WriteLine(strMuxerLine)
-                            End If
-                        End If
-                    Next
-                End If
+                ' The combined job's one track, AppendAudio.avs, is always encoded to audio.ac3 below.
+                sWrite8.WriteLine("A_AC3, " & Chr(34) & tempDir & "\audio.ac3" & Chr(34))
             End If
             sWrite8.Close()
 
